@@ -1,0 +1,52 @@
+Partial Class ucCAD
+    Inherits Velvovex.A3DCommonUI.ucDockableControl
+
+    Friend WithEvents tbShowPointMarkers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbMoveProbeWithMouse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmDisplayOptions As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents trTransparencyCtl As Velvovex.A3DControls.ToolStripExtensions.ToolStripTrackbar
+    Friend WithEvents miTransparency As Velvovex.Extension.TrackBarMenuItem
+    Friend WithEvents miFitAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miZoomBox As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents miDisplayMode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miShaded As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miFlatLines As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miWireframe As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miPoints As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miCustomViews As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miView1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miView2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miView3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miView4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miView5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miView6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmCADTools As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents miDROView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepDROViewSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents sepDisplayOptions As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents miDisplayOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbClipPlane As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmMarkupLabel As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents miShowOrHideInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miDeletePoint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHideStaticLabels As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miHidelabel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbResizeToMatchReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbResizeToLandscapeReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbResizeToPortraitReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbShowFeatureInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ucFeatureInfo As ucFeatureInfo
+    Friend WithEvents tbCADOutput As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents miOverlayCADOutput As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbImportFile As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents tbCloseFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbSaveAsIGES As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbSaveAsSTEP As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbRefreshCADOutput As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbSettings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbMouseOptions As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents tbRotateMode As System.Windows.Forms.ToolStripMenuItem
+End Class
