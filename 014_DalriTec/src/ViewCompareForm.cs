@@ -45,7 +45,7 @@ namespace DalriTec
         Bitmap m_RedBitmap;
         Bitmap m_GreenBitmap;
         Bitmap m_OrangeBitmap;
-        int m_StartWidth;
+        int m_StartWidth = int.MaxValue; // Mono scales the form inside InitializeComponent; no cap before OnLoad
         /// <summary>
         /// 0 None, 1 Axis, 2 Channel; only used while no comparison file is loaded.
         /// </summary>
@@ -2231,7 +2231,7 @@ namespace DalriTec
                                         // "<RegKey>Gain</RegKey>" starting at position 0 the
                                         // closing tag is at 12, which gives Substring(8, 4) =
                                         // "Gain". The other fields use their own tag lengths: 13,
-                                        // 9, 13, 8, 7 and 7.
+                                        // 9, 13, 12, 7 and 7.
                                         RegKey = XmlString.Substring(nIndex + 8, ((nEnd - nIndex) - 8));
 
                                         int nTempIndex = XmlString.IndexOf("<RegLocation>", nSectionStart2, (nSectionStart1 - nSectionStart2));
@@ -2254,7 +2254,7 @@ namespace DalriTec
 
                                         nTempIndex = XmlString.IndexOf("<VelbetorId>", nSectionStart2, (nSectionStart1 - nSectionStart2));
                                         nTempEnd = XmlString.IndexOf("</VelbetorId>", nSectionStart2, (nSectionStart1 - nSectionStart2));
-                                        nVelbetorId = Int32.Parse(XmlString.Substring(nTempIndex + 8, ((nTempEnd - nTempIndex) - 8)));
+                                        nVelbetorId = Int32.Parse(XmlString.Substring(nTempIndex + 12, ((nTempEnd - nTempIndex) - 12)));
                                         
                                         //Load List of Velbetor Ids
                                         bool bMatchFound = false;

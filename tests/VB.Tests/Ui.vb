@@ -1,0 +1,41 @@
+' Test helper: drives forms the way a user does (find a control by name, answer a modal dialog).
+Imports System.Collections.Generic
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module Ui
+    Public Function Find(Of T As Control)(root As Control, name As String) As T
+        Return DirectCast(root.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>The text a dialog shows: a message box's message, else its caption and controls.</summary>
+    Public Function TextOf(f As Form) As String
+        Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If msg IsNot Nothing Then Return f.Text & ": " & CStr(msg.GetValue(f))
+        Return f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text))
+    End Function
+
+    ''' <summary>Runs the action; each modal window it opens is recorded and closed. Returns their texts.</summary>
+    Public Function Dialogs(action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub(s, e)
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If known.Contains(f) OrElse Not f.Visible Then Continue For
+                                       known.Add(f)
+                                       seen.Add(TextOf(f))
+                                       f.Close()
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+End Module
