@@ -1,0 +1,96 @@
+using System;
+using System.IO;
+using System.Reflection;
+using System.Windows.Forms;
+using HelpMe;
+using Xunit;
+
+namespace Cmm.Tests
+{
+    public class HelpMeTests
+    {
+        static object Field(object o, string name)
+        {
+            for (Type t = o.GetType(); ; t = t.BaseType)
+            {
+                FieldInfo f = t.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance);
+                if (f != null) return f.GetValue(o);
+            }
+        }
+
+        [Fact]
+        public void GenerateReportsMachineAndConfigFiles()
+        {
+            using (var form = Ui.Show(new MainView()))
+            {
+                Ui.Find<Button>(form, "_rescanButton").PerformClick();
+                string report = Ui.Find<RichTextBox>(form, "_outputTextBox").Text;
+                Assert.Contains("-PC Name: " + Environment.MachineName, report);
+                Assert.Contains("-Processors: " + Environment.ProcessorCount + " x ", report);
+                Assert.Contains(File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("windir"), "axis.cfg")).Trim(), report);
+                Assert.Contains("machine_type = 1", report);
+                Assert.False(Ui.Find<Label>(form, "_workingLabel").Visible);
+            }
+        }
+
+        [Fact]
+        public void CopyToClipboardHoldsTheReport()
+        {
+            using (var form = Ui.Show(new MainView()))
+            {
+                Ui.Find<RichTextBox>(form, "_outputTextBox").Text = "report text";
+                Ui.Find<Button>(form, "_copyToClipboardButton").PerformClick();
+                Assert.Equal("report text", Clipboard.GetText());
+            }
+        }
+
+        [Fact]
+        public void SaveAppendsReportsToAHelpMeFile()
+        {
+            string name = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".txt");
+            using (var form = Ui.Show(new MainView()))
+            {
+                Ui.Find<RichTextBox>(form, "_outputTextBox").Text = "first";
+                var dialog = (SaveFileDialog)Field(form, "saveFileDialog1");
+                Action<Form> answer = f =>
+                {
+                    ((ComboBox)Field(dialog, "fileNameComboBox")).Text = name;
+                    ((Button)Field(dialog, "openSaveButton")).PerformClick();
+                };
+                Ui.Dialogs(() => Ui.Find<Button>(form, "_saveButton").PerformClick(), answer);
+                Ui.Find<RichTextBox>(form, "_outputTextBox").Text = "second";
+                Ui.Dialogs(() => Ui.Find<Button>(form, "_saveButton").PerformClick(), answer);
+            }
+            string saved = File.ReadAllText(Path.ChangeExtension(name, ".HelpMe"));
+            Assert.Matches(":> first\\s+.*:> second", saved.Replace("\n", " "));
+        }
+
+        [Fact]
+        public void WorkingLabelBlinksOnEachTick()
+        {
+            using (var form = Ui.Show(new MainView()))
+            {
+                var label = Ui.Find<Label>(form, "_workingLabel");
+                bool before = label.Visible;
+                typeof(Timer).GetMethod("OnTick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(Field(form, "timer1"), new object[] { EventArgs.Empty });
+                Assert.NotEqual(before, label.Visible);
+            }
+        }
+
+        [Fact]
+        public void ClosingTheWindowStopsTheFileSearch()
+        {
+            string top = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
+            Directory.CreateDirectory(Path.Combine(top, "Velbetor", "bin"));
+            File.WriteAllText(Path.Combine(top, "Velbetor", "bin", "cntrl32.dll"), "");
+            bool exiting = false;
+            using (var form = Ui.Show(new MainView()))
+            {
+                Assert.Single(FileSearcher.FindFiles(top, ref exiting));
+                form.Close();
+                Assert.Empty(FileSearcher.FindFiles(top, ref exiting));
+                Assert.True(exiting);
+            }
+        }
+    }
+}
