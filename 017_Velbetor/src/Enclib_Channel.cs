@@ -214,6 +214,23 @@ namespace Velbetor
 			OPTICAL_REF_LEVEL,
 			OPTICAL_REF_GAIN,
 			OPTICAL_REF_NOM_LEVEL,
+			/// <summary>
+			/// Names of the older encoder API that 003 and 021 use, on the registers of the same
+			/// meaning; DIGITAL_FILTER (velocity/acceleration window in ms) and POINTER (a channel's
+			/// address pointer) have none, so they take free numbers.
+			/// </summary>
+			CHC_POSITION = AXIS_32,
+			FEEDBACK = AXIS_32,
+			MARK = MARK_32,
+			VELOCITY = VEL_FILT,
+			ACCELERATION = ACCEL_FILT,
+			CHC_PROBE = PROBE_32,
+			PROBE = PROBE_32,
+			IDX_PRB_MODE = PROBE_FUNC,
+			PROBE_ENABLE = PROBE_FUNC,
+			PROBE_MODE = PROBE_SENSE,
+			DIGITAL_FILTER = 240,
+			POINTER = 241,
 		}
 		// BUF_CLK_TYPE
 		public enum BUF_CLK_TYPE
