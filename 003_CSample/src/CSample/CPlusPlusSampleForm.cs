@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using Velbetor;
 using System.Drawing;
 using System.Runtime.ExceptionServices;
+using System.Runtime.InteropServices;
 
 namespace CSample
 {
@@ -234,6 +235,32 @@ namespace CSample
 					this.m_lProbe = (int*)0;
 				}	
 	    }
+
+		unsafe void OnFormLoad(object sender, EventArgs e)
+		{
+				// 0 means the card is open; otherwise nothing is read and closing leaves the card
+				// alone.
+				if( Enclib.open_encoder() != 0 )
+				{
+					MessageBox.Show("Unable to open the encoder card", this.Text);
+					return;
+				}
+				m_EncoderOpened = true;
+
+				m_lNumAxes = Enclib.read_encoder(Enclib.COMMANDS.NUM_AXES, 0);
+				m_lCount = (int *)Marshal.AllocHGlobal(m_lNumAxes * sizeof(int));
+				m_lProbe = (int *)Marshal.AllocHGlobal(m_lNumAxes * sizeof(int));
+				for( int i = 0; i < m_lNumAxes; i++ )
+				{
+					m_lCount[i] = 0;
+					m_lProbe[i] = 0;
+					this.AxisComboBox.Items.Add(i.ToString());
+				}
+				if( 0 < m_lNumAxes )
+					this.AxisComboBox.SelectedIndex = 0;
+
+				this.MainFormTimer.Enabled = true;
+		}
 
 		unsafe void OnTick(object sender, EventArgs e)
 	    {
