@@ -48,6 +48,8 @@ Friend Class Example1
 		'*****************************************************************
 		If open_encoder <> 0 Then
 			' End stops the program at once, so no driver call below runs after a failed open.
+			' The message box's modal loop would tick the timer before rows 1 to 3 exist, so it is stopped first.
+			TimerUpdate.Enabled = False
 			MsgBox("Unable to load Driver Info", MsgBoxStyle.Exclamation, "Digital Read Out")
 			End
 		End If
@@ -131,7 +133,8 @@ Friend Class Example1
     End Sub
 
     ''' <summary>
-    ''' The timer runs on the UI thread, so it cannot tick before Load has created rows 1 to 3.
+    ''' The timer runs on the UI thread, so it cannot tick before Load has created rows 1 to 3,
+    ''' except inside the failed open's message box, before which Load stops it.
     ''' </summary>
     Private Sub TimerUpdate_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TimerUpdate.Tick
 		'**** Set the axis names.
