@@ -10,6 +10,12 @@ namespace DotScaleOCX
 	/// </summary>
 	internal sealed class __ProgramSettings_EventProvider : __ProgramSettings_Event, IDisposable
 	{
+	event __ProgramSettings_GetSettingEventHandler __ProgramSettings_Event.GetSetting { add { add_GetSetting(value); } remove { remove_GetSetting(value); } }
+	event __ProgramSettings_GetUserSettingEventHandler __ProgramSettings_Event.GetUserSetting { add { add_GetUserSetting(value); } remove { remove_GetUserSetting(value); } }
+	event __ProgramSettings_GetIndexedSettingEventHandler __ProgramSettings_Event.GetIndexedSetting { add { add_GetIndexedSetting(value); } remove { remove_GetIndexedSetting(value); } }
+	event __ProgramSettings_SaveSettingEventHandler __ProgramSettings_Event.SaveSetting { add { add_SaveSetting(value); } remove { remove_SaveSetting(value); } }
+	event __ProgramSettings_SaveUserSettingEventHandler __ProgramSettings_Event.SaveUserSetting { add { add_SaveUserSetting(value); } remove { remove_SaveUserSetting(value); } }
+	event __ProgramSettings_SaveIndexedSettingEventHandler __ProgramSettings_Event.SaveIndexedSetting { add { add_SaveIndexedSetting(value); } remove { remove_SaveIndexedSetting(value); } }
 	/// <summary>
 	/// Every add and remove locks this instance, so Init runs at most once per cycle. The field
 	/// pair is also never seen half set up or half torn down.
@@ -496,6 +502,7 @@ namespace DotScaleOCX
 	/// </summary>
 	internal sealed class __DotScaleControl_EventProvider : __DotScaleControl_Event, IDisposable
 	{
+	event __DotScaleControl_ProbeOccuredEventHandler __DotScaleControl_Event.ProbeOccured { add { add_ProbeOccured(value); } remove { remove_ProbeOccured(value); } }
 	public void add_ProbeOccured(DotScaleOCX.__DotScaleControl_ProbeOccuredEventHandler handler)
 	{
 		bool lockTaken = false;

@@ -187,6 +187,11 @@ namespace DotScaleOCX
 
         [DispId(1610809391), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern bool Terminate();
+
+        [DispId(1745027102)]
+        public virtual extern bool FuzzyON { [DispId(1745027102), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(1745027102), MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }
+
+        public virtual extern event __DotScaleControl_ProbeOccuredEventHandler ProbeOccured;
     }
     
     /// <summary>

@@ -60,4 +60,7 @@ public interface _DotScaleControl
 	[DispId(1610809391)]
 	[MethodImpl(MethodImplOptions.InternalCall)]
 	bool Terminate();
+
+	[DispId(1745027102)]
+	bool FuzzyON { [DispId(1745027102), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(1745027102), MethodImpl(MethodImplOptions.InternalCall)] [param: In] set; }
 }
