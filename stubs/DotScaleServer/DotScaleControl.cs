@@ -127,7 +127,7 @@ namespace DotScaleServer
         }
 
         /// <summary>A probe trigger: the handlers see the point and may change it; that is kept.</summary>
-        public void Probe()
+        void Probe()
         {
             if (!Read(out double x, out double y, out double a)) return;
             foreach (__DotScaleControl sink in Events.Sinks<__DotScaleControl>())

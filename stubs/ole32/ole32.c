@@ -1,9 +1,10 @@
 /* Stand-in for the COM runtime (ole32.dll) as Mono calls it to create a [ComImport] coclass:
  * CoInitialize/CoInitializeEx/CoUninitialize succeed; CoCreateInstance asks the managed
  * stand-in servers for the class. The servers are the assemblies listed, ':'-separated, in
- * $CMM_COM_SERVERS (what the registry does on Windows); each has a public static class ComServer
- * (global namespace) whose IntPtr Create(string clsid) returns the IUnknown of a new object of
- * its class with that [Guid], or IntPtr.Zero. Reaches managed code through Mono's embedding API,
+ * $CMM_COM_SERVERS, then the one in $BRIBEDOR_SERVER (what the registry does on Windows); a
+ * server NAME.dll has a public static class NAME.Registry whose IntPtr Create(string clsid)
+ * returns the IUnknown of a new object of its class with that CLSID, or IntPtr.Zero.
+ * Unknown CLSID: REGDB_E_CLASSNOTREG. Reaches managed code through Mono's embedding API,
  * exported by the mono executable that loaded this library. */
 #include <dlfcn.h>
 #include <stdio.h>
@@ -45,14 +46,18 @@ static void *create(const char *clsid)
     void *(*string_new)(void *, const char *) = api("mono_string_new");
     void *(*invoke)(void *, void *, void **, void **) = api("mono_runtime_invoke");
     void *(*unbox)(void *) = api("mono_object_unbox");
-    const char *list = getenv("CMM_COM_SERVERS");
-    if (!domain_get || !list) return NULL;
+    const char *list = getenv("CMM_COM_SERVERS"), *bribedor = getenv("BRIBEDOR_SERVER");
+    if (!domain_get) return NULL;
     void *domain = domain_get();
-    char paths[4096];
-    snprintf(paths, sizeof paths, "%s", list);
+    char paths[4096], name[256];
+    snprintf(paths, sizeof paths, "%s:%s", list ? list : "", bribedor ? bribedor : "");
     for (char *save = NULL, *path = strtok_r(paths, ":", &save); path; path = strtok_r(NULL, ":", &save)) {
+        const char *base = strrchr(path, '/');
+        snprintf(name, sizeof name, "%s", base ? base + 1 : path);
+        char *dot = strrchr(name, '.');
+        if (dot) *dot = 0;
         void *assembly = assembly_open(domain, path);
-        void *klass = assembly ? class_from_name(get_image(assembly), "", "ComServer") : NULL;
+        void *klass = assembly ? class_from_name(get_image(assembly), name, "Registry") : NULL;
         void *method = klass ? method_from_name(klass, "Create", 1) : NULL;
         if (!method) continue;
         void *exc = NULL, *args[1] = { string_new(domain, clsid) };
