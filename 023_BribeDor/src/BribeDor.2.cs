@@ -5,175 +5,14 @@ namespace BribeDor
     using System.Runtime.InteropServices;
     using System.Security;
 
-    /// <summary>
-    /// Enum values cross the COM boundary as plain 32-bit integers and must equal the numbers the
-    /// component uses. Renumbering a member silently changes what it means, and nothing fails at
-    /// build time. The largest value here, 0x30000000, still fits in a signed int.
-    /// </summary>
-    [Guid("0D85CF3D-AADA-11D6-AD9D-000102B71593")]
-    public enum ControllerErrorCodes
-    {
-        /// <summary>
-        /// Each controller code is the controller mask plus a small index; for example, 0x1000000b
-        /// is 0x10000000 | 0x0b. These codes are positive, and every motion code is zero or
-        /// negative, so the sign alone separates the two families.
-        /// </summary>
-        ControllerAxisNotEnabled = 0x10000002,
-        ControllerInsufficientPointsMeasured = 0x10000004,
-        ControllerInvalidProbeHeadAngle = 0x10000001,
-        ControllerInvalidScanProbeType = 0x1000000b,
-        ControllerInvalidVectorLength = 0x10000003,
-        ControllerMeasuredSphereOutOfRange = 0x10000006,
-        ControllerPointsDoNotDefineSphere = 0x10000005,
-        ControllerPointToPlaneDistanceExceedsLimit = 0x1000000a,
-        ControllerScanCalibrationFailed = 0x10000007,
-        ControllerScanNotCalibrated = 0x10000008,
-        ControllerScanNotInContact = 0x10000009,
-        /// <summary>
-        /// The three masks share the top bits, and 0x30000000 equals 0x10000000 | 0x20000000. A
-        /// plain AND test therefore cannot tell them apart: (code &amp; 0x10000000) != 0 also holds
-        /// for every rotary table code. Compare (code &amp; 0x30000000) with the mask using ==.
-        /// Rule out negative codes first, because -1 is 0xFFFFFFFF in two's complement and matches
-        /// all three masks.
-        /// </summary>
-        devacmmControllerErrorMask = 0x10000000,
-        devacmmProbeHeadControllerErrorMask = 0x20000000,
-        devacmmRotaryTableErrorMask = 0x30000000,
-        motionApplicationAlreadyRunning = -95,
-        motionApplicationWatchdogTripped = -86,
-        motionAxisChannelNotConfigured = -14,
-        motionAxisControlPtrRequired = -16,
-        motionAxisInErrorCondition = -44,
-        motionAxisNotAtStartPosition = -47,
-        motionAxisNotAtTarget = -37,
-        motionAxisSkewError = -72,
-        motionAxisStartAndTargetMismatch = -48,
-        motionAxisStatusPtrRequired = -17,
-        motionCamMotionError = -90,
-        motionCircleGeometryError = -43,
-        motionCircleWithoutCosAxis = -19,
-        motionCircleWithoutSinAxis = -20,
-        motionConfigFileNotOpened = -8,
-        motionConnectedAxisError = -89,
-        motionCosAxisAlreadyDefined = -24,
-        motionEmergencyStop = -92,
-        motionEmergencyStopAction = -71,
-        /// <summary>
-        /// The ten action ids follow value = -75 - N (Id1 = -76, Id10 = -85). They are listed by
-        /// name, so they do not appear in numeric order.
-        /// </summary>
-        motionEmergencyStopActionId1 = -76,
-        motionEmergencyStopActionId10 = -85,
-        motionEmergencyStopActionId2 = -77,
-        motionEmergencyStopActionId3 = -78,
-        motionEmergencyStopActionId4 = -79,
-        motionEmergencyStopActionId5 = -80,
-        motionEmergencyStopActionId6 = -81,
-        motionEmergencyStopActionId7 = -82,
-        motionEmergencyStopActionId8 = -83,
-        motionEmergencyStopActionId9 = -84,
-        motionEmergencyStopInput = -67,
-        motionErrorDeviceDriverAccess = -2,
-        motionErrorDeviceDriverCommandPtr = -3,
-        motionErrorOpeningDeviceDriver = -1,
-        motionFeedbackDataLoss = -110,
-        motionFeedbackDeviceNotPresent = -111,
-        motionFeedbackDisconnect = -73,
-        motionFeedbackInputError = -112,
-        motionFeedbackParityError = -75,
-        motionFeedbackQuadratureError = -74,
-        motionIllegalConfigParameter = -13,
-        motionIllegalCountConfig = -10,
-        motionIllegalErrNum = -35,
-        motionIllegalMaxVelyConfig = -12,
-        motionIllegalMaxVoltConfig = -11,
-        motionIllegalMotionId = -55,
-        motionIllegalPitchConfig = -9,
-        motionIllegalProbeMode = -53,
-        motionIllegalVFF = -34,
-        motionInhibitMotionNeg = -33,
-        motionInhibitMotionPos = -32,
-        motionInterruptsNotDetected = -7,
-        motionInvalid180Arc = -49,
-        motionInvalidActionId = -54,
-        motionInvalidAxisId = -106,
-        motionInvalidIoSystem = -63,
-        motionInvalidMode = -45,
-        motionInvalidType = -46,
-        motionMachineFault = -93,
-        motionMachineOff = -94,
-        motionMaxSurfaceDeviationExceeded = -109,
-        motionMeasurementAxis = -68,
-        /// <summary>
-        /// The OEM message ids follow value = 5 - N; for example, Id101 = -96 and Id110 = -105.
-        /// </summary>
-        motionMessageOEMId101 = -96,
-        motionMessageOEMId102 = -97,
-        motionMessageOEMId103 = -98,
-        motionMessageOEMId104 = -99,
-        motionMessageOEMId105 = -100,
-        motionMessageOEMId106 = -101,
-        motionMessageOEMId107 = -102,
-        motionMessageOEMId108 = -103,
-        motionMessageOEMId109 = -104,
-        motionMessageOEMId110 = -105,
-        motionMismatchedDrivers = -87,
-        motionMotionAbortAction = -70,
-        motionNoDatumCycle = -36,
-        motionNoFreeAxes = -88,
-        motionNoFreeModels = -18,
-        motionNoFreeMotions = -56,
-        motionNoInputsAvailable = -64,
-        motionNoJoystickDeviceDetected = -61,
-        motionNoJoystickDriverDetected = -60,
-        motionNoMultimediaTimerAvailable = -62,
-        motionNonExistantAxisId = -15,
-        motionNonExistantMoveId = -21,
-        motionNoOutputsAvailable = -65,
-        motionNotAbleToAllocDosMemory = -23,
-        motionNotEnoughFreeQueueItems = -57,
-        motionNullDataPtr = -22,
-        /// <summary>
-        /// motionOk is the only member equal to zero. A result can be tested against 0 without
-        /// looking at the other members.
-        /// </summary>
-        motionOk = 0,
-        motionProbeBackoffProtection = -66,
-        motionProbeNotCalibrated = -107,
-        motionProbeNotInstalled = -108,
-        motionProbeNotReset = -51,
-        motionProbeNotTriggered = -58,
-        motionProbeProtection = -52,
-        motionQueueBlocked = -38,
-        motionQueueEmpty = -40,
-        motionQueueFlushedAndNotComplete = -42,
-        motionQueueFull = -39,
-        motionReportAxisFailure = -59,
-        motionServoErrorPositionTol = -29,
-        motionServoErrorRunaway = -27,
-        motionServoErrorRunawayImmediate = -114,
-        motionServoErrorStall = -26,
-        motionServoErrorStallImmediate = -113,
-        motionServoErrorStandstill = -28,
-        motionServoErrorStandstillImmediate = -115,
-        motionServoTSRInstalled = -5,
-        motionSinAxisAlreadyDefined = -25,
-        motionSoftwareOvertravelNegLimit = -31,
-        motionSoftwareOvertravelPosLimit = -30,
-        motionSpare3 = -41,
-        motionSpare4 = -50,
-        motionSupplyOff = -91,
-        motionTooManyConfiguredAxes = -4,
-        motionUpdateRateOutOfRange = -6,
-        motionWatchdogOccurred = -69
-    }
-
     [Guid("6C24D0F3-9BFA-11D6-AD8C-000102B71593")]
     public enum ControllerErrorTypes
     {
         motionAxisEmergency = 1,
         motionAxisWarning = 2,
-        motionNoError = 0
+        motionNoError = 0,
+        // The names the sample programs use for these values.
+        cetErrTyepNone = motionNoError,
     }
 
     [Guid("6DC2CEE2-5228-45BE-B67A-0439BED38E27")]
@@ -181,7 +20,11 @@ namespace BribeDor
     {
         ControllerCNCMachineType = 1,
         ControllerJoystickMachineType = 2,
-        ControllerManualMachineType = 0
+        ControllerManualMachineType = 0,
+        // The names the sample programs use for these values.
+        CNCMachine = ControllerCNCMachineType,
+        Manual = ControllerManualMachineType,
+        Powerstat = ControllerJoystickMachineType,
     }
 
     [Guid("F058E6B3-2218-4705-9D77-8321FFB1094B")]
@@ -191,7 +34,12 @@ namespace BribeDor
         ControllerMachineFaultType = 1,
         ControllerMachineOffType = 3,
         ControllerMachineOnType = 4,
-        ControllerSupplyOffType = 0
+        ControllerSupplyOffType = 0,
+        // The names the sample programs use for these values.
+        cttPwrStEmergencyStop = ControllerEmergencyStopType,
+        cttPwrStMachineFaulted = ControllerMachineFaultType,
+        cttPwrStMachineOff = ControllerMachineOffType,
+        cttPwrStSupplyOff = ControllerSupplyOffType,
     }
 
     [Guid("43119130-188C-4396-B90D-58690722D2C0")]
@@ -211,7 +59,9 @@ namespace BribeDor
     public enum VelbetorVersionCheckTypes
     {
         VelbetorCurrentVersionType = 0x11,
-        VelbetorNoCheckType = 0
+        VelbetorNoCheckType = 0,
+        // The names the sample programs use for these values.
+        Tablet60WiFiNewVelbetorType = VelbetorCurrentVersionType,
     }
 
     [Guid("75B521EC-88CE-4703-A961-F99C71ABBECD")]
@@ -234,7 +84,10 @@ namespace BribeDor
         Velbetor004DigitalIOType = 1,
         Velbetor004PICSIOType = 8,
         Velbetor004TTLIOType = 7,
-        UserDefinedDigitalIOType = 0
+        UserDefinedDigitalIOType = 0,
+        // The names the sample programs use for these values.
+        Misc = UserDefinedDigitalIOType,
+        ControllerIOSystemType = Velbetor004DigitalIOType,
     }
 
     [Guid("ADA0AD56-DC7B-44F3-A42E-2B955F35A867")]
@@ -324,7 +177,11 @@ namespace BribeDor
         JoyButtonActionType = 3,
         JoyButtonPressedType = 1,
         JoyPOVPressedType = 2,
-        NoJoystickEventType = 0
+        NoJoystickEventType = 0,
+        // The names the sample programs use for these values.
+        ettJoyEventNone = NoJoystickEventType,
+        JoystickButtonType = JoyButtonPressedType,
+        JoystickPOVType = JoyPOVPressedType,
     }
 
     [Guid("BFF9F601-39B2-4E3A-BA1D-E40E9E3B0747")]
@@ -348,7 +205,15 @@ namespace BribeDor
     {
         MotionCompleteType = 1,
         MotionFailureType = 2,
-        NoMotionEventType = 0
+        NoMotionEventType = 0,
+        // The names the sample programs use for these values.
+        emtMotionNone = NoMotionEventType,
+        emtMotionComplete = MotionCompleteType,
+        MotionEvent_DONE = MotionCompleteType,
+        DetectedEvent = MotionCompleteType,
+        MoveComplete = MotionCompleteType,
+        emtMotionFailure = MotionFailureType,
+        MotionFailure = MotionFailureType,
     }
 
     [Guid("1245008A-D0D0-46F3-BDD6-CF567AB71329")]
@@ -369,7 +234,16 @@ namespace BribeDor
         ProbeNotResetType = 3,
         ProbeNotTriggeredType = 2,
         ProbeProtectionType = 4,
-        ProbeTriggeredType = 1
+        ProbeTriggeredType = 1,
+        // The names the sample programs use for these values.
+        ettProbeEventNone = NoProbeEventType,
+        ettProbeEventTrigger = ProbeTriggeredType,
+        DetectedEvent = ProbeTriggeredType,
+        ProbeTriggered = ProbeTriggeredType,
+        ProbeNotTriggered = ProbeNotTriggeredType,
+        ProbeProtection = ProbeProtectionType,
+        ProbeBackoffProtection = ProbeBackoffProtectionType,
+        ProbeIllegalTouch = ProbeIllegalTouchType,
     }
 
     [Guid("4E126D35-6B1B-45F9-A285-89821601C814")]
@@ -399,7 +273,11 @@ namespace BribeDor
         ProbeHeadControllerNotInUse = 13,
         ProbeHeadMissingError = 8,
         TimeOutError = 10,
-        UpdateAnglesFailed = 12
+        UpdateAnglesFailed = 12,
+        // The names the sample programs use for these values.
+        PHC_NOERROR = NoProbeHeadControllerError,
+        PanelProbeHeadController_ERR_NONE = NoProbeHeadControllerError,
+        cerNone = NoProbeHeadControllerError,
     }
 
     [Guid("06276AC7-1542-4E56-9122-FB0A594DB9EE")]
@@ -408,7 +286,11 @@ namespace BribeDor
         NoProbeHeadControllerEventType = 0,
         ProbeHeadControllerAutoChangeType = 3,
         ProbeHeadControllerErrorType = 2,
-        ProbeHeadControllerMoveCompleteType = 1
+        ProbeHeadControllerMoveCompleteType = 1,
+        // The names the sample programs use for these values.
+        phcetNone = NoProbeHeadControllerEventType,
+        AngleChangedEvent = ProbeHeadControllerMoveCompleteType,
+        ErrorEvent = ProbeHeadControllerErrorType,
     }
 
     [Guid("AF4849CB-B242-4CAC-AA29-89BF5EB20C16")]
@@ -419,18 +301,6 @@ namespace BribeDor
         ProbeHeadControllerManualABMoveType = 2,
         ProbeHeadControllerManualMode = 4,
         ProbeHeadControllerRotateABMoveType = 1
-    }
-
-    [Guid("6C24D0EF-9BFA-11D6-AD8C-000102B71593")]
-    public enum ProbeModeTypes
-    {
-        ProbeOffType = 0,
-        ProbePointRetractType = 4,
-        ProbePointScanBackoffType = 6,
-        ProbePointScanType = 3,
-        ProbePointType = 1,
-        ProbeProtectNoReseatCheckType = 5,
-        ProbeProtectType = 2
     }
 
     [Guid("9A623C23-954C-4B69-A996-53721931991F")]
@@ -449,57 +319,13 @@ namespace BribeDor
         RotaryTableServoAxisType = 1
     }
 
-    [Guid("5F461317-603F-471E-9C2F-041D5AD5F787")]
-    public enum RotaryTableErrorCodes
-    {
-        NoRotaryTableError = 0,
-        RotaryTableAxisInError = 1
-    }
-
-    [Guid("554A75A7-40B9-4F37-BE44-08A1BD278734")]
-    public enum RotaryTableMoveTypes
-    {
-        RotaryTableMoveNegType = 1,
-        RotaryTableMovePosType = 0,
-        RotaryTableMoveShortestType = 2
-    }
-
-    [Guid("8AF36951-615D-46BD-8040-38F13568C5E5")]
-    public enum ScanContactTypes
-    {
-        StopAtLoadScanContactType = 1,
-        StopAtTargetScanContactType = 0
-    }
-
-    [Guid("9E7C570E-3B41-4D44-8CA5-6B3663748F93")]
-    public enum ScanDataCollectionTypes
-    {
-        NoScanDataCollectionType = 0,
-        ScanDataExternalDataCollectionType = 2,
-        ScanDataIntegratedDataCollectionType = 1
-    }
-
-    [Guid("1FB00424-60BF-4390-BEDC-7BBD23649269")]
-    public enum ScanDataIntervalTypes
-    {
-        ScanDataPositionBaseIntervalType = 1,
-        ScanDataTimeBaseIntervalType = 0
-    }
-
     [Guid("2289266C-EB29-4BAF-AA87-B24BA0414D15")]
     public enum ScanEventTypes
     {
         NoScanEventType = 0,
-        ScanPointType = 1
-    }
-
-    [Guid("BA589A1B-4BA6-494B-853A-DA477E52033B")]
-    public enum ScanProbeTypes
-    {
-        NoScanProbeType = 0,
-        ScanProbeNonContactType = 3,
-        ScanProbeSurfaceContactType = 2,
-        ScanProbeTouchTriggerType = 1
+        ScanPointType = 1,
+        // The names the sample programs use for these values.
+        ScanEventData = ScanPointType,
     }
 
     /// <summary>
@@ -509,7 +335,7 @@ namespace BribeDor
     [Guid("9E3E8CBA-080A-4CB4-938B-6A93EFF23108")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComImport, TypeLibType(TypeLibTypeFlags.FHidden)]
-    public class ClassRotaryTableClass : _ClassRotaryTable, ClassRotaryTable
+    public partial class ClassRotaryTableClass : _ClassRotaryTable, ClassRotaryTable
     {
         /// <summary>
         /// The runtime's COM interop layer supplies the extern InternalCall bodies, and each call
@@ -556,7 +382,7 @@ namespace BribeDor
     [Guid("35E68F58-1240-4A35-A2F8-617E273EFD51")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComImport, TypeLibType(TypeLibTypeFlags.FHidden)]
-    public class ClassScannerClass : _ClassScanner, ClassScanner
+    public partial class ClassScannerClass : _ClassScanner, ClassScanner
     {
         /// <summary>
         /// Path and file name travel as two separate BSTRs. A null string reaches the component as
@@ -609,7 +435,7 @@ namespace BribeDor
     [Guid("67876B75-4E2D-4738-9DC8-ECA326BD3094")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComImport, TypeLibType(TypeLibTypeFlags.FHidden)]
-    public class ClassUserDisplayClass : _ClassUserDisplay, ClassUserDisplay
+    public partial class ClassUserDisplayClass : _ClassUserDisplay, ClassUserDisplay
     {
         /// <summary>
         /// The marshaller converts the component's VARIANT_BOOL result into this bool.
@@ -624,7 +450,7 @@ namespace BribeDor
     /// by this Guid, which needs the component registered on the machine.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("2A2E8EA3-C6BB-4AEF-AA6D-62F039BAC8CF"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class ClassVectorClass : _ClassVector, ClassVector
+    public partial class ClassVectorClass : _ClassVector, ClassVector
     {
         /// <summary>
         /// Normalise and Invert take no arguments and return nothing, so any effect stays in the

@@ -136,7 +136,6 @@ namespace BribeDor {
 
     public void Dispose() 
     {
-      Finalize();
       System.GC.SuppressFinalize(this);
     }
 
@@ -246,7 +245,6 @@ namespace BribeDor {
 
     public void Dispose() 
     {
-      Finalize();
       System.GC.SuppressFinalize(this);
     }
 
@@ -356,7 +354,6 @@ namespace BribeDor {
 
     public void Dispose() 
     {
-      Finalize();
       System.GC.SuppressFinalize(this);
     }
 
@@ -400,7 +397,6 @@ namespace BribeDor {
 
     public void Dispose() 
     {
-      Finalize();
       System.GC.SuppressFinalize(this);
     }
 

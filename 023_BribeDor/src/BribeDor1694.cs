@@ -11,7 +11,7 @@ namespace BribeDor
     /// equal the component's interface ID or the cast to this interface fails.
     /// </summary>
     [      ComImport, Guid("CAB13295-270E-4CBA-9B76-A33CE599AFFD"), TypeLibType(4288)]
-    public interface _ClassRotaryTable
+    public partial interface _ClassRotaryTable
     {
         /// <summary>
         /// The result comes back as a RotaryTableErrorCodes value. Without PreserveSig, a failing
@@ -52,7 +52,7 @@ namespace BribeDor
     /// Same dual-interface rule as _ClassRotaryTable: keep member order and Guid unchanged.
     /// </summary>
     [      ComImport, Guid("2B7BCA8F-B0B9-461B-B868-1AA1219308CA"), TypeLibType(4288)]
-    public interface _ClassScanner
+    public partial interface _ClassScanner
     {
         [DispId(0x60030013), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: ComAliasName("BribeDor.ControllerErrorCodes")]
@@ -93,7 +93,7 @@ namespace BribeDor
     }
 
     [      ComImport, Guid("9F6D8353-B995-4EAA-9627-9EEF47375CDF"), TypeLibType(4288)]
-    public interface _ClassUserDisplay
+    public partial interface _ClassUserDisplay
     {
         /// <summary>
         /// The bool is the component's own result. A failing HRESULT raises an exception instead.
@@ -107,7 +107,7 @@ namespace BribeDor
     /// object itself.
     /// </summary>
     [      ComImport, TypeLibType(4288), Guid("D0C468EF-BD4A-4FEB-A1AF-D15A5C6880DB")]
-    public interface _ClassVector
+    public partial interface _ClassVector
     {
         [DispId(0x60030005), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         void Normalise();

@@ -15,6 +15,9 @@ namespace BribeDor
 	{
 		ServoAxisType     = 0,
 		MeasurementAxisType = 1,
+		// The names the sample programs use for these values.
+		Servo = ServoAxisType,
+		Measurement = MeasurementAxisType,
 	}
 	
 	[Guid("6C24D0F0-9BFA-11D6-AD8C-000102B71593")]
@@ -23,18 +26,13 @@ namespace BribeDor
 		CircleXYType      = 0,
 		CircleXZType      = 1,
 		CircleYZType      = 2,
-	}
-	
-	/// <summary>
-	/// Values 1 to 3 select a blend rule; 0 turns blending off.
-	/// </summary>
-	[Guid("6C24D0F2-9BFA-11D6-AD8C-000102B71593")]
-	public enum BlendModeTypes
-	{
-		NoBlendModeType   = 0,
-		AddMaxRadiusType  = 1,
-		MaxDistanceFromTargetType = 2,
-		FlyRadiusType     = 3,
+		// The names the sample programs use for these values.
+		caXY = CircleXYType,
+		cctAxes_X_Y = CircleXYType,
+		caZX = CircleXZType,
+		cctAxes_X_Z = CircleXZType,
+		caYZ = CircleYZType,
+		cctAxes_Y_Z = CircleYZType,
 	}
 	
 	/// <summary>
@@ -182,107 +180,7 @@ namespace BribeDor
 		/// </summary>
 		public void Dispose()
 		{
-		  Finalize();
 		  GC.SuppressFinalize(this);
-		}
-	}
-	
-	[TypeLibType(TypeLibTypeFlags.FHidden)]
-	[ClassInterface(ClassInterfaceType.None)]
-	public sealed class __ClassController_SinkHelper : __ClassController
-	{
-		/// <summary>
-		/// Each helper carries exactly one non-null delegate, set by the add method that created
-		/// it. The controller calls every method on every advised sink, so the methods whose
-		/// delegate is null just return.
-		/// </summary>
-		public __ClassController_SinkHelper()
-		{
-		  m_dwCookie = 0;
-		  m_ErrorEventDelegate = null;
-		  m_ProbeEventDelegate = null;
-		  m_MotionEventDelegate = null;
-		  m_JoystickEventDelegate = null;
-		  m_IOEventDelegate = null;
-		  m_UpdatePositionDelegate = null;
-		  m_ResetEventDelegate = null;
-		  m_ProbeHeadControllerEventDelegate = null;
-		  m_CameraEventDelegate = null;
-		}
-		
-		public int m_dwCookie;
-		public __ClassController_ErrorEventEventHandler m_ErrorEventDelegate;
-		public __ClassController_ProbeEventEventHandler m_ProbeEventDelegate;
-		public __ClassController_MotionEventEventHandler m_MotionEventDelegate;
-		public __ClassController_JoystickEventEventHandler m_JoystickEventDelegate;
-		public __ClassController_IOEventEventHandler m_IOEventDelegate;
-		public __ClassController_UpdatePositionEventHandler m_UpdatePositionDelegate;
-		public __ClassController_ResetEventEventHandler m_ResetEventDelegate;
-		public __ClassController_ProbeHeadControllerEventEventHandler m_ProbeHeadControllerEventDelegate;
-		public __ClassController_CameraEventEventHandler m_CameraEventDelegate;
-		/// <summary>
-		/// The message argument is passed on to the handler as received. No check is made here for
-		/// null or empty.
-		/// </summary>
-		public void ErrorEvent(ClassControllerItem item, System.String message)
-		{
-		  if (m_ErrorEventDelegate != null) 
-			m_ErrorEventDelegate(item, message);
-		}
-		
-		public void ProbeEvent(ClassControllerItem item)
-		{
-		  if (m_ProbeEventDelegate != null) 
-			m_ProbeEventDelegate(item);
-		}
-		
-		public void MotionEvent(ClassControllerItem item)
-		{
-		  if (m_MotionEventDelegate != null) 
-			m_MotionEventDelegate(item);
-		}
-		
-		public void JoystickEvent(ClassControllerItem item, ClassJoystickItem joystickItem)
-		{
-		  if (m_JoystickEventDelegate != null) 
-			m_JoystickEventDelegate(item, joystickItem);
-		}
-		
-		public void IOEvent(ClassControllerItem item)
-		{
-		  if (m_IOEventDelegate != null) 
-			m_IOEventDelegate(item);
-		}
-		
-		public void UpdatePosition(ClassControllerItem item)
-		{
-		  if (m_UpdatePositionDelegate != null) 
-			m_UpdatePositionDelegate(item);
-		}
-		
-		public void ResetEvent(ClassControllerItem item)
-		{
-		  if (m_ResetEventDelegate != null) 
-			m_ResetEventDelegate(item);
-		}
-		
-		/// <summary>
-		/// The event type is passed through to the handler unchanged, with no range check.
-		/// </summary>
-		public void ProbeHeadControllerEvent(ClassControllerItem item, ProbeHeadControllerEventTypes eventType)
-		{
-		  if (m_ProbeHeadControllerEventDelegate != null) 
-			m_ProbeHeadControllerEventDelegate(item, eventType);
-		}
-		
-		/// <summary>
-		/// The camera event type arrives as a CameraEventTypes value. A number the enum does not
-		/// name is still passed through as is.
-		/// </summary>
-		public void CameraEvent(ClassControllerItem item, CameraEventTypes eventType)
-		{
-		  if (m_CameraEventDelegate != null) 
-			m_CameraEventDelegate(item, eventType);
 		}
 	}
 	
@@ -659,7 +557,6 @@ namespace BribeDor
 		}
 		public void Dispose()
 		{
-		  Finalize();
 		  GC.SuppressFinalize(this);
 		}
 	}
@@ -746,7 +643,6 @@ namespace BribeDor
 		}
 		public void Dispose()
 		{
-		  Finalize();
 		  GC.SuppressFinalize(this);
 		}
 	}
@@ -837,7 +733,6 @@ namespace BribeDor
 		}
 		public void Dispose()
 		{
-		  Finalize();
 		  GC.SuppressFinalize(this);
 		}
 	}

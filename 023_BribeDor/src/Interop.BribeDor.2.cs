@@ -3,26 +3,6 @@ namespace BribeDor
     using System.Runtime.InteropServices;
 
     /// <summary>
-    /// Enum values cross COM as plain integers, so each number must match the type library.
-    /// Renaming a member is harmless, renumbering is not.
-    /// </summary>
-    [Guid("8C37D5BA-BE09-4835-ADEB-64F579D4C841")]
-    public enum ScanTimeIntervalUnitTypes
-    {
-        ScanTimeIntervalTicks = 0,
-        ScanTimeIntervalMilliseconds = 1,
-        ScanTimeIntervalSeconds = 2
-    }
-
-    [Guid("A7DE8D31-E2E8-4BCD-BF53-BB76B95F3A37")]
-    public enum ScanUnknownEndTypes
-    {
-        ScanUnknownEndSphereType = 0,
-        ScanUnknownEndPlaneType = 1,
-        ScanUnknownEndCylinderType = 2
-    }
-
-    /// <summary>
     /// 4288 is 0x10C0, the type flags FDual, FNonExtensible and FDispatchable. The interface can be
     /// called through its vtable and through IDispatch. With no InterfaceType attribute, a
     /// ComImport interface is treated as dual.
@@ -30,7 +10,7 @@ namespace BribeDor
     [TypeLibType(4288)]
     [Guid("DAA25A19-7710-442D-A8C5-E3BC3B9D7CD1")]
     [ComImport]
-    public interface _ClassAxis
+    public partial interface _ClassAxis
     {
         /// <summary>
         /// Vtable calls go by the order of members here, not by DispId. Members must stay in the
@@ -77,7 +57,7 @@ namespace BribeDor
     [TypeLibType(4288)]
     [Guid("56851DEC-AB4D-4BF2-A6F8-141F71E459D6")]
     [ComImport]
-    public interface _ClassAxisConnection
+    public partial interface _ClassAxisConnection
     {
         [DispId(0x60030003)]
         [return: ComAliasName("BribeDor.ControllerErrorCodes")]
@@ -90,7 +70,7 @@ namespace BribeDor
     [TypeLibType(4288)]
     [Guid("3EAAE3CB-6903-4943-937E-687620497D87")]
     [ComImport]
-    public interface _ClassController
+    public partial interface _ClassController
     {
         [DispId(0x6003001A)]
         [return: ComAliasName("BribeDor.ControllerErrorCodes")]
@@ -175,7 +155,7 @@ namespace BribeDor
     [Guid("ED0C8F45-54B0-4C1F-82C9-A22058106EDE")]
     [ComImport]
     [TypeLibType(4288)]
-    public interface _ClassIO
+    public partial interface _ClassIO
     {
         [DispId(0x68030008)]
         short get_NumIOSystemDigitalOutputs([ComAliasName("BribeDor.IOSystemTypes")] IOSystemTypes IOSystem);
@@ -193,7 +173,7 @@ namespace BribeDor
     [Guid("F921754F-5ED9-42DA-B77E-A08CBDBA1920")]
     [ComImport]
     [TypeLibType(4288)]
-    public interface _ClassMotion
+    public partial interface _ClassMotion
     {
         [DispId(0x60030028)]
         [return: ComAliasName("BribeDor.ControllerErrorCodes")]
@@ -238,7 +218,7 @@ namespace BribeDor
     [TypeLibType(4288)]
     [Guid("DF343A84-EA6D-4C6B-A086-5F9C718B9924")]
     [ComImport]
-    public interface _ClassProbeHeadController
+    public partial interface _ClassProbeHeadController
     {
         /// <summary>
         /// Probe head calls return ProbeHeadControllerErrorCodes, so their text comes from this

@@ -15,7 +15,16 @@ namespace BribeDor
 		CircleShortestPathType,
 		CircleLongestPathType,
 		CircleCwType,
-		CircleCcwType
+		CircleCcwType,
+		// The names the sample programs use for these values.
+		cmShortestArc = CircleShortestPathType,
+		cmLongestArc = CircleLongestPathType,
+		cmCW = CircleCwType,
+		cmtCWCentre = CircleCwType,
+		cmCCW = CircleCcwType,
+		cmtCCWCentre = CircleCcwType,
+		cmtCWThrough = 4,
+		cmtCCWThrough = 5,
 	}
 
 	/// <summary>
@@ -27,7 +36,7 @@ namespace BribeDor
 	[Guid("EB957BE7-C826-46D3-9AE8-C52D949A3012")]
 	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class ClassAxisClass : _ClassAxis, ClassAxis
+	public partial class ClassAxisClass : _ClassAxis, ClassAxis
 	{
 		/// <summary>
 		/// Failures are reported through the returned ControllerErrorCodes value rather than by an
@@ -88,7 +97,7 @@ namespace BribeDor
 	[Guid("32E79387-077E-41A9-8AD6-C19FD12BC61A")]
 	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class ClassAxisConnectionClass : _ClassAxisConnection, ClassAxisConnection
+	public partial class ClassAxisConnectionClass : _ClassAxisConnection, ClassAxisConnection
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809347)]
@@ -111,7 +120,7 @@ namespace BribeDor
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("BribeDor.__ClassController\0\0")]
-	public class ClassControllerClass : _ClassController, ClassController, __ClassController_Event
+	public partial class ClassControllerClass : _ClassController, ClassController, __ClassController_Event
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809370)]
@@ -258,7 +267,7 @@ namespace BribeDor
 	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("BribeDor.__ClassIO\0\0")]
-	public class ClassIOClass : _ClassIO, ClassIO, __ClassIO_Event
+	public partial class ClassIOClass : _ClassIO, ClassIO, __ClassIO_Event
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[SpecialName]
@@ -294,7 +303,7 @@ namespace BribeDor
 	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("BribeDor.__ClassMotion\0\0")]
-	public class ClassMotionClass : _ClassMotion, ClassMotion, __ClassMotion_Event
+	public partial class ClassMotionClass : _ClassMotion, ClassMotion, __ClassMotion_Event
 	{
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809384)]
@@ -366,7 +375,7 @@ namespace BribeDor
 	[Guid("F15DEB27-D75F-4CA5-9EB1-962C3869B696")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("BribeDor.__ClassProbeHeadController\0\0")]
-	public class ClassProbeHeadControllerClass : _ClassProbeHeadController, ClassProbeHeadController, __ClassProbeHeadController_Event
+	public partial class ClassProbeHeadControllerClass : _ClassProbeHeadController, ClassProbeHeadController, __ClassProbeHeadController_Event
 	{
 		/// <summary>
 		/// Both angles go to the probe head in a single call, and the outcome is reported only

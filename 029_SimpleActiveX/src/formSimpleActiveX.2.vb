@@ -63,15 +63,15 @@ Partial Friend Class formSimpleActiveX
         Select Case Index
             Case 0 ' Channel 0 is Z+/Z- axis of joystick, lock/unlock it. 
                 '  Four channels are available: 0, 1, 2 and 3.
-                Controller1.Joystick.JoyAxisArray(0).Locked = CBool(checkChannelLock(Index).CheckState)
+                Controller1.Joystick.get_JoyAxisArray(0).Locked = CBool(checkChannelLock(Index).CheckState)
             Case 1 ' Channel 1 is Y+/Y- axis of joystick, lock/unlock it. 
                 '  Four channels are available: 0, 1, 2 and 3.
-                Controller1.Joystick.JoyAxisArray(1).Locked = CBool(checkChannelLock(Index).CheckState)
+                Controller1.Joystick.get_JoyAxisArray(1).Locked = CBool(checkChannelLock(Index).CheckState)
             ' Checkbox 2 drives joystick channel 3, not channel 2, so channel 2 is never locked
             ' from this screen.
             Case 2 ' Channel 2 is Angle conversion of joystick, lock/unlock it.
                 '  Four channels are available: 0, 1, 2 and 3.
-                Controller1.Joystick.JoyAxisArray(3).Locked = CBool(checkChannelLock(Index).CheckState)
+                Controller1.Joystick.get_JoyAxisArray(3).Locked = CBool(checkChannelLock(Index).CheckState)
         End Select
     End Sub
 
@@ -80,7 +80,7 @@ Partial Friend Class formSimpleActiveX
         Dim index As Short = checkDigOutput.GetIndex(eventSender)
         ' The checkbox's array index is used as the output number, so checkbox n drives output n
         ' of the Misc I/O system.
-        Controller1.IO.IOSystemDigitalOutput(BribeDor.IOSystemTypes.Misc, 0, index) = CBool(checkDigOutput(index).CheckState)
+        Controller1.IO.set_IOSystemDigitalOutput(BribeDor.IOSystemTypes.Misc, 0, index, CBool(checkDigOutput(index).CheckState))
     End Sub
 
     ' Enable axes check box event handler - Enables/Disables axes
@@ -113,7 +113,7 @@ Partial Friend Class formSimpleActiveX
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short = cmdAxisDatum.GetIndex(eventSender)
 
-        muRet = Controller1.AxisArray(Index).MoveDatum(MoveHandle, comboProbe.SelectedIndex, CBool(checkMoveComplete.CheckState))
+        muRet = Controller1.get_AxisArray(Index).MoveDatum(MoveHandle, comboProbe.SelectedIndex, CBool(checkMoveComplete.CheckState))
         ' The handle advances only on success, so a rejected move leaves the same handle for the
         ' next call. Every motion call in this form follows this rule.
         If muRet <> 0 Then
@@ -129,7 +129,7 @@ Partial Friend Class formSimpleActiveX
         Dim Index As Short = cmdAxisPositionOffset.GetIndex(eventSender)
 
         ' The same text box feeds both this offset and the move-to target for this axis.
-        Controller1.AxisArray(Index).PositionOffset = textAxisMoveTo(Index).Text
+        Controller1.get_AxisArray(Index).PositionOffset = textAxisMoveTo(Index).Text
     End Sub
 
     ' Axis MoveTarget button event handler - Selects given axis to move to target
@@ -137,7 +137,7 @@ Partial Friend Class formSimpleActiveX
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short = cmdAxisMoveToTarget.GetIndex(eventSender)
 
-        muRet = Controller1.AxisArray(Index).MoveTarget(MoveHandle, comboProbe.SelectedIndex, CBool(checkMoveComplete.CheckState), textAxisMoveTo(Index).Text)
+        muRet = Controller1.get_AxisArray(Index).MoveTarget(MoveHandle, comboProbe.SelectedIndex, CBool(checkMoveComplete.CheckState), textAxisMoveTo(Index).Text)
         If muRet <> 0 Then
             MsgBox(Controller1.ErrorText(muRet))
         Else
@@ -214,7 +214,7 @@ Partial Friend Class formSimpleActiveX
         ' armed, a press on another button starts nothing.
         If Not MouseJog Then
             ' Just arm for JogNeg
-            muRet = Controller1.AxisArray(Index).MoveJogNeg(comboProbe.SelectedIndex)
+            muRet = Controller1.get_AxisArray(Index).MoveJogNeg(comboProbe.SelectedIndex)
             If muRet <> 0 Then
                 MsgBox(Controller1.ErrorText(muRet))
                 Exit Sub
@@ -239,7 +239,7 @@ Partial Friend Class formSimpleActiveX
         If MouseJog Then
             ' End the jog since this is MouseUp
             MouseJog = False
-            muRet = Controller1.AxisArray(Index).MoveStop()
+            muRet = Controller1.get_AxisArray(Index).MoveStop()
             If muRet <> 0 Then
                 MsgBox(Controller1.ErrorText(muRet))
             End If
@@ -261,7 +261,7 @@ Partial Friend Class formSimpleActiveX
 
         If Not MouseJog Then
             ' Just arm for JogPos
-            muRet = Controller1.AxisArray(Index).MoveJogPos(comboProbe.SelectedIndex)
+            muRet = Controller1.get_AxisArray(Index).MoveJogPos(comboProbe.SelectedIndex)
             If muRet <> 0 Then
                 MsgBox(Controller1.ErrorText(muRet))
                 Exit Sub
@@ -286,7 +286,7 @@ Partial Friend Class formSimpleActiveX
         If MouseJog Then
             ' End the jog since this is Mouse_Up
             MouseJog = False
-            muRet = Controller1.AxisArray(Index).MoveStop()
+            muRet = Controller1.get_AxisArray(Index).MoveStop()
             If muRet <> 0 Then
                 MsgBox(Controller1.ErrorText(muRet))
             End If

@@ -244,32 +244,32 @@ Partial Friend Class formSimpleActiveX
         ' axis's value, or 0 on the first axis.
         Select Case .SelectedIndex
           Case 0
-            val = Controller1.PositionActual.Value(i)
+            val = Controller1.PositionActual.get_Value(i)
           Case 1
-            val = Controller1.PositionModel.Value(i)
+            val = Controller1.PositionModel.get_Value(i)
           Case 2
-            val = Controller1.Probe.ProbeItem.Point.Value(i)
+            val = Controller1.Probe.ProbeItem.Point.get_Value(i)
         End Select
         labelComboAxisData(i).Text = VB6.Format(val, "####0.000")
       End With
       ' IIf maps True to 1 (Checked) and False to 0 (Unchecked).
-      checkAtTarget(i).CheckState = CType(IIf(Controller1.AxisArray(i).AtTarget, 1, 0), CheckState)
-      ErrCode = Controller1.AxisArray(i).ErrorStatus.ErrCode
-      ErrType = Controller1.AxisArray(i).ErrorStatus.ErrType
-      ErrStr = Controller1.AxisArray(i).ErrorStatus.ErrStr
+      checkAtTarget(i).CheckState = CType(IIf(Controller1.get_AxisArray(i).AtTarget, 1, 0), CheckState)
+      ErrCode = Controller1.get_AxisArray(i).ErrorStatus.ErrCode
+      ErrType = Controller1.get_AxisArray(i).ErrorStatus.ErrType
+      ErrStr = Controller1.get_AxisArray(i).ErrorStatus.ErrStr
     Next i
-    checkChannelLock(CShort(0)).CheckState = CType(IIf(Controller1.Joystick.JoyAxisArray(CShort(0)).Locked, 1, 0), CheckState)
-    checkChannelLock(CShort(1)).CheckState = CType(IIf(Controller1.Joystick.JoyAxisArray(CShort(1)).Locked, 1, 0), CheckState)
-    checkChannelLock(CShort(2)).CheckState = CType(IIf(Controller1.Joystick.JoyAxisArray(CShort(3)).Locked, 1, 0), CheckState)
+    checkChannelLock(CShort(0)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(0)).Locked, 1, 0), CheckState)
+    checkChannelLock(CShort(1)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(1)).Locked, 1, 0), CheckState)
+    checkChannelLock(CShort(2)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(3)).Locked, 1, 0), CheckState)
     checkJoystickEnable.CheckState = CType(IIf(Controller1.Joystick.Enable, 1, 0), CheckState)
     ' Reads bank 0 of the controller I/O system; checkDigInput must have at least as many boxes as
     ' reported inputs.
-    For i = 0 To Controller1.IO.NumIOSystemDigitalInputs(IOSystemTypes.ControllerIOSystemType) - 1
-      checkDigInput(i).CheckState = CType(IIf(Controller1.IO.IOSystemDigitalInput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
+    For i = 0 To Controller1.IO.get_NumIOSystemDigitalInputs(IOSystemTypes.ControllerIOSystemType) - 1
+      checkDigInput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalInput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
     Next i
     ' Same as the inputs: bank 0, and checkDigOutput must cover every reported output.
-    For i = 0 To Controller1.IO.NumIOSystemDigitalOutputs(IOSystemTypes.ControllerIOSystemType) - 1
-      checkDigOutput(i).CheckState = CType(IIf(Controller1.IO.IOSystemDigitalOutput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
+    For i = 0 To Controller1.IO.get_NumIOSystemDigitalOutputs(IOSystemTypes.ControllerIOSystemType) - 1
+      checkDigOutput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalOutput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
     Next i
     checkMoveActive.CheckState = CType(IIf(Controller1.Motion.Active, 1, 0), CheckState)
     checkReadyForMove.CheckState = CType(IIf(Controller1.Motion.Ready, 1, 0), CheckState)

@@ -8,7 +8,6 @@ namespace BribeDor
 	/// defines them, because the COM component passes raw integers.
 	/// </summary>
 	[Guid("6C24D0EF-9BFA-11D6-AD8C-000102B71593")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ProbeModeTypes")]
 	public enum ProbeModeTypes
 	{
 		ProbeOffType = 0,
@@ -18,6 +17,24 @@ namespace BribeDor
 		ProbePointRetractType = 4,
 		ProbeProtectNoReseatCheckType = 5,
 		ProbePointScanBackoffType = 6,
+		// The names the sample programs use for these values.
+		pmMachineCoords = ProbeOffType,
+		pmtIgnoreCPropagate = ProbeOffType,
+		ProbeMode_SKIP_ON_KEYPRESS_VIA_COMPUTER = ProbeOffType,
+		AS_CONTINOUS = ProbeOffType,
+		pmWorkPieceCoords = ProbePointType,
+		pmtHaltPropagate = ProbePointType,
+		TowardPart = ProbePointType,
+		pmMachineCoordsStop = ProbeProtectType,
+		pmtIgnoreHalt = ProbeProtectType,
+		pmMachineCoordsPlaneSplit = ProbePointScanType,
+		pmtIgnoreHaltPropagate = ProbePointScanType,
+		pmMachineCoordsCrash = ProbePointRetractType,
+		pmtHaltPropagatePrecontact = ProbePointRetractType,
+		pmMachineCoordsToolOffset = ProbeProtectNoReseatCheckType,
+		pmtHaltPrecontact = ProbeProtectNoReseatCheckType,
+		pmMachineCoordsToolLength = ProbePointScanBackoffType,
+		pmtIgnoreHaltPrecontact = ProbePointScanBackoffType,
 	}
 
 	/// <summary>
@@ -26,7 +43,6 @@ namespace BribeDor
 	/// for the rotary table, so a code's group can be told from its high bits.
 	/// </summary>
 	[Guid("0D85CF3D-AADA-11D6-AD9D-000102B71593")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ControllerErrorCodes")]
 	public enum ControllerErrorCodes
 	{
 		motionOk = 0,
@@ -205,6 +221,15 @@ namespace BribeDor
 		ControllerRackandToolRacksNotInUse = 0x1000001f,
 		ControllerRackandToolToolsNotInUse = 0x10000020,
 		ControllerRackAndToolProbeHeadControllerError = 0x10000021,
+		// The names the sample programs use for these values.
+		Cntrl_ERR_NONE = motionOk,
+		GPEC_NOERROR = motionOk,
+		cerNone = motionOk,
+		ControllerNoError = motionOk,
+		cncNoErrorCode = motionOk,
+		ccSuccess = motionOk,
+		cErrorNoError = motionOk,
+		ErrNone = motionOk,
 	}
 
 	/// <summary>
@@ -212,26 +237,38 @@ namespace BribeDor
 	/// if the names stay the same.
 	/// </summary>
 	[Guid("6C24D0F2-9BFA-11D6-AD8C-000102B71593")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.BlendModeTypes")]
 	public enum BlendModeTypes
 	{
 		NoBlendModeType = 0,
 		AddMaxRadiusType = 1,
 		MaxDistanceFromTargetType = 2,
 		FlyRadiusType = 3,
+		// The names the sample programs use for these values.
+		bmTangential = NoBlendModeType,
+		bmtBlendLinear = NoBlendModeType,
+		BlendNone = NoBlendModeType,
+		bmAligned = AddMaxRadiusType,
+		bmtBlendDelay = AddMaxRadiusType,
+		BlendNextPosition = AddMaxRadiusType,
+		bmFlow = MaxDistanceFromTargetType,
+		bmtBlendTangent = MaxDistanceFromTargetType,
+		bmRadial = FlyRadiusType,
+		bmtBlendNurb = FlyRadiusType,
 	}
 
 	[Guid("A7DE8D31-E2E8-4BCD-BF53-BB76B95F3A37")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ScanUnknownEndTypes")]
 	public enum ScanUnknownEndTypes
 	{
 		ScanUnknownEndSphereType = 0,
 		ScanUnknownEndPlaneType = 1,
 		ScanUnknownEndCylinderType = 2,
+		// The names the sample programs use for these values.
+		ScanUnknownEndApproach = ScanUnknownEndSphereType,
+		ScanUnknownEndEndPoint = ScanUnknownEndPlaneType,
+		ScanUnknownEndCylinder = ScanUnknownEndCylinderType,
 	}
 
 	[Guid("8AF36951-615D-46BD-8040-38F13568C5E5")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ScanContactTypes")]
 	public enum ScanContactTypes
 	{
 		/// <summary>
@@ -246,37 +283,42 @@ namespace BribeDor
 		StopAtCentreNoApproachScanContactType = 5,
 		StopAtLoadLockedScanContactType = 6,
 		StopAtLoadLockedNoApproachScanContactType = 7,
+		// The names the sample programs use for these values.
+		ScanContactSweep = StopAtTargetScanContactType,
+		ScanContactTouch = StopAtLoadScanContactType,
 	}
 
 	[Guid("BA589A1B-4BA6-494B-853A-DA477E52033B")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ScanProbeTypes")]
 	public enum ScanProbeTypes
 	{
 		NoScanProbeType = 0,
 		ScanProbeTouchTriggerType = 1,
 		ScanProbeSurfaceContactType = 2,
 		ScanProbeNonContactType = 3,
+		// The names the sample programs use for these values.
+		TouchProbeOnScanner = ScanProbeTouchTriggerType,
 	}
 
 	[Guid("9E7C570E-3B41-4D44-8CA5-6B3663748F93")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ScanDataCollectionTypes")]
 	public enum ScanDataCollectionTypes
 	{
 		NoScanDataCollectionType = 0,
 		ScanDataIntegratedDataCollectionType = 1,
 		ScanDataExternalDataCollectionType = 2,
+		// The names the sample programs use for these values.
+		FIFODataCollectionInUse = ScanDataIntegratedDataCollectionType,
 	}
 
 	[Guid("1FB00424-60BF-4390-BEDC-7BBD23649269")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ScanDataIntervalTypes")]
 	public enum ScanDataIntervalTypes
 	{
 		ScanDataTimeBaseIntervalType = 0,
 		ScanDataPositionBaseIntervalType = 1,
+		// The names the sample programs use for these values.
+		DefaultInterval = ScanDataPositionBaseIntervalType,
 	}
 
 	[Guid("8C37D5BA-BE09-4835-ADEB-64F579D4C841")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.ScanTimeIntervalUnitTypes")]
 	public enum ScanTimeIntervalUnitTypes
 	{
 		/// <summary>
@@ -289,7 +331,6 @@ namespace BribeDor
 	}
 
 	[Guid("554A75A7-40B9-4F37-BE44-08A1BD278734")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.RotaryTableMoveTypes")]
 	public enum RotaryTableMoveTypes
 	{
 		RotaryTableMovePosType = 0,
@@ -298,7 +339,6 @@ namespace BribeDor
 	}
 
 	[Guid("5F461317-603F-471E-9C2F-041D5AD5F787")]
-	[TypeIdentifier("f6ac21cd-ef8f-4261-96e6-988300481814", "BribeDor.RotaryTableErrorCodes")]
 	public enum RotaryTableErrorCodes
 	{
 		/// <summary>
@@ -306,5 +346,7 @@ namespace BribeDor
 		/// </summary>
 		NoRotaryTableError = 0,
 		RotaryTableAxisInError = 1,
+		// The names the sample programs use for these values.
+		RT_ERR_NONE = NoRotaryTableError,
 	}
 }
