@@ -125,15 +125,15 @@ namespace BribeDor
 
     public partial class ClassControllerClass
     {
-        public virtual extern event __ClassController_ErrorEventEventHandler ErrorEvent;
-        public virtual extern event __ClassController_ProbeEventEventHandler ProbeEvent;
-        public virtual extern event __ClassController_MotionEventEventHandler MotionEvent;
-        public virtual extern event __ClassController_JoystickEventEventHandler JoystickEvent;
-        public virtual extern event __ClassController_IOEventEventHandler IOEvent;
-        public virtual extern event __ClassController_UpdatePositionEventHandler UpdatePosition;
-        public virtual extern event __ClassController_ResetEventEventHandler ResetEvent;
-        public virtual extern event __ClassController_ProbeHeadControllerEventEventHandler ProbeHeadControllerEvent;
-        public virtual extern event __ClassController_CameraEventEventHandler CameraEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_ErrorEventEventHandler ErrorEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_ProbeEventEventHandler ProbeEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_MotionEventEventHandler MotionEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_JoystickEventEventHandler JoystickEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_IOEventEventHandler IOEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_UpdatePositionEventHandler UpdatePosition;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_ResetEventEventHandler ResetEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_ProbeHeadControllerEventEventHandler ProbeHeadControllerEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassController_CameraEventEventHandler CameraEvent;
         [DispId(0x68030101)] public virtual extern ClassMotion Motion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
         [DispId(0x68030102)] public virtual extern ClassProbe Probe { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
         [DispId(0x68030103)] public virtual extern ClassJoystick Joystick { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Interface)] get; }
@@ -176,7 +176,7 @@ namespace BribeDor
     }
     public partial class ClassMotionClass
     {
-        public virtual extern event __ClassMotion_MotionEventEventHandler MotionEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassMotion_MotionEventEventHandler MotionEvent;
         [DispId(0x68030101)] public virtual extern double Speed { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
         [DispId(0x68030102)] public virtual extern double Acceleration { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
         [DispId(0x68030103)] public virtual extern double BlendParameter { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
@@ -194,7 +194,7 @@ namespace BribeDor
     }
     public partial class ClassProbeHeadControllerClass
     {
-        public virtual extern event __ClassProbeHeadController_ProbeHeadControllerEventEventHandler ProbeHeadControllerEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassProbeHeadController_ProbeHeadControllerEventEventHandler ProbeHeadControllerEvent;
         [DispId(0x68030101)] public virtual extern double AAngle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
         [DispId(0x68030102)] public virtual extern double BAngle { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
         [DispId(0x68030103)] public virtual extern bool Active { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
@@ -254,7 +254,7 @@ namespace BribeDor
     }
     public partial class ClassIOClass
     {
-        public virtual extern event __ClassIO_IOEventEventHandler IOEvent;
+        [method: MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] public virtual extern event __ClassIO_IOEventEventHandler IOEvent;
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(0x68030101)]
         public virtual extern short get_NumIOSystemDigitalInputs([In, ComAliasName("BribeDor.IOSystemTypes")] IOSystemTypes IOSystem);
     }

@@ -49,8 +49,11 @@ namespace BribeDor
     [ComImport, Guid("D0C468EF-BD4A-4FEB-A1AF-D15A5C6880DB"), CoClass(typeof(ClassVectorClass))]
     public interface ClassVector : _ClassVector { }
 
-    [ComImport, Guid("F69F86C5-D430-4952-94D7-D8723D905C66"), CoClass(typeof(ClassPointClass)), TypeLibType(4288)]
-    public interface ClassPoint
+    [ComImport, Guid("F69F86C5-D430-4952-94D7-D8723D905C66"), CoClass(typeof(ClassPointClass))]
+    public interface ClassPoint : _ClassPoint { }
+
+    [ComImport, Guid("F69F86C5-D430-4952-94D7-D8723D905C66"), TypeLibType(4288)]
+    public interface _ClassPoint
     {
         [DispId(0x68030001)] double x { get; set; }
         [DispId(0x68030002)] double y { get; set; }
@@ -61,7 +64,7 @@ namespace BribeDor
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("455111FC-A9D1-4EFE-91D4-9D6EA868C57B"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class ClassPointClass : ClassPoint
+    public class ClassPointClass : _ClassPoint, ClassPoint
     {
         [DispId(0x68030001)] public virtual extern double x { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
         [DispId(0x68030002)] public virtual extern double y { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
@@ -73,14 +76,17 @@ namespace BribeDor
         public virtual extern void set_Value([In] short Index, [In] double pVal);
     }
 
-    [ComImport, Guid("301F6133-B3E7-4A66-BB3B-84B3B8289C23"), CoClass(typeof(ClassVersionInfoClass)), TypeLibType(4288)]
-    public interface ClassVersionInfo
+    [ComImport, Guid("301F6133-B3E7-4A66-BB3B-84B3B8289C23"), CoClass(typeof(ClassVersionInfoClass))]
+    public interface ClassVersionInfo : _ClassVersionInfo { }
+
+    [ComImport, Guid("301F6133-B3E7-4A66-BB3B-84B3B8289C23"), TypeLibType(4288)]
+    public interface _ClassVersionInfo
     {
         [DispId(0x68030001)] VelbetorVersionCheckTypes MinimumVersion { get; set; }
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("85831A82-09D8-42F8-BBA6-566985EB068F"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class ClassVersionInfoClass : ClassVersionInfo
+    public class ClassVersionInfoClass : _ClassVersionInfo, ClassVersionInfo
     {
         [DispId(0x68030001)] public virtual extern VelbetorVersionCheckTypes MinimumVersion { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] set; }
     }
@@ -247,8 +253,10 @@ namespace BribeDor
         [DispId(0x68030001)] string Contents { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
-    // Event interfaces: each binds a source interface to the event provider that advises it.
-    [ComEventInterface(typeof(__ClassController), typeof(__ClassController_EventProvider)), ComVisible(false), TypeLibType(16)]
+    // Event interfaces: each binds a source interface to the event provider that advises it. The
+    // Guid lets Mono reach the object behind a coclass for the event accessors (it has no
+    // ComEventInterface support of its own; the COM server stand-in runs the provider).
+    [ComEventInterface(typeof(__ClassController), typeof(__ClassController_EventProvider)), ComVisible(false), TypeLibType(16), Guid("7770BB86-F9E5-44F1-B7DE-CA2E0A46ADBD")]
     public interface __ClassController_Event
     {
         event __ClassController_ErrorEventEventHandler ErrorEvent;
@@ -262,22 +270,22 @@ namespace BribeDor
         event __ClassController_CameraEventEventHandler CameraEvent;
     }
 
-    [ComEventInterface(typeof(__ClassIO), typeof(__ClassIO_EventProvider)), ComVisible(false), TypeLibType(16)]
+    [ComEventInterface(typeof(__ClassIO), typeof(__ClassIO_EventProvider)), ComVisible(false), TypeLibType(16), Guid("83C330AD-54FA-4DBC-B7A3-B0177EF2AA4A")]
     public interface __ClassIO_Event { event __ClassIO_IOEventEventHandler IOEvent; }
 
-    [ComEventInterface(typeof(__ClassMotion), typeof(__ClassMotion_EventProvider)), ComVisible(false), TypeLibType(16)]
+    [ComEventInterface(typeof(__ClassMotion), typeof(__ClassMotion_EventProvider)), ComVisible(false), TypeLibType(16), Guid("407D2209-2A96-4F39-84B1-53FE8DDD97B8")]
     public interface __ClassMotion_Event { event __ClassMotion_MotionEventEventHandler MotionEvent; }
 
-    [ComEventInterface(typeof(__ClassProbe), typeof(__ClassProbe_EventProvider)), ComVisible(false), TypeLibType(16)]
+    [ComEventInterface(typeof(__ClassProbe), typeof(__ClassProbe_EventProvider)), ComVisible(false), TypeLibType(16), Guid("D756C55D-1427-409B-A312-6F66329A4FC7")]
     public interface __ClassProbe_Event { event __ClassProbe_ProbeEventEventHandler ProbeEvent; }
 
-    [ComEventInterface(typeof(__ClassJoystick), typeof(__ClassJoystick_EventProvider)), ComVisible(false), TypeLibType(16)]
+    [ComEventInterface(typeof(__ClassJoystick), typeof(__ClassJoystick_EventProvider)), ComVisible(false), TypeLibType(16), Guid("973ED822-D5BB-441A-A7E8-A31826FA927E")]
     public interface __ClassJoystick_Event { event __ClassJoystick_JoystickEventEventHandler JoystickEvent; }
 
-    [ComEventInterface(typeof(__ClassProbeHeadController), typeof(__ClassProbeHeadController_EventProvider)), ComVisible(false), TypeLibType(16)]
+    [ComEventInterface(typeof(__ClassProbeHeadController), typeof(__ClassProbeHeadController_EventProvider)), ComVisible(false), TypeLibType(16), Guid("3E4EA958-9B51-485A-A752-7B8F9797210A")]
     public interface __ClassProbeHeadController_Event { event __ClassProbeHeadController_ProbeHeadControllerEventEventHandler ProbeHeadControllerEvent; }
 
-    [ComEventInterface(typeof(__ClassCamera), typeof(__ClassCamera_EventProvider)), ComVisible(false), TypeLibType(16)]
+    [ComEventInterface(typeof(__ClassCamera), typeof(__ClassCamera_EventProvider)), ComVisible(false), TypeLibType(16), Guid("611983F3-D57B-451A-A401-A5437F50F1AF")]
     public interface __ClassCamera_Event { event __ClassCamera_CameraEventEventHandler CameraEvent; }
 
     // The source interface of the former ActiveX control; its event provider has no events.
