@@ -284,9 +284,13 @@ namespace BribeDorServer
             Post(new MotionItem(MotionEventTypes.MotionFailureType, handle));
         }
 
+        /// <summary>Every item posted (the motion object raises its own event from it).</summary>
+        public event Action<object> Posted;
+
         /// <summary>Queues an item for polling and sends it to the advised sinks.</summary>
         public void Post(object item)
         {
+            Posted?.Invoke(item);
             switch (item)
             {
                 case MotionItem m: MotionQueue.Enqueue(m); Events.Fire(sink => sink.MotionEvent(m)); break;

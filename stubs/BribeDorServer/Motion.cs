@@ -8,10 +8,13 @@ namespace BribeDorServer
     public class Motion : ClassMotion
     {
         readonly Machine m;
-        public Motion(Machine machine) { m = machine; }
+        public Motion(Machine machine)
+        {
+            m = machine;
+            m.Posted += item => { if (item is ClassMotionItem motion) MotionEvent?.Invoke(motion); };
+        }
 
         public event __ClassMotion_MotionEventEventHandler MotionEvent;
-        public void Raise(ClassMotionItem item) => MotionEvent?.Invoke(item);
 
         public ControllerErrorCodes Datum(short Handle, ProbeModeTypes ProbeMode, bool MoveComplete)
         {
