@@ -10,11 +10,16 @@ namespace RotaryTableUtility
     /// </summary>
     public partial class App : System.Windows.Application
     {
+        private Instance Ctrl;
+
 	    private void Application_Startup(object sender, StartupEventArgs e)
 		{
             try
             {
-                Ctrl = new Instance();
+                // The controller's COM class (here through the COM runtime stand-in).
+                BribeDor.ClassController controller = new BribeDor.ClassControllerClass();
+                controller.Initialise();
+                Ctrl = new Instance(controller);
 			}
 			catch(Exception err)
 			{
@@ -26,8 +31,13 @@ namespace RotaryTableUtility
 
 
             // Reached only once the controller exists.
-            MainWindow mainWindow = new MainWindow(new MainViewModel(Ctrl));
-			mainWindow.Show();						
+            MainViewModel viewModel = new MainViewModel(Ctrl);
+            MainWindow mainWindow = new MainWindow(viewModel);
+			mainWindow.Show();
+            // The controller is polled while the window is open.
+            var poll = new System.Windows.Threading.DispatcherTimer { Interval = TimeSpan.FromMilliseconds(100) };
+            poll.Tick += (s, a) => viewModel.Update();
+            poll.Start();						
 		}
 	}
 }

@@ -4,7 +4,7 @@ namespace RotaryTableUtility
     /// Move and scan settings are held as plain properties, with move and probe modes kept as
     /// strings rather than enum values.
     /// </summary>
-    internal class Model
+    public class Model
     {
         public string MoveJogPosProbeModeType { get; set; }
         public string MoveJogNegProbeModeType { get; set; }

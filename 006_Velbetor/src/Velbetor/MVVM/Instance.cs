@@ -13,11 +13,10 @@ namespace Velbetor.MVVM
         public Instance(BribeDor.ClassController inst)
         {
             Inst = inst;
-            // These handlers subscribe to this class's own events and re-raise them, so raising
-            // any of them from outside this class would recurse through the handler.
-            ErrorEvent += OnErrorEvent;
-            MotionEvent += OnMotionEvent;
-            ProbeEvent += OnProbeEvent;
+            // The controller's events are re-raised as this class's own.
+            Inst.ErrorEvent += OnErrorEvent;
+            Inst.MotionEvent += OnMotionEvent;
+            Inst.ProbeEvent += OnProbeEvent;
             Motion = new Motion(Inst.Motion);
             Probe = new Probe(Inst.Probe);
             Scanner = new Scanner(Inst.Scanner);
