@@ -13,6 +13,7 @@ public partial class MainWindow : Window
         InitializeComponent();
         ViewModel = new MainViewModel(ctrl);
         DataContext = ViewModel;
+        ViewModel.CloseRequested += Close;
     }
 
     #region Fields

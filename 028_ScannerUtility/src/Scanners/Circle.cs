@@ -157,32 +157,3 @@ internal class CircleXY(Circle circle) : IInterface
     }
 }
 
-/// <summary>
-/// Every operation returns null, so a YZ scan moves nothing and reports nothing.
-/// </summary>
-internal class CircleYZ(Circle circle) : IInterface
-{
-    public Circle _circle { get; set; } = circle;
-
-    public string? MakeContact(ClassController ctrl, short handle, bool moveComplete)
-    {
-        return null;
-    }
-
-    public string? Scan(ClassController ctrl, short handle, double interval, short n, double diameter, bool moveComplete)
-    {
-        return null;
-    }
-
-    public string? Scan2(ClassController ctrl, short handle, double interval, short n, double diameter, bool moveComplete)
-    {
-        return null;
-    }
-
-    public string? InterpretResult(List<ClassScanItem> items, ClassPoint probeOffset)
-    {
-        return null;
-    }
-
-    public bool IsComplete() => true;
-}
