@@ -162,7 +162,7 @@ namespace NorbeNex
     /// <param name="log">追加されたログ</param>
     private void OnNewLog(Log log)
     {
-      _logs.Add(log);
+      // The main window has already added the entry to the list this window shares.
       // The whole text is rebuilt on every new entry, so each append costs time in proportion to
       // the list length.
       SetTextBox();

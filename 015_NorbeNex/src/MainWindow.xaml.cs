@@ -441,13 +441,13 @@ namespace NorbeNex
                 success = false;
             }
 
-            result = _controller.ProbeHeadController.Reset();
+            ProbeHeadControllerErrorCodes probeResult = _controller.ProbeHeadController.Reset();
 
-            if (result != ControllerErrorCodes.ControllerNoError)
+            if (probeResult != ProbeHeadControllerErrorCodes.NoProbeHeadControllerError)
             {
-                MessageBox.Show("Failed to reset probe: " + _controller.ErrorText(result), "Error", MessageBoxButton.OK, MessageBoxImage.Error);
+                MessageBox.Show("Failed to reset probe: " + _controller.ProbeHeadController.ErrorText(probeResult), "Error", MessageBoxButton.OK, MessageBoxImage.Error);
 
-                AddToLog(new Log(GetTime() + "[Failed to reset probe: " + _controller.ErrorText(result) + "]", LogType.Error));
+                AddToLog(new Log(GetTime() + "[Failed to reset probe: " + _controller.ProbeHeadController.ErrorText(probeResult) + "]", LogType.Error));
                 
                 success = false;
             }

@@ -250,7 +250,7 @@ namespace BribeDor
     [ComImport, Guid("7E2BE378-4347-4654-A0FF-E964DB60CFE5"), TypeLibType(4288)]
     public interface ClassPort
     {
-        [DispId(0x68030001)] string Contents { [return: MarshalAs(UnmanagedType.BStr)] get; }
+        [DispId(0x68030001)] string Contents { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
     }
 
     // Event interfaces: each binds a source interface to the event provider that advises it. The

@@ -110,8 +110,9 @@ namespace BribeDorServer
         public ClassScanner Scanner => null;
         public ClassIO IO => null;
         public ClassUserDisplay UserDisplay => userDisplay;
-        public ClassTools Tools => null;
-        public ClassRacks Racks => null;
+        public ClassTools Tools => toolChanger ?? (toolChanger = new ToolChanger(Machine));
+        public ClassRacks Racks => (ToolChanger)Tools;
+        ToolChanger toolChanger;
 
         public bool EnableAxes
         {
