@@ -1,4 +1,4 @@
-namespace LightTest
+namespace Velbetor
 {
     using System.Runtime.InteropServices;
 
@@ -6,7 +6,7 @@ namespace LightTest
     /// Wrapper around the native light driver; every call goes through P/Invoke, so the process
     /// bitness must match the loaded driver library.
     /// </summary>
-    internal class Lghtlib
+    public class Lghtlib
     {
         public Lghtlib()
         {

@@ -106,7 +106,7 @@ namespace LightTest
             _directionHScrollbar.Value = _directionHScrollbar.Minimum;
             _directionHScrollbar.Maximum = _maxDirection;
 
-            if (directionValue <= _widthVScrollbar.Maximum)
+            if (directionValue <= _directionHScrollbar.Maximum)
                 _directionHScrollbar.Value = directionValue;
             _powerVScrollBar.Minimum = -255;
         }
@@ -413,7 +413,9 @@ namespace LightTest
 
             // Redraws the whole ring into a fresh bitmap. The paint handler only copies it, and
             // only the ring area is invalidated.
-            _bufferImage = new Bitmap(Width, Height);
+            // Under Mono the form has a zero client height for a moment while its window maps; a
+            // bitmap needs at least one pixel each way.
+            _bufferImage = new Bitmap(Math.Max(Width, 1), Math.Max(Height, 1));
             using (Graphics gfx = Graphics.FromImage(_bufferImage))
             {
                 gfx.FillEllipse(Brushes.Gray, 20, 20, 220, 220);
