@@ -277,7 +277,7 @@ namespace BrasaVik
 
             CameraResComboBox.Items.Add("2048 x 1536 x 1");
             CameraResComboBox.Items.Add("1024 x 768 x 1");
-            CameraResComboBox.Items.Add("1024 xx 768 x 2");
+            CameraResComboBox.Items.Add("1024 x 768 x 2");
             CameraResComboBox.Items.Add("512 x 384 x 1");
             CameraResComboBox.Items.Add("512 x 384 x 2");
             CameraResComboBox.Items.Add("512 x 384 x 4");
@@ -631,7 +631,7 @@ namespace BrasaVik
           }
           else
           {
-            Bitmap image = new Bitmap(m_nRequestedWidth, m_nRequestedHeight);
+            Bitmap image = new Bitmap(m_nRequestedWidth / m_nResolution, m_nRequestedHeight / m_nResolution);
 
             System.Drawing.Imaging.PixelFormat format = System.Drawing.Imaging.PixelFormat.Format32bppRgb;
             Rectangle rect = new Rectangle(0, 0, image.Width, image.Height);
