@@ -137,6 +137,29 @@ namespace Cmm.Tests
         }
 
         [Fact]
+        public void FocusRunStopsAtTheSharpestPositionAndStopCaptureDetaches()
+        {
+            using (var form = Open())
+            {
+                Lghtlib.write_light(50, 0, 0);
+                Lghtlib.write_light(52, 0, 50000);
+                Thread.Sleep(300);
+                int found = Reg(61);
+                Ui.Find<TextBox>(form, "_026StepperControlFeedTextBox").Text = "20000";
+                Ui.Find<Button>(form, "_026FocusControlFocusPositiveButton").PerformClick();
+                Assert.NotEqual(0, Reg(60));
+                for (int i = 0; i < 30 && Reg(62) == 1; i++) Thread.Sleep(100);
+                Tick(form);
+                Assert.Equal("2", Ui.Find<TextBox>(form, "_026FocusControlStateTextBox").Text);
+                Assert.Equal((found + 1).ToString(), Ui.Find<TextBox>(form, "_026FocusControlFocusNumTextBox").Text);
+                Assert.InRange(Reg(50), 11000, 13000);
+                Ui.Find<Button>(form, "_026FocusControlStopCaptureButton").PerformClick();
+                Assert.Equal(0, Reg(60));
+                form.Close();
+            }
+        }
+
+        [Fact]
         public void CloseReleasesTheController()
         {
             var form = Open();
