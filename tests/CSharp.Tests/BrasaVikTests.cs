@@ -130,7 +130,7 @@ namespace Cmm.Tests
                 Ui.Dialogs(() => Ui.Find<Button>(form, "SaveImageButton").PerformClick(), dlg =>
                 {
                     var combos = Descendants(dlg).OfType<ComboBox>().ToList();
-                    combos.Last().SelectedIndex = 3;
+                    combos.First(c => c.Items.Count == 4).SelectedIndex = 3;   // file types: png
                     combos.First(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = file;
                     Descendants(dlg).OfType<Button>().First(b => b.Text.Contains("Save")).PerformClick();
                 });
@@ -138,7 +138,10 @@ namespace Cmm.Tests
                 form.Close();
             }
             using (var image = Image.FromFile(file))
+            {
                 Assert.Equal(new Size(2048, 1536), image.Size);
+                Assert.Equal(System.Drawing.Imaging.ImageFormat.Png, image.RawFormat);
+            }
         }
 
         static System.Collections.Generic.IEnumerable<Control> Descendants(Control c)
