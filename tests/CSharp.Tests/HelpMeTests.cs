@@ -9,14 +9,7 @@ namespace Cmm.Tests
 {
     public class HelpMeTests
     {
-        static object Field(object o, string name)
-        {
-            for (Type t = o.GetType(); ; t = t.BaseType)
-            {
-                FieldInfo f = t.GetField(name, BindingFlags.NonPublic | BindingFlags.Instance);
-                if (f != null) return f.GetValue(o);
-            }
-        }
+        static object Field(object o, string name) { return o.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(o); }
 
         [Fact]
         public void GenerateReportsMachineAndConfigFiles()
@@ -51,15 +44,9 @@ namespace Cmm.Tests
             using (var form = Ui.Show(new MainView()))
             {
                 Ui.Find<RichTextBox>(form, "_outputTextBox").Text = "first";
-                var dialog = (SaveFileDialog)Field(form, "saveFileDialog1");
-                Action<Form> answer = f =>
-                {
-                    ((ComboBox)Field(dialog, "fileNameComboBox")).Text = name;
-                    ((Button)Field(dialog, "openSaveButton")).PerformClick();
-                };
-                Ui.Dialogs(() => Ui.Find<Button>(form, "_saveButton").PerformClick(), answer);
+                Ui.Dialogs(() => Ui.Find<Button>(form, "_saveButton").PerformClick(), Ui.ChooseFile(name));
                 Ui.Find<RichTextBox>(form, "_outputTextBox").Text = "second";
-                Ui.Dialogs(() => Ui.Find<Button>(form, "_saveButton").PerformClick(), answer);
+                Ui.Dialogs(() => Ui.Find<Button>(form, "_saveButton").PerformClick(), Ui.ChooseFile(name));
             }
             string saved = File.ReadAllText(Path.ChangeExtension(name, ".HelpMe"));
             Assert.Matches(":> first\\s+.*:> second", saved.Replace("\n", " "));

@@ -49,6 +49,18 @@ namespace Cmm.Tests
             return seen;
         }
 
+        /// <summary>An answer for Dialogs: types the path into Mono's open/save file dialog and confirms.</summary>
+        public static Action<Form> ChooseFile(string path)
+        {
+            return f =>
+            {
+                const BindingFlags any = BindingFlags.NonPublic | BindingFlags.Instance;
+                object dialog = f.GetType().GetField("owner", any).GetValue(f);
+                ((ComboBox)typeof(FileDialog).GetField("fileNameComboBox", any).GetValue(dialog)).Text = path;
+                ((Button)typeof(FileDialog).GetField("openSaveButton", any).GetValue(dialog)).PerformClick();
+            };
+        }
+
         /// <summary>Shows the form (its Load runs) and pumps pending messages.</summary>
         public static T Show<T>(T form) where T : Form
         {
