@@ -252,6 +252,7 @@ namespace Velbetor
             CIRCULAR_SIN = 0x0004,
             CIRCULAR_COS = 0x0002,
             LINEAR = 0x0001,
+            RELATIVE_CENTRAL_ACS = 0x0008, ABSOLUTE = 0x0001,
         };
 
 
@@ -379,6 +380,7 @@ namespace Velbetor
             ORDINATE = 2,
             ABSCISSA = 1,
             NON_COORDINATE = 0,
+            AXIS_Z = 4, AXIS_Y = 2, AXIS_X = 1, NONE = 0,
         };
 
         public enum DIGITAL_IO_BOARD_TYPES
@@ -499,8 +501,7 @@ namespace Velbetor
 
 
         /// <summary>
-        /// Each record carries 15 data values. The copy in get_event_item_data_buffer reads 16
-        /// values from this array.
+        /// Each record carries 16 data values, the number get_event_item_data_buffer copies.
         /// </summary>
         [StructLayout(LayoutKind.Sequential, Pack = 8)]
         public struct EVENT_ITEM_DATA
@@ -510,10 +511,10 @@ namespace Velbetor
             public double timestamp;
 
             /// <summary>
-            /// SizeConst 15 sets the native record size, which get_event_item_data_buffer uses
+            /// SizeConst 16 sets the native record size, which get_event_item_data_buffer uses
             /// through Marshal.SizeOf.
             /// </summary>
-            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 15)]
+            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 16)]
             public double[] event_data;
         }
 
@@ -541,6 +542,8 @@ namespace Velbetor
             NO_PROBE_OCCURRED_EVENT = 3,
             PROBE_OCCURRED_EVENT = 2,
             MOVE_COMPLETED_EVENT = 1,
+            EVENT_COMPLETE = 1, EVENT_PROBE_SEEN = 2, EVENT_NO_PROBE_ERROR = 3,
+            EVENT_NO_PROBE = 7, EVENT_PROBE_PROTECTION = 8,
         };
 
 
@@ -607,6 +610,7 @@ namespace Velbetor
         {
             RESULT_EVENT = 2,
             ERROR_EVENT = 1,
+            EVENT_MOVE_RESULT = 2, EVENT_ERROR = 1,
         };
         /// <summary>
         /// Powers of two, for REAL_AXIS_CONFIG.feedback_monitor_flags.
@@ -784,6 +788,7 @@ namespace Velbetor
             JOYSTICK_ITEM_SPEED_OVERRIDE = 2,
             JOYSTICK_ITEM_AXIS_MOVEMENT = 1,
             JOYSTICK_ITEM_UNUSED = 0,
+            JOY_DIGITAL_SPEED = 2, JOYSTICK_SPEED = 2, JOY_ANALOGUE = 1, JOYSTICK_POS = 1,
         };
 
 
@@ -837,27 +842,6 @@ namespace Velbetor
         }
 
 
-        /// <summary>
-        /// Positions for the six axes, followed by eight uint flags and counters.
-        /// </summary>
-        [StructLayout(LayoutKind.Sequential, Pack = 8)]
-        public struct JOYSTICK_STATUS
-        {
-            public double XPos;
-            public double YPos;
-            public double ZPos;
-            public double RPos;
-            public double UPos;
-            public double VPos;
-            public uint Buttons;
-            public uint ButtonNumber;
-            public uint POV;
-            public uint Active;
-            public uint Centred;
-            public uint Freeze;
-            public uint spare1;
-            public uint spare2;
-        }
 
 
         /// <summary>
@@ -1207,6 +1191,7 @@ namespace Velbetor
             SEARCH_REFERENCE_NEGATIVE = 3,
             SEARCH_REFERENCE_POSITIVE = 2,
             MOVE_TO_TARGET = 1,
+            DATUM = 6, RAPID = 1, LINEAR = 1,
         };
 
         /// <summary>
@@ -1243,6 +1228,7 @@ namespace Velbetor
             CIRCULAR_MOVE_2D_TYPE = 2,
             LINEAR_MOVE_TYPE = 1,
             ARBITRARY_MOVE_TYPE = 0,
+            CIRCLE_3D_PARAMS = 3, CIRCLE_PARAMS = 2, POINT_PARAMS = 1, NONE = 0,
         };
 
         /// <summary>
@@ -1343,6 +1329,7 @@ namespace Velbetor
             PROBE_PROTECT = 0x0002,
             PROBE_POINT = 0x0001,
             PROBE_OFF = 0x0000,
+            PROBE_MODE_CLEAR = 3, PROBE_MODE_PROTECT = 2, PROBE_MODE_POINT = 1, PROBE_MODE_NONE = 0, DISABLED = 0,
         };
 
 
@@ -1997,5 +1984,27 @@ namespace Velbetor
         }
 
 
+    }
+    // At namespace level: inside Cntrl, VB would not tell it from the method joystick_status.
+    /// <summary>
+    /// Positions for the six axes, followed by eight uint flags and counters.
+    /// </summary>
+    [StructLayout(LayoutKind.Sequential, Pack = 8)]
+    public struct JOYSTICK_STATUS
+    {
+        public double XPos;
+        public double YPos;
+        public double ZPos;
+        public double RPos;
+        public double UPos;
+        public double VPos;
+        public uint Buttons;
+        public uint ButtonNumber;
+        public uint POV;
+        public uint Active;
+        public uint Centred;
+        public uint Freeze;
+        public uint spare1;
+        public uint spare2;
     }
 }

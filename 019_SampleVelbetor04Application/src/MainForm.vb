@@ -56,18 +56,21 @@ Public Class MainForm
         If Cntrl.load_axis_config(Environment.GetEnvironmentVariable("SystemRoot") + "\axis.cfg") = 0 Then
             MessageBox.Show("Failed to load axis config file: " + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + " This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Exit Sub
         End If
 
         WriteOut("Calling Cntrl.load_system_config")
         If Cntrl.load_system_config(Environment.GetEnvironmentVariable("SystemRoot") + "\system.cfg") = 0 Then
             MessageBox.Show("Failed to load system config file: " + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + " This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Exit Sub
         End If
 
         WriteOut("Calling Cntrl.open_control")
         If Cntrl.open_control(Cntrl.NULL_SYSTEM_STATUS, Cntrl.NULL_SYSTEM_CONTROL) = 0 Then
             MessageBox.Show("Failed to open connection to servo controller: " + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + " This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.Close()
+            Exit Sub
         End If
 
         WriteOut("Calling Cntrl.allocate_motion_id")
@@ -77,6 +80,7 @@ Public Class MainForm
             MessageBox.Show("Failed to allocate motion: " + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + " This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Cntrl.close_control()
             Me.Close()
+            Exit Sub
         End If
 
         ' Hold and feedhold are off, override is 100 and the speed limit is disabled for every
@@ -92,6 +96,7 @@ Public Class MainForm
             MessageBox.Show("Failed to set motion control: " + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + " This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Cntrl.close_control()
             Me.Close()
+            Exit Sub
         End If
 
         ' Indices 0, 1 and 2 are used as X, Y and Z throughout: in the position boxes, the move
@@ -148,7 +153,8 @@ Public Class MainForm
         ' straight to PROBE_MODE_TYPES. An index maps to the right mode only while the enum values
         ' run 0, 1, 2 in step with this list. GetTheCurrentProbeParam and OnProbeModeChanged both
         ' take index 1 as point and 2 as protect.
-        ProbeModeComboBox.Items.AddRange([Enum].GetNames(GetType(PROBE_MODE_TYPES)))
+        ' The names of 004's four modes (GetNames would add the older aliases of the same values).
+        ProbeModeComboBox.Items.AddRange(New String() {"PROBE_OFF", "PROBE_POINT", "PROBE_PROTECT", "PROBE_JOYSTICK"})
         ' Setting the index raises SelectedIndexChanged, which disables both probe group boxes for
         ' index 0.
         ProbeModeComboBox.SelectedIndex = 0
