@@ -345,7 +345,10 @@ static void contact(Motion *mo, Move *m, double u)
     move_point(m, u, p);
     set_axes(m, p, 0);
     tip_at(m, p, q);
-    for (int k = 0; k < 3; k++) if (xyz_axis(k) >= 0) M.axis[xyz_axis(k)].probe_posn = q[k];
+    for (int k = 0; k < 3; k++) {                        /* latched at the scale's resolution */
+        Axis *a = xyz_axis(k) >= 0 ? &M.axis[xyz_axis(k)] : 0;
+        if (a) a->probe_posn = a->scale > 0 ? round(q[k] / a->scale) * a->scale : q[k];
+    }
     if (M.probe_control.disable) {                       /* no probe: the machine runs into the part */
         for (int b = 0; b < m->nblk; b++) set_axis_error(m->axis[b], motionServoErrorStall);
         error_event(mo, motionServoErrorStall, h);

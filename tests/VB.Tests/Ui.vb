@@ -16,8 +16,11 @@ Public Module Ui
         Return f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text))
     End Function
 
-    ''' <summary>Runs the action; each modal window it opens is recorded and closed. Returns their texts.</summary>
-    Public Function Dialogs(action As Action) As List(Of String)
+    ''' <summary>
+    ''' Runs the action; each modal window it opens is recorded and handed to answer (or closed).
+    ''' Returns their texts.
+    ''' </summary>
+    Public Function Dialogs(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim timer As New Timer With {.Interval = 50}
@@ -26,7 +29,7 @@ Public Module Ui
                                        If known.Contains(f) OrElse Not f.Visible Then Continue For
                                        known.Add(f)
                                        seen.Add(TextOf(f))
-                                       f.Close()
+                                       If answer IsNot Nothing Then answer(f) Else f.Close()
                                    Next
                                End Sub
         timer.Start()
