@@ -764,9 +764,9 @@ namespace BellaNix
 				case (int) Cntrl.PROBE_MODE_TYPES.PROBE_MODE_PROTECT:
 					probeParam.protect.attrib = 0;
 					if(RetractUntilSeatedCheckBox.Checked)
-						probeParam.point.attrib += (ushort) Cntrl.PROTECT_ATTRIB_TYPES.PROTECT_ATTRIB_RETRACT_UNTIL_SEATED;
+						probeParam.protect.attrib += (ushort) Cntrl.PROTECT_ATTRIB_TYPES.PROTECT_ATTRIB_RETRACT_UNTIL_SEATED;
 					if(EmergencyParamsCheckBox.Checked)
-						probeParam.point.attrib += (ushort) Cntrl.PROTECT_ATTRIB_TYPES.PROTECT_ATTRIB_EMERGENCY_PARAMS;
+						probeParam.protect.attrib += (ushort) Cntrl.PROTECT_ATTRIB_TYPES.PROTECT_ATTRIB_EMERGENCY_PARAMS;
 					break;
 				
 				case (int) Cntrl.PROBE_MODE_TYPES.PROBE_MODE_POINT:
@@ -791,6 +791,421 @@ namespace BellaNix
 					break;
 			}
 			return( probeParam );
+		}
+
+		/// <summary>
+		/// Loads the configs, opens the controller, allocates a motion and registers three axes
+		/// (X, Y, Z at indices 0, 1, 2), then resets and starts the timer. Any failure is shown and
+		/// closes the form.
+		/// </summary>
+		private void OnLoad(object sender, EventArgs e)
+		{
+			Cntrl.MOTION_CONTROL mc = new Cntrl.MOTION_CONTROL();
+			String root = Environment.GetEnvironmentVariable("SystemRoot");
+
+			WriteOut("Calling Cntrl.load_axis_config");
+			if(Cntrl.load_axis_config(root + "\\axis.cfg") == 0)
+			{
+				FailStart("Failed to load axis config file: ", false);
+				return;
+			}
+
+			WriteOut("Calling Cntrl.load_system_config");
+			if(Cntrl.load_system_config(root + "\\system.cfg") == 0)
+			{
+				FailStart("Failed to load system config file: ", false);
+				return;
+			}
+
+			WriteOut("Calling Cntrl.open_control");
+			if(Cntrl.open_control(ref Cntrl.NULL_SYSTEM_STATUS, ref Cntrl.NULL_SYSTEM_CONTROL) == 0)
+			{
+				FailStart("Failed to open connection to servo controller: ", false);
+				return;
+			}
+			m_DeviceOpened = true;
+
+			WriteOut("Calling Cntrl.allocate_motion_id");
+			_motionId = (ushort)Cntrl.allocate_motion_id(16);
+			if(_motionId == 0)
+			{
+				FailStart("Failed to allocate motion: ", true);
+				return;
+			}
+
+			// no hold or feedhold, 100% override, no speed limit
+			mc.model.@override = 100;
+			WriteOut("Calling Cntrl.set_motion_control");
+			if(Cntrl.set_motion_control(_motionId, ref mc) == 0)
+			{
+				FailStart("Failed to set motion control: ", true);
+				return;
+			}
+
+			_numAxes = 3;
+			WriteOut(" >> Starting axis registration");
+			for(ushort i = 0; i < _numAxes; i++)
+			{
+				WriteOut("Calling Cntrl.register_axis on index " + i);
+				_axisId[i] = (ushort)Cntrl.register_axis(i, ref Cntrl.NULL_REAL_AXIS_STATUS, ref Cntrl.NULL_REAL_AXIS_CONTROL);
+				if(_axisId[i] == 0)
+				{
+					FailStart("Failed to register axis " + i + ": ", true);
+					return;
+				}
+
+				WriteOut("Calling Cntrl.report_axis on index " + i);
+				if(Cntrl.report_axis(_motionId, i, _axisId[i]) == 0)
+				{
+					FailStart("Failed to report axis: ", true);
+					return;
+				}
+
+				// datum_mode (used by OnDatum) and name (used in the log) come from the config
+				WriteOut("Calling Cntrl.read_axis_config on index " + i);
+				Cntrl.read_axis_config(_axisId[i], ref _axisConfig[i]);
+				_axisControl[i].pos_overtravel_switch = 1;
+				_axisControl[i].neg_overtravel_switch = 1;
+				_axisControl[i].datum_switch = 1;
+				_axisControl[i].close_loop_req = 1;
+				_axisControl[i].servo_enable_req = 1;
+				WriteOut("Calling Cntrl.set_axis_control_by_id on index " + i);
+				if(Cntrl.set_axis_control_by_id(_axisId[i], ref _axisControl[i]) == 0)
+				{
+					FailStart("Failed to set axis control by ID: ", true);
+					return;
+				}
+			}
+			WriteOut(" >> Axis Registration Complete");
+
+			WriteOut("Calling Cntrl.reset_control");
+			Cntrl.reset_control();
+
+			ProbeEnableCheckBox.Checked = false;
+			// in PROBE_MODE_TYPES order, as GetTheCurrentProbeParam casts the index
+			ProbeModeComboBox.Items.AddRange(new String[] { "PROBE_MODE_NONE", "PROBE_MODE_POINT", "PROBE_MODE_PROTECT", "PROBE_MODE_CLEAR" });
+			ProbeModeComboBox.SelectedIndex = 0;
+			ProbeResult = 0;
+
+			MainTimer.Enabled = true;
+		}
+
+		/// <summary>
+		/// Shows why the start failed, closes the controller if it was opened, and closes the form.
+		/// </summary>
+		private void FailStart(String what, bool close)
+		{
+			MessageBox.Show(what + Enum.GetName(typeof(Cntrl.MOTION_ERROR_CODES), Cntrl.motion_result()) + " This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+			if(close)
+				Cntrl.close_control();
+			m_DeviceOpened = false;
+			Close();
+		}
+
+		/// <summary>
+		/// Logs the first axis flagged in error, or the event's error code if none is.
+		/// </summary>
+		private void WriteEventError(ref Cntrl.EVENT_ITEM eventItem)
+		{
+			int i;
+			for(i = 0; i < MAX_AXES; i++)
+			{
+				if(eventItem.axis[i].error != 0)
+				{
+					WriteOut("Event Error (Axis " + _axisConfig[i].name + ")");
+					break;
+				}
+			}
+			if(i == MAX_AXES)
+				WriteOut("Event Error: " + eventItem.error);
+		}
+
+		/// <summary>
+		/// Every 10 ms: logs the motion and joystick events, motion and probe state changes, shows
+		/// the X/Y/Z positions (resetting any axis in error), follows the joystick state and sends
+		/// the probe enable.
+		/// </summary>
+		private void OnTick(object sender, EventArgs e)
+		{
+			Cntrl.EVENT_ITEM eventItem = new Cntrl.EVENT_ITEM();
+
+			while(Cntrl.get_motion_event(_motionId, ref eventItem) != 0)
+			{
+				if(eventItem.type == Cntrl.EVENT_TYPE.EVENT_ERROR)
+					WriteEventError(ref eventItem);
+				else if(eventItem.type == Cntrl.EVENT_TYPE.EVENT_MOVE_RESULT)
+				{
+					switch(eventItem.result)
+					{
+						case Cntrl.EVENT_RESULT.EVENT_COMPLETE:
+							WriteOut("Move Complete Event");
+							System.Media.SystemSounds.Beep.Play();
+							break;
+						case Cntrl.EVENT_RESULT.EVENT_NO_PROBE_ERROR:
+							WriteOut("No Probe Occured Event");
+							System.Media.SystemSounds.Beep.Play();
+							break;
+						case Cntrl.EVENT_RESULT.EVENT_PROBE_SEEN:
+							WriteOut("Probe Occured Event");
+							for(int i = 0; i < _numAxes; i++)
+								WriteOut(eventItem.axis[i].id + " : " + eventItem.axis[i].probe_posn);
+							System.Media.SystemSounds.Beep.Play();
+							break;
+						default:	// no probe (inhibited) and probe protection are not logged
+							break;
+					}
+				}
+			}
+
+			while(Cntrl.get_joystick_event(ref eventItem) != 0)
+			{
+				if(eventItem.type == Cntrl.EVENT_TYPE.EVENT_ERROR)
+				{
+					WriteOut("Error event");
+					WriteEventError(ref eventItem);
+				}
+			}
+
+			// log only changes of the complete flag and of the probe result
+			Cntrl.MOTION_STATUS motionStatus = Cntrl.get_motion_status(_motionId);
+			if(motionStatus.complete != MotionComplete)
+			{
+				WriteOut(motionStatus.complete == 1 ? "Motion Complete" : "Motion In Progress");
+				MotionComplete = motionStatus.complete;
+			}
+			if(ProbeResult != motionStatus.model.probe_result)
+			{
+				switch(motionStatus.model.probe_result)
+				{
+					case 1: WriteOut("probe not triggered"); break;
+					case 2: WriteOut("probe complete"); break;
+					case 3: WriteOut("probe protection"); break;
+					case 4: WriteOut("probe not reset"); break;
+				}
+				ProbeResult = motionStatus.model.probe_result;
+			}
+
+			TextBox[] axisTextBoxes = { XAxisTextBox, YAxisTextBox, ZAxisTextBox };
+			for(int i = 0; i < _numAxes; i++)
+			{
+				_axisStatus[i] = Cntrl.get_axis_status_by_id(_axisId[i]);
+				// warnings (error_type 2) are left; other axis errors are logged and reset
+				if(_axisStatus[i].error != 0 && _axisStatus[i].error_type != 2)
+				{
+					WriteOut("Axis Error (Axis " + _axisConfig[i].name + ")");
+					Cntrl.reset_axis(_axisId[i]);
+				}
+				axisTextBoxes[i].Text = String.Format("{0:N3}", _axisStatus[i].actual_posn);
+			}
+
+			// a change here runs OnJoystickEnableChanged
+			JOYSTICK_STATUS joystickStatus = Cntrl.joystick_status();
+			JoystickEnableCheckBox.Checked = joystickStatus.Active != 0;
+
+			// probe 0 follows the checkbox on every tick; on failure the box is cleared
+			Cntrl.PROBE_CONTROL probeCntrl = new Cntrl.PROBE_CONTROL();
+			probeCntrl.disable = (ushort)(ProbeEnableCheckBox.Checked ? 0 : 1);
+			if(Cntrl.set_probe_control(0, ref probeCntrl) == 0)
+			{
+				WriteOut("Set Probe Control error: " + Enum.GetName(typeof(Cntrl.MOTION_ERROR_CODES), Cntrl.motion_result()));
+				ProbeEnableCheckBox.Checked = false;
+			}
+		}
+
+		/// <summary>
+		/// True (and logged) while the motion has not completed its moves.
+		/// </summary>
+		private bool MotionInProgress(String text)
+		{
+			if(Cntrl.get_motion_status(_motionId).complete != 0)
+				return false;
+			WriteOut(text);
+			return true;
+		}
+
+		/// <summary>
+		/// Waits until the motion takes another move, then sends the blocks (ended by id 0).
+		/// Shows and logs the reason if the move is refused.
+		/// </summary>
+		private bool ExecuteMove(ref Cntrl.MOVE_PARAMETER moveParams, ref Cntrl.MOVE_SETTINGS moveSettings, Cntrl.MOVE_BLOCK[] blocks)
+		{
+			while(Cntrl.motion_ready(_motionId) == 0)
+				Application.DoEvents();
+
+			if(Cntrl.execute_move(_motionId, ref moveParams, ref moveSettings, ref blocks[0]) != 0)
+				return true;
+			String error = "Execute move Error: " + Enum.GetName(typeof(Cntrl.MOTION_ERROR_CODES), Cntrl.motion_result());
+			MessageBox.Show(error);
+			WriteOut(error);
+			return false;
+		}
+
+		private void SetBlock(ref Cntrl.MOVE_BLOCK block, int index, Cntrl.COORDINATE_AXIS_TYPES axis, Cntrl.AXIS_TRANSFORM_TYPES transform, double target, double centre)
+		{
+			block.id = _axisId[index];
+			block.axis = axis;
+			block.transform = transform;
+			block.target = target;
+			block.centre = centre;
+		}
+
+		/// <summary>
+		/// One move per axis (handles 100, 101, 102): a datum cycle where the axis config asks
+		/// for one, else a rapid move to 0.
+		/// </summary>
+		private void OnDatum(object sender, EventArgs e)
+		{
+			Cntrl.MOVE_PARAMETER moveParams = new Cntrl.MOVE_PARAMETER();
+			Cntrl.MOVE_BLOCK[] blocks = new Cntrl.MOVE_BLOCK[MAX_AXES];
+
+			WriteOut(" >> _datumButton_Click");
+			if(MotionInProgress("Datum Error Motion In Progress"))
+				return;
+
+			moveParams.type = Cntrl.MOVE_PARAM_TYPES.NONE;
+			moveParams.probe = GetTheCurrentProbeParam();
+			moveParams.handle = 100;
+			for(int i = 0; i < _numAxes; i++)
+			{
+				bool datum = _axisConfig[i].datum_mode != 0;
+				moveParams.mode = datum ? Cntrl.MOVE_MODE_TYPES.DATUM : Cntrl.MOVE_MODE_TYPES.RAPID;
+				moveParams.max_speed = datum ? 0 : 50;
+				SetBlock(ref blocks[0], i, Cntrl.COORDINATE_AXIS_TYPES.NONE, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, 0, 0);
+				blocks[1].id = 0;
+				if(ExecuteMove(ref moveParams, ref Cntrl.NULL_MOVE_SETTINGS, blocks))
+					WriteOut("Datum In Progress Axis : " + i);
+				moveParams.handle++;
+			}
+		}
+
+		/// <summary>
+		/// X, Y and Z together to the absolute targets in the boxes (handle 2).
+		/// </summary>
+		private void OnLinear(object sender, EventArgs e)
+		{
+			Cntrl.MOVE_PARAMETER moveParams = new Cntrl.MOVE_PARAMETER();
+			Cntrl.MOVE_BLOCK[] blocks = new Cntrl.MOVE_BLOCK[MAX_AXES];
+
+			WriteOut(" >> _linearButton_Click");
+			if(MotionInProgress("Motion In Progress"))
+				return;
+
+			moveParams.type = Cntrl.MOVE_PARAM_TYPES.POINT_PARAMS;
+			moveParams.mode = Cntrl.MOVE_MODE_TYPES.LINEAR;
+			moveParams.probe = GetTheCurrentProbeParam();
+			moveParams.handle = 2;
+			moveParams.max_speed = 50;
+			SetBlock(ref blocks[0], 0, Cntrl.COORDINATE_AXIS_TYPES.AXIS_X, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, (double)XTargetNumericUpDown.Value, 0);
+			SetBlock(ref blocks[1], 1, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Y, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, (double)YTargetNumericUpDown.Value, 0);
+			SetBlock(ref blocks[2], 2, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Z, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, (double)ZTargetNumericUpDown.Value, 0);
+			blocks[3].id = 0;
+			ExecuteMove(ref moveParams, ref Cntrl.NULL_MOVE_SETTINGS, blocks);
+		}
+
+		/// <summary>
+		/// Circle in X and Y (clockwise, handle 3): centre at the current position, target one
+		/// radius further in X.
+		/// </summary>
+		private void OnCircleXY(object sender, EventArgs e)
+		{
+			Cntrl.MOVE_PARAMETER moveParams = new Cntrl.MOVE_PARAMETER();
+			Cntrl.MOVE_BLOCK[] blocks = new Cntrl.MOVE_BLOCK[MAX_AXES];
+
+			WriteOut(" >> _circle2DButton_Click");
+			if(MotionInProgress("Motion In Progress"))
+				return;
+
+			_axisStatus[0] = Cntrl.get_axis_status_by_id(_axisId[0]);
+			_axisStatus[1] = Cntrl.get_axis_status_by_id(_axisId[1]);
+
+			moveParams.type = Cntrl.MOVE_PARAM_TYPES.CIRCLE_PARAMS;
+			moveParams.type_attrib = Cntrl.MOVE_PARAM_ATTRIBUTES.CIRCLE_CW;
+			moveParams.mode = Cntrl.MOVE_MODE_TYPES.LINEAR;
+			moveParams.probe = GetTheCurrentProbeParam();
+			moveParams.handle = 3;
+			moveParams.max_speed = 50;
+			SetBlock(ref blocks[0], 0, Cntrl.COORDINATE_AXIS_TYPES.AXIS_X, Cntrl.AXIS_TRANSFORM_TYPES.RELATIVE_CENTRAL_ACS,
+				_axisStatus[0].model_posn + (double)RadiusNumericUpDown.Value, _axisStatus[0].model_posn);
+			SetBlock(ref blocks[1], 1, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Y, Cntrl.AXIS_TRANSFORM_TYPES.RELATIVE_CENTRAL_ACS,
+				_axisStatus[1].model_posn, _axisStatus[1].model_posn);
+			blocks[2].id = 0;
+			ExecuteMove(ref moveParams, ref Cntrl.NULL_MOVE_SETTINGS, blocks);
+		}
+
+		/// <summary>
+		/// A linear move to X 100, Y 100, Z 0 (handle 5), then four 3-D arcs about the origin
+		/// (handles 6 to 9) through Z 141.421, X/Y -100, Z -141.421 and back. The first refused
+		/// move ends the sequence.
+		/// </summary>
+		private void OnCircleXYZ(object sender, EventArgs e)
+		{
+			Cntrl.MOVE_PARAMETER moveParams = new Cntrl.MOVE_PARAMETER();
+			Cntrl.MOVE_SETTINGS moveSettings = new Cntrl.MOVE_SETTINGS();
+			Cntrl.MOVE_BLOCK[] blocks = new Cntrl.MOVE_BLOCK[MAX_AXES];
+			double[,] arcTargets = { { 0, 0, 141.421 }, { -100, -100, 0 }, { 0, 0, -141.421 }, { 100, 100, 0 } };
+
+			WriteOut(" >> _circle3DButton_Click");
+			if(MotionInProgress("Motion In Progress"))
+				return;
+
+			moveParams.type = Cntrl.MOVE_PARAM_TYPES.POINT_PARAMS;
+			moveParams.mode = Cntrl.MOVE_MODE_TYPES.LINEAR;
+			moveParams.probe = GetTheCurrentProbeParam();
+			moveParams.handle = 5;
+			moveParams.max_speed = 50;
+			SetBlock(ref blocks[0], 0, Cntrl.COORDINATE_AXIS_TYPES.AXIS_X, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, 100, 0);
+			SetBlock(ref blocks[1], 1, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Y, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, 100, 0);
+			SetBlock(ref blocks[2], 2, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Z, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE, 0, 0);
+			blocks[3].id = 0;
+			if(!ExecuteMove(ref moveParams, ref moveSettings, blocks))
+				return;
+
+			// the arcs keep full speed between them and stop at the end of the last
+			moveParams.type = Cntrl.MOVE_PARAM_TYPES.CIRCLE_3D_PARAMS;
+			moveParams.type_attrib = Cntrl.MOVE_PARAM_ATTRIBUTES.CIRCLE_SHORTEST_PATH;
+			for(int i = 0; i < 3; i++)
+				blocks[i].transform = Cntrl.AXIS_TRANSFORM_TYPES.RELATIVE_CENTRAL_ACS;
+			for(int arc = 0; arc < 4; arc++)
+			{
+				moveParams.handle = (ushort)(6 + arc);
+				moveParams.final_speed = arc < 3 ? 50 : 0;
+				for(int i = 0; i < 3; i++)
+					blocks[i].target = arcTargets[arc, i];
+				if(!ExecuteMove(ref moveParams, ref moveSettings, blocks))
+					return;
+			}
+		}
+
+		/// <summary>
+		/// A full clockwise turn in X/Y about a centre 50 in +X (handle 4) while Z moves to 100,
+		/// or back to 0 unless Z stands exactly at 0.
+		/// </summary>
+		private void OnHelical(object sender, EventArgs e)
+		{
+			Cntrl.MOVE_PARAMETER moveParams = new Cntrl.MOVE_PARAMETER();
+			Cntrl.MOVE_BLOCK[] blocks = new Cntrl.MOVE_BLOCK[MAX_AXES];
+
+			WriteOut(" >> _helicalButton_Click");
+			if(MotionInProgress("Motion In Progress"))
+				return;
+
+			for(int i = 0; i < 3; i++)
+				_axisStatus[i] = Cntrl.get_axis_status_by_id(_axisId[i]);
+
+			moveParams.type = Cntrl.MOVE_PARAM_TYPES.CIRCLE_PARAMS;
+			moveParams.type_attrib = Cntrl.MOVE_PARAM_ATTRIBUTES.CIRCLE_CW;
+			moveParams.mode = Cntrl.MOVE_MODE_TYPES.LINEAR;
+			moveParams.probe = GetTheCurrentProbeParam();
+			moveParams.handle = 4;
+			moveParams.max_speed = 50;
+			SetBlock(ref blocks[0], 0, Cntrl.COORDINATE_AXIS_TYPES.AXIS_X, Cntrl.AXIS_TRANSFORM_TYPES.RELATIVE_CENTRAL_ACS,
+				_axisStatus[0].model_posn, _axisStatus[0].model_posn + 50);
+			SetBlock(ref blocks[1], 1, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Y, Cntrl.AXIS_TRANSFORM_TYPES.RELATIVE_CENTRAL_ACS,
+				_axisStatus[1].model_posn, _axisStatus[1].model_posn);
+			SetBlock(ref blocks[2], 2, Cntrl.COORDINATE_AXIS_TYPES.AXIS_Z, Cntrl.AXIS_TRANSFORM_TYPES.ABSOLUTE,
+				_axisStatus[2].model_posn == 0 ? 100 : 0, 0);
+			blocks[3].id = 0;
+			ExecuteMove(ref moveParams, ref Cntrl.NULL_MOVE_SETTINGS, blocks);
 		}
 
         private void OnReset(Object sender, System.EventArgs e)

@@ -21,7 +21,7 @@ namespace SimpleMovesNet
 				// These two calls must come before any window is created.
 				Application.EnableVisualStyles();
 				Application.SetCompatibleTextRenderingDefault(false);
-				Application.Run(new _mainView());
+				Application.Run(new BellaNix.MainForm());
 			}
 			catch (System.IO.FileLoadException exception)
 			{
