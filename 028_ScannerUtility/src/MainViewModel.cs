@@ -27,6 +27,8 @@ public class MainViewModel : ObservableObject
     private Scanners.IInterface? _scanner;
     private readonly List<ClassScanItem> _scanItems = [];
     private bool _measuring, _recording;
+    // The motion of the scan handle has ended (its scan data comes with the next poll); null: not ended.
+    private MotionEventTypes? _scanEnded;
     private int _teacherIndex = -1;
     private int _shaftLength = 100;
     private string _status = "Aquire Sphere";
@@ -38,6 +40,9 @@ public class MainViewModel : ObservableObject
         _ctrl.ProbeEvent += OnProbeEvent;
         _ctrl.MotionEvent += OnMotionEvent;
         _ctrl.ScanEvent += OnScanEvent;
+        // The utility scans with a contact scanning probe, collecting the data in the controller.
+        _ctrl.Scanner.ScanProbeType = ScanProbeTypes.ScanProbeSurfaceContactType;
+        _ctrl.Scanner.ScanDataCollectionType = ScanDataCollectionTypes.ScanDataIntegratedDataCollectionType;
         MeasureCommand = new RelayCommand(Measure);
         MoveSaveCommand = new RelayCommand(MoveSave);
         SaveCommand = new RelayCommand(Save);
@@ -93,8 +98,19 @@ public class MainViewModel : ObservableObject
         }
     }
 
-    /// <summary>Polls the controller (the window's timer): queued scan data arrives through ScanEvent.</summary>
-    public void Update() => _ctrl.Update();
+    /// <summary>
+    /// Polls the controller (the window's timer): queued scan data arrives through ScanEvent; once
+    /// the scan's motion has ended, its data is fitted or recorded.
+    /// </summary>
+    public void Update()
+    {
+        _ctrl.Update();
+        if (_scanEnded is MotionEventTypes ended)
+        {
+            _scanEnded = null;
+            ScanEnded(ended);
+        }
+    }
 
     /// <summary>Adds lines after the ones shown, keeping the last twelve.</summary>
     private void ShowResults(IEnumerable<string?> lines)
@@ -173,10 +189,13 @@ public class MainViewModel : ObservableObject
 
     private void OnMotionEvent(ClassMotionItem item)
     {
-        if (item.Handle != ScanHandle || !(_measuring || _recording))
-            return;
-        Update();   // the scan data queued up to the end of the motion
-        if (item.EventType != MotionEventTypes.MotionCompleteType)
+        if (item.Handle == ScanHandle && (_measuring || _recording))
+            _scanEnded = item.EventType;
+    }
+
+    private void ScanEnded(MotionEventTypes ended)
+    {
+        if (ended != MotionEventTypes.MotionCompleteType)
         {
             Status = "Scan failed";
         }
@@ -241,6 +260,7 @@ public class MainViewModel : ObservableObject
     private void Abort()
     {
         _measuring = _recording = false;
+        _scanEnded = null;
         Status = "Aborted: " + _ctrl.ErrorText(_ctrl.Reset());
     }
 
@@ -248,6 +268,7 @@ public class MainViewModel : ObservableObject
     private void Reset()
     {
         _measuring = _recording = false;
+        _scanEnded = null;
         _scanItems.Clear();
         Recorded.Clear();
         Results = new string[12];

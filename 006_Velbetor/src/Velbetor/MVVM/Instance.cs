@@ -23,7 +23,13 @@ namespace Velbetor.MVVM
             Joystick = new Joystick(Inst.Joystick);
             RotaryTable = new RotaryTable(Inst.RotaryTable);
         }
-        public void Dispose() { Inst.Terminate(); }
+        public void Dispose()
+        {
+            Inst.ErrorEvent -= OnErrorEvent;
+            Inst.MotionEvent -= OnMotionEvent;
+            Inst.ProbeEvent -= OnProbeEvent;
+            Inst.Terminate();
+        }
 
         /// <summary>
         /// Meant to be called repeatedly to pull state from the controller; scan items are raised
