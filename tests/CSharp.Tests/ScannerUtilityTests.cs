@@ -32,6 +32,18 @@ namespace Cmm.Tests
         }
 
         [Fact]
+        public void ConnectFindsTheControllerOnlyAtThisMachine()
+        {
+            // Controller.Init is left out: its creation-event handler shows a WPF message box.
+            Assert.True(ScannerUtility.Controller.Connect("localhost", 1));
+            ClassController controller = ScannerUtility.Controller.ActiveController;
+            Assert.True(Registry.Controllers.Last().Machine.Initialised);
+            Assert.False(ScannerUtility.Controller.Connect("controller.invalid", 1));
+            Assert.Null(ScannerUtility.Controller.ActiveController);
+            controller.Terminate();
+        }
+
+        [Fact]
         public void LeastSquaresFitFindsTheCircle()
         {
             var points = Enumerable.Range(0, 12).Select(i => (10 + 5 * Math.Cos(i * Math.PI / 6), -3 + 5 * Math.Sin(i * Math.PI / 6))).ToList();
