@@ -41,6 +41,9 @@ namespace Cmm.Tests
             Assert.False(ScannerUtility.Controller.Connect("controller.invalid", 1));
             Assert.Null(ScannerUtility.Controller.ActiveController);
             controller.Terminate();
+            VelbetorController.InitRecord();
+            GC.Collect();
+            GC.WaitForPendingFinalizers();
         }
 
         [Fact]

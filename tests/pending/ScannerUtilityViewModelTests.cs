@@ -36,7 +36,14 @@ namespace Cmm.Tests
             Run();
         }
 
-        public void Dispose() => vm.CloseCommand.Execute(null);
+        public void Dispose()
+        {
+            vm.CloseCommand.Execute(null);
+            // The factory's record holds the controller: released now, not by Mono at domain unload.
+            VelbetorController.InitRecord();
+            GC.Collect();
+            GC.WaitForPendingFinalizers();
+        }
 
         void Run(double seconds = 120)
         {
