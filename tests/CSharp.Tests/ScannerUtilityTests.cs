@@ -41,6 +41,7 @@ namespace Cmm.Tests
             Assert.False(ScannerUtility.Controller.Connect("controller.invalid", 1));
             Assert.Null(ScannerUtility.Controller.ActiveController);
             controller.Terminate();
+            // The factory's record holds the controller: released now, not by Mono at domain unload.
             VelbetorController.InitRecord();
             GC.Collect();
             GC.WaitForPendingFinalizers();
