@@ -612,10 +612,9 @@ namespace BelveDor
             int nCount;
             String summary;
             TimeSpan timeSpan = DateTime.Now.Subtract(m_MotionEndTime);
-            // Reads m_GraphForm before the null check below, so closing the graph window while a
-            // test is running throws here on the next tick. The test counts as complete once the
+            // With the graph window closed nothing is read. The test counts as complete once the
             // graph holds at least the total sample count reported by the driver.
-            if (m_GraphForm.GetCount() >= Module1.Velbetor_Total_Sample_Count())
+            if (m_GraphForm != null && m_GraphForm.GetCount() >= Module1.Velbetor_Total_Sample_Count())
             {
                 FormTimer.Enabled = false;
                 // A zero count with the first flag set ends the run in the graph without adding
