@@ -21,11 +21,21 @@ namespace AxisTuner
         public int error;                        /* Axis error status */
         public int motion_error;                 /* Axis motion error status */
         public int skew_id;                      /* Skew Id */
+        public double m_dOldPosition;
+        public int m_nOldState;
+        public int m_nPrevAmpEnabled;
+        public int m_nLastAmpEnabled;
+        public double m_dMinOutput;
+        public double m_dMaxOutput;
+        public double m_dScaleNeedleMax;
+        public double m_dScaleNeedleMin;
+        public double m_dOffsetNeedleMax;
+        public double m_dOffsetNeedleMin;
     }
     ;
 
     /* Main form class */
-    public partial class AxisTunerForm : Form
+    public unsafe partial class AxisTunerForm : Form
     {
         /* Respond to user closing the application */
         private void OnOk(Object sender, EventArgs e)
@@ -595,7 +605,7 @@ namespace AxisTuner
             Module1.Velbetor_Get_Axis_Status(m_nSelectedAxis);
             unsafe
             {
-                DisbaleLimitsCheckBox.Checked = m_pbDisableLimits[m_nSelectedAxis] != 0 ? true : false;
+                DisbaleLimitsCheckBox.Checked = m_pbDisableLimits[m_nSelectedAxis] != false ? true : false;
             }
 
             /* support skew axes status */

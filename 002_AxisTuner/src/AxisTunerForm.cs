@@ -395,10 +395,8 @@ namespace AxisTuner
 				m_nSelectedAxisChannel = -1;
 				m_nSelectedAxisAuxChannel = -1;
 			
-				// Native block for 16 per-axis display states, with 104 bytes reserved for each;
-				// the loop below indexes it 0 to 15, so the byte count must grow with the axis
-				// count.
-				m_DisplayStates = (AxisDisplayState *)Module1.@new(16 * 104);
+				// Native block for 16 per-axis display states; the loop below indexes it 0 to 15.
+				m_DisplayStates = (AxisDisplayState *)Module1.@new((uint)(16 * sizeof(AxisDisplayState)));
 				// One byte per axis for the "limits disabled" flags, sized for 16 axes.
 				m_pbDisableLimits = (bool *)Module1.@new(16);
 				// 4*16*2 bytes is 128, room for 16 doubles of 8 bytes each: one positive limit per

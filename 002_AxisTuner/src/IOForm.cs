@@ -201,6 +201,47 @@ namespace AxisTuner
 
         }
 
+        /// <summary>
+        /// Takes the counts and value arrays the master keeps up to date, makes a button for each
+        /// input (shown only) and output (switches it), and one per axis for the drive enable.
+        /// </summary>
+        public unsafe void SetIo(int nNumAxes, int* pnDriveEnabled, int nIn, int* pnIn, int nOut, int* pnOut,
+            int nTtlIn, int* pnTtlIn, int nTtlOut, int* pnTtlOut, int nPicsIn, int* pnPicsIn, int nPicsOut, int* pnPicsOut, string[] AxisNames)
+        {
+            m_nNumAxes = nNumAxes; m_nDriveEnabled = pnDriveEnabled;
+            m_nNumDigitalInputs = nIn; m_pnInputValues = pnIn;
+            m_nNumDigitalOutputs = nOut; m_pnOutputValues = pnOut;
+            m_nNumTtlInputs = nTtlIn; m_pnTtlInputValues = pnTtlIn;
+            m_nNumTtlOutputs = nTtlOut; m_pnTtlOutputValues = pnTtlOut;
+            m_nNumPicsInputs = nPicsIn; m_pnPicsInputValues = pnPicsIn;
+            m_nNumPicsOutputs = nPicsOut; m_pnPicsOutputValues = pnPicsOut;
+            m_DigitalInputButtons = AddButtons(DigitalInputsGroupBox, nIn, -1, false, "DigitalInput");
+            m_DigitalOutputButtons = AddButtons(DigitalOutputsGroupBox, nOut, 0, true, "DigitalOutput");
+            m_TtlInputButtons = AddButtons(TtlInputsGroupBox, nTtlIn, -1, false, "TtlInput");
+            m_TtlOutputButtons = AddButtons(TtlOutputsGroupBox, nTtlOut, 1, true, "TtlOutput");
+            m_PicsInputButtons = AddButtons(PicsInputsGroupBox, nPicsIn, -1, false, "PicsInput");
+            m_PicsOutputButtons = AddButtons(PicsOutputsGroupBox, nPicsOut, 2, true, "PicsOutput");
+            m_DriveEnableButtons = AddButtons(DriveEnableGroupBox, nNumAxes, 3, true, "DriveEnable");
+            for (int i = 0; i < nNumAxes; i++)
+                m_DriveEnableButtons[i].SetText(AxisNames[i]);
+            LoadPrompts();
+            Update();
+        }
+
+        private IOButton[] AddButtons(GroupBox box, int nCount, short sType, bool bEnabled, string name)
+        {
+            IOButton[] buttons = new IOButton[nCount];
+            int nWidth = box.Width > 500 ? 50 : 25;
+            for (int i = 0; i < nCount; i++)
+            {
+                buttons[i] = new IOButton(i, sType, bEnabled, nWidth - 2, 22, 7f);
+                buttons[i].Location = new Point(8 + nWidth * (i % 16), 16 + 25 * (i / 16));
+                buttons[i].Name = name + i;
+                box.Controls.Add(buttons[i]);
+            }
+            return buttons;
+        }
+
         private void OnClosing(object sender, FormClosingEventArgs e)
         {
             m_Master.OnIoClosed();
