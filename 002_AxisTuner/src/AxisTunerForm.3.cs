@@ -130,6 +130,7 @@ namespace AxisTuner
                 }
                 m_AxisPos1s[i].Name = "MultiPosition1_" + i;
                 m_AxisPos2s[i].Name = "MultiPosition2_" + i;
+                m_MultiCurrentBoxes[i].Name = "MultiCurrent_" + i;
                 m_AxisCurrentPoss[i] = m_MultiCurrentBoxes[i];
                 AxisComboBox.Items.Add(m_AxisNames[i]);
             }

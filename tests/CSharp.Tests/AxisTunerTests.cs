@@ -10,6 +10,8 @@ namespace Cmm.Tests
 {
     public class AxisTunerTests
     {
+        [System.Runtime.InteropServices.DllImport("libn5api_wrapper")] static extern ushort Velbetor_Get_Power_Status();
+
         static T Field<T>(object o, string name)
         {
             return (T)o.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(o);
@@ -73,6 +75,138 @@ namespace Cmm.Tests
                 Assert.Equal("260.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
                 Assert.Equal(100, graph.GetYAxisMax(), 3);
             });
+        }
+
+        static string Text(Form form, string name) { return Ui.Find<TextBox>(form, name).Text; }
+
+        static bool Idle(AxisTunerForm form)
+        {
+            return Field<int>(form, "m_nFifoEmptyReads") == -1 && Ui.Find<Button>(form, "AutoSingleButton").Enabled;
+        }
+
+        [Fact]
+        public void MoveIsRefusedOutsideCloseLoop()
+        {
+            Run(form =>
+            {
+                var seen = Ui.Dialogs(() => Ui.Find<Button>(form, "AutoSingleButton").PerformClick());
+                Assert.Equal(new[] { "prepare move error: Axis not in close loop" }, seen);
+                Assert.Equal("Axis not in close loop", Text(form, "StatusTextBox"));
+                Assert.True(Ui.Find<Button>(form, "AutoSingleButton").Enabled);
+            }, false);
+        }
+
+        [Fact]
+        public void CycleReversesUntilStopped()
+        {
+            Run(form =>
+            {
+                Ui.Find<Button>(form, "AutoCycleButton").PerformClick();
+                TickUntil(form, () => Text(form, "PositionTextBox") == "260.0000");
+                TickUntil(form, () => Text(form, "TargetTextBox") == "240.0000");
+                Ui.Find<Button>(form, "AutoStopButton").PerformClick();
+                TickUntil(form, () => Idle(form));
+                Assert.NotEqual("240.0000", Text(form, "PositionTextBox"));
+            });
+        }
+
+        [Fact]
+        public void JogZeroResetAndDatum()
+        {
+            Run(form =>
+            {
+                Ui.Find<NumericUpDown>(form, "ManualSpeedNumericUpDown").Value = 50;
+                Call(form, "OnManualPlusMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
+                Thread.Sleep(100);
+                Call(form, "OnManulaPlusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
+                Call(form, "OnFormTimerTick");
+                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 254, 260);
+                Ui.Find<Button>(form, "ManualZeroButton").PerformClick();
+                Call(form, "OnFormTimerTick");
+                Assert.Equal("0.0000", Text(form, "PositionTextBox"));
+                Ui.Find<Button>(form, "ManualDatumButton").PerformClick();
+                Call(form, "OnFormTimerTick");
+                Assert.Equal("Found", Text(form, "RefMarkTextBox"));
+                Assert.Equal("0.0000", Text(form, "TargetTextBox"));
+            });
+        }
+
+        [Fact]
+        public void ForceMovesAxisInOpenLoop()
+        {
+            Run(form =>
+            {
+                Ui.Find<ComboBox>(form, "ForceTypeComboBox").SelectedIndex = 1;
+                Ui.Find<NumericUpDown>(form, "ForceBoxNumericUpDown").Value = 50;
+                Call(form, "OnForceMinusMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
+                Thread.Sleep(100);
+                Call(form, "OnForceMinusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
+                Call(form, "OnFormTimerTick");
+                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 240, 246);
+            }, false);
+        }
+
+        [Fact]
+        public void LimitsRefuseTargetUntilDisabled()
+        {
+            Run(form =>
+            {
+                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 600;
+                var seen = Ui.Dialogs(() => Ui.Find<Button>(form, "AutoSingleButton").PerformClick());
+                Assert.Equal(new[] { "prepare move error: Target outside the axis limits" }, seen);
+                Ui.Find<CheckBox>(form, "DisbaleLimitsCheckBox").Checked = true;
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                Assert.True(Ui.Find<Button>(form, "AutoStopButton").Enabled);
+            });
+        }
+
+        [Fact]
+        public void MultiAxisMoveTracesAndAggregates()
+        {
+            Run(form =>
+            {
+                Ui.Find<Button>(form, "AxisLoopButton1").PerformClick();
+                Ui.Find<CheckBox>(form, "AxisCheckBox1").Checked = true;
+                Assert.True(Ui.Find<GroupBox>(form, "MultiGroupBox").Visible);
+                Ui.Find<NumericUpDown>(form, "MultiPosition1_0").Value = 240;
+                Ui.Find<NumericUpDown>(form, "MultiPosition2_0").Value = 260;
+                Ui.Find<NumericUpDown>(form, "MultiPosition1_1").Value = 200;
+                Ui.Find<NumericUpDown>(form, "MultiPosition2_1").Value = 170;
+                Ui.Find<Button>(form, "GraphButton").PerformClick();
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                TickUntil(form, () => Idle(form));
+                Assert.Equal("170.0000", Text(form, "MultiCurrent_1"));
+                var graph = Field<GraphForm>(form, "m_GraphForm");
+                Ui.Find<ComboBox>(graph, "AxisComboBox").SelectedIndex = 2;   // All
+                Assert.Equal(100 * Math.Sqrt(2), graph.GetYAxisMax(), 3);
+            });
+        }
+
+        [Fact]
+        public void IoWindowSetsOutputsAndDriveEnable()
+        {
+            Run(form =>
+            {
+                Ui.Find<Button>(form, "DisplayIOButton").PerformClick();
+                var io = Field<IOForm>(form, "m_IoForm");
+                Ui.Find<Button>(io, "DigitalOutput3").PerformClick();
+                Call(form, "OnFormTimerTick");
+                Assert.True(Ui.Find<IOButton>(io, "DigitalInput3").GetState());
+                Ui.Find<Button>(io, "DriveEnable0").PerformClick();
+                Call(form, "OnFormTimerTick");
+                Assert.False(Ui.Find<AxisButton>(form, "AxisLoopButton0").GetState());
+            });
+        }
+
+        [Fact]
+        public void VersionInfoAndClose()
+        {
+            var form = Ui.Show(new AxisTunerForm());
+            var seen = Ui.Dialogs(() => Ui.Find<Button>(form, "DriverInfoButton").PerformClick());
+            Assert.Equal(new[] { "Version Info: Velbetor controller simulation 1.0 (stand-in)" }, seen);
+            Ui.Find<Button>(form, "OKButton").PerformClick();
+            Assert.True(form.IsDisposed);
+            Assert.Equal(0, Velbetor_Get_Power_Status());
         }
     }
 }
