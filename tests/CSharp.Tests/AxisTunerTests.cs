@@ -77,6 +77,8 @@ namespace Cmm.Tests
             });
         }
 
+        static System.Collections.Generic.IEnumerable<Control> All(Control c) { return c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(All(x))); }
+
         static string Text(Form form, string name) { return Ui.Find<TextBox>(form, name).Text; }
 
         static bool Idle(AxisTunerForm form)
@@ -207,6 +209,56 @@ namespace Cmm.Tests
             Ui.Find<Button>(form, "OKButton").PerformClick();
             Assert.True(form.IsDisposed);
             Assert.Equal(0, Velbetor_Get_Power_Status());
+        }
+
+        [Fact]
+        public void ProbeMoveStopsAtPartSurface()
+        {
+            Run(form =>
+            {
+                Ui.Find<CheckBox>(form, "ProbeEnableCheckBox").Checked = true;
+                Ui.Find<NumericUpDown>(form, "ProbeSpeedNumericUpDown").Value = 50;
+                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 300;
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                TickUntil(form, () => Idle(form));
+                Assert.Equal("270.0000", Text(form, "PositionTextBox"));
+                Assert.Equal(System.Drawing.Color.Red, Ui.Find<TextBox>(form, "IOTextBox3").BackColor);
+            });
+        }
+
+        [Fact]
+        public void GraphPlotsAgainstPositionAndZooms()
+        {
+            Run(form =>
+            {
+                Ui.Find<Button>(form, "GraphButton").PerformClick();
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                TickUntil(form, () => Idle(form));
+                var graph = Field<GraphForm>(form, "m_GraphForm");
+                Ui.Find<ComboBox>(graph, "Option4ComboBox").SelectedIndex = 1;
+                Assert.Equal(250, Field<double>(graph, "m_dPosMin"), 0);
+                Assert.Equal(260, Field<double>(graph, "m_dPosMax"), 0);
+                Ui.Find<ComboBox>(graph, "Option4IntervalComboBox").SelectedIndex = 2;   // zoom 5
+                Assert.True(Ui.Find<HScrollBar>(graph, "hScrollBar").Enabled);
+                Assert.Equal(80, graph.GetScrollMax(), 6);   // 20 scroll units a window, 5 windows
+            });
+        }
+
+        [Fact]
+        public void CalibrationFileIsLoaded()
+        {
+            string file = System.IO.Path.GetTempFileName();
+            System.IO.File.WriteAllText(file, "0 2.001\n90 2.002\n");
+            Run(form =>
+            {
+                Ui.Find<CheckBox>(form, "ProbeEnableCheckBox").Checked = true;
+                Ui.Dialogs(() => Ui.Find<Button>(form, "SelectCalibrationButton").PerformClick(), dialog =>
+                {
+                    All(dialog).OfType<ComboBox>().Single(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = file;
+                    All(dialog).OfType<Button>().Single(b => b.Text == "Open").PerformClick();
+                });
+                Assert.Equal(System.IO.Path.GetFileName(file), Ui.Find<Label>(form, "CalibrationFileLabel").Text);
+            });
         }
     }
 }
