@@ -231,7 +231,7 @@ namespace AxisTuner
         private IOButton[] AddButtons(GroupBox box, int nCount, short sType, bool bEnabled, string name)
         {
             IOButton[] buttons = new IOButton[nCount];
-            int nWidth = box.Width > 500 ? 50 : 25;
+            int nWidth = box.Width > 500 || nCount <= 8 ? 50 : 25;
             for (int i = 0; i < nCount; i++)
             {
                 buttons[i] = new IOButton(i, sType, bEnabled, nWidth - 2, 22, 7f);

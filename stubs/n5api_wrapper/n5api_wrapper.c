@@ -139,13 +139,14 @@ static void advance(void)
 {
     double t = now_ms(), dt = t - last_ms;
     if (last_ms == 0) { last_ms = t; return; }
-    if (dt > 100) collisions++;   /* updates the servo loop could not keep up with */
     if (dt > 5000) dt = 5000;
     int n = (int)dt;
     for (int k = 0; k < n; k++) {
         double t0 = now_ms();
         step(0.001);
-        if ((now_ms() - t0) * 1000 > max_time_us) max_time_us = (now_ms() - t0) * 1000;
+        double us = (now_ms() - t0) * 1000;
+        if (us > max_time_us) max_time_us = us;
+        if (us > 1000) collisions++;   /* an update still running when the next was due */
     }
     last_ms += n;
 }

@@ -50,7 +50,7 @@ namespace Cmm.Tests
         }
 
         [Fact]
-        public void StartShowsPowerAxesAndInterruptStatistics()
+        public void StartShowsPowerAxesInterruptStatisticsAndAxisChannels()
         {
             Run(form =>
             {
@@ -59,6 +59,9 @@ namespace Cmm.Tests
                 Assert.Equal(new[] { "X", "Y", "Z" }, Ui.Find<ComboBox>(form, "AxisComboBox").Items.Cast<string>());
                 Assert.Equal("0", Ui.Find<TextBox>(form, "CollisionsTextBox").Text);
                 Assert.Equal("250.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
+                Assert.False(Ui.Find<Label>(form, "AuxIOLabel").Enabled);
+                Ui.Find<ComboBox>(form, "AxisComboBox").SelectedIndex = 1;   // Y has an aux channel
+                Assert.True(Ui.Find<Label>(form, "AuxIOLabel").Enabled);
             }, false);
         }
 
