@@ -59,7 +59,7 @@ namespace AxisTuner
                 {
                     g.DrawLine(pen, m_lxoffset - 3, coords[i], right, coords[i]);
                     string text = vals[i].ToString("G4");
-                    g.DrawString(text, font, Brushes.White, m_lxoffset - 4 - g.MeasureString(text, font).Width, coords[i] - m_nVerticalTextVerticalOffset);
+                    g.DrawString(text, font, Brushes.White, m_lxoffset - (float)ScaledOffsetFromData(), coords[i] - m_nVerticalTextVerticalOffset);
                 }
                 n = Ticks(vals, coords, x0, x1, m_lxoffset, right);
                 for (int i = 0; i <= n; i++)

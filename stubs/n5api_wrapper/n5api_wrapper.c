@@ -26,7 +26,7 @@ typedef struct {
     char name[16];
     int channel, aux_channel, close_loop, drive_en, limits_off, datumed, at_target, err;
     double min, max, count, offset;      /* counts per mm, zero offset */
-    double model, act, vel, maxlag, target, speed, jog, force;
+    double model, act, vel, avel, maxlag, target, speed, jog, force;
     double seg[2]; int nseg;             /* queued targets of the current move */
     int probing; double surface; int probed;
 } axis_t;
@@ -107,8 +107,10 @@ static void step(double dt)
             }
         }
         a->vel = v;
-        /* the actual position lags the model by 2 ms of travel */
-        a->act = a->model - v * 0.002;
+        /* the actual position follows the model with a 5 ms time constant */
+        double prev = a->act;
+        a->act += (a->model - a->act) * (1 - exp(-dt / 0.005));
+        a->avel = (a->act - prev) / dt;
         if (fabs(a->model - a->act) > a->maxlag) a->maxlag = fabs(a->model - a->act);
     }
     if (fifo_on && fifo_count < FIFO_MAX) {
@@ -123,10 +125,11 @@ static void step(double dt)
                 case 1: val = a->act - a->offset; break;
                 case 2: case 3: val = a->model - a->offset; break;
                 case 4: val = a->model - a->act; break;
-                case 5: case 6: case 13: val = a->vel; break;
-                case 7: val = a->vel * 10; break;            /* analog output, mV */
+                case 5: val = a->avel; break;
+                case 6: case 13: val = a->vel; break;
+                case 7: val = a->avel * 10; break;           /* analog output, mV */
                 case 11: val = a->act - a->offset + 0.001; break;
-                case 12: val = a->vel; break;
+                case 12: val = a->avel; break;
                 case 101: val = 5; break; case 102: val = 20; break; case 103: val = 50; break;
                 }
                 s[g * 5 + 1 + j] = val;
@@ -195,7 +198,7 @@ int Velbetor_Get_Axis_Status_Servo_Enable_Ack(int i) { return valid(i) ? ax[i].c
 unsigned short Velbetor_Get_Axis_Status_SkewId(int i) { return 0; }
 int Velbetor_Get_Axis_Status_Datumed(int i) { return valid(i) ? ax[i].datumed : 0; }
 double Velbetor_Get_Axis_Position(int i) { advance(); return valid(i) ? ax[i].act - ax[i].offset : 0; }
-double Velbetor_Get_Axis_Velocity(int i) { return valid(i) ? ax[i].vel : 0; }
+double Velbetor_Get_Axis_Velocity(int i) { return valid(i) ? ax[i].avel : 0; }
 double Velbetor_Get_Axis_Target(int i) { return valid(i) ? (ax[i].nseg ? ax[i].seg[ax[i].nseg - 1] : ax[i].model) - ax[i].offset : 0; }
 double Velbetor_Get_Axis_Lag(int i) { return valid(i) ? ax[i].model - ax[i].act : 0; }
 double Velbetor_Get_Axis_Max_Lag(int i) { return valid(i) ? ax[i].maxlag : 0; }
@@ -277,7 +280,7 @@ void LoopState(int state, int i) { if (valid(i)) { advance(); ax[i].close_loop =
 void Velbetor_Jog_Axis(int i, double speed) { if (valid(i)) { advance(); ax[i].jog = speed; ax[i].nseg = 0; ax[i].at_target = 1; } }
 /* type 0: mV of drive output (0.1 mm/s per mV), 1: speed in mm/s; works in open loop too */
 void Velbetor_Force_Axis(int i, int type, double value) { if (valid(i)) { advance(); ax[i].force = type == 0 ? value * 0.1 : value; } }
-void Velbetor_Zero_Axis(int i) { if (valid(i)) { advance(); ax[i].offset = ax[i].act; } }
+void Velbetor_Zero_Axis(int i) { if (valid(i)) { advance(); ax[i].offset = ax[i].model; } }
 int Velbetor_Datum_Axis(int i)
 {
     if (!valid(i)) return -1;

@@ -124,6 +124,7 @@ namespace Cmm.Tests
                 Call(form, "OnManualPlusMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
                 Thread.Sleep(100);
                 Call(form, "OnManulaPlusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
+                Thread.Sleep(100);
                 Call(form, "OnFormTimerTick");
                 Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 254, 260);
                 Ui.Find<Button>(form, "ManualZeroButton").PerformClick();
