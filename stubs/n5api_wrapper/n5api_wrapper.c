@@ -157,7 +157,13 @@ static void advance(void)
 static int valid(int i) { return opened && i >= 0 && i < nax; }
 
 /* ---- controller ---- */
-short Velbetor_open_control(void) { load_config(); opened = nax > 0; last_ms = 0; advance(); return opened ? 0 : -1; }
+short Velbetor_open_control(void)
+{
+    load_config();   /* opening initialises the axes and switches every output off */
+    memset(sys_out, 0, sizeof sys_out); memset(ttl_out, 0, sizeof ttl_out); memset(pics_out, 0, sizeof pics_out);
+    opened = nax > 0; last_ms = 0; advance();
+    return opened ? 0 : -1;
+}
 void Velbetor_close_control(void) { opened = 0; fifo_on = 0; }
 void Velbetor_Reset_Motion(void)
 {
@@ -174,7 +180,8 @@ short Velbetor_Get_Num_Pics_Inputs(void) { return NPICS_IN; }
 short Velbetor_Get_Num_Pics_Outputs(void) { return NPICS_OUT; }
 int Velbetor_Get_Num_Axis_Digital_Inputs(void) { return NAXIN; }
 char *Velbetor_Get_Version(void) { return strdup("Velbetor controller simulation 1.0 (stand-in)"); }
-unsigned short Velbetor_Get_Power_Status(void) { return opened ? 4 : 0; }
+/* 0 supply off (controller closed), 1 emergency stop (PICS STOP output set), 4 machine on */
+unsigned short Velbetor_Get_Power_Status(void) { return !opened ? 0 : pics_out[0] ? 1 : 4; }
 int Velbetor_Get_Collisions(void) { advance(); return collisions; }
 /* the longest servo update so far, in whole microseconds */
 int Velbetor_Get_Max_Time(void) { return (int)ceil(max_time_us); }
@@ -273,7 +280,13 @@ int Velbetor_Get_Pics_Digital_Input(unsigned short n)
 int Velbetor_Get_Pics_Digital_Output(unsigned short n) { return n < NPICS_OUT ? pics_out[n] : 0; }
 void Velbetor_Set_System_Digital_Output(unsigned short n, unsigned short v) { if (n < NIN) sys_out[n] = v != 0; }
 void Velbetor_Set_Ttl_Digital_Output(unsigned short n, unsigned short v) { if (n < NTTL) ttl_out[n] = v != 0; }
-void Velbetor_Set_Pics_Digital_Output(unsigned short n, unsigned short v) { if (n < NPICS_OUT) pics_out[n] = v != 0; }
+void Velbetor_Reset_Motion(void);
+/* Setting STOP (output 0) is an emergency stop: every axis stops where it is. */
+void Velbetor_Set_Pics_Digital_Output(unsigned short n, unsigned short v)
+{
+    if (n < NPICS_OUT) pics_out[n] = v != 0;
+    if (n == 0 && v) Velbetor_Reset_Motion();
+}
 
 /* ---- axis commands ---- */
 void LoopState(int state, int i) { if (valid(i)) { advance(); ax[i].close_loop = state && ax[i].drive_en; } }

@@ -189,7 +189,7 @@ namespace Cmm.Tests
         }
 
         [Fact]
-        public void IoWindowSetsOutputsAndDriveEnable()
+        public void IoWindowSetsOutputsDriveEnableAndStop()
         {
             Run(form =>
             {
@@ -201,6 +201,9 @@ namespace Cmm.Tests
                 Ui.Find<Button>(io, "DriveEnable0").PerformClick();
                 Call(form, "OnFormTimerTick");
                 Assert.False(Ui.Find<AxisButton>(form, "AxisLoopButton0").GetState());
+                Ui.Find<Button>(io, "PicsOutput0").PerformClick();   // STOP
+                Call(form, "OnFormTimerTick");
+                Assert.Equal("Emergency stop", Ui.Find<Label>(form, "MachineStatusLabel").Text);
             });
         }
 
