@@ -228,6 +228,7 @@ uint16_t *Velbetor_Get_Error_String(short code)
     case -20: t = "Target outside the axis limits"; break;
     case -21: t = "Axis limit reached"; break;
     case -30: t = "No move prepared"; break;
+    case -40: t = "Calibration file holds no data"; break;
     default: snprintf(s, sizeof s, "Error %d", code); t = s;
     }
     int i;
@@ -307,7 +308,8 @@ int Velbetor_Datum_Axis(int i)
 void Velbetor_Reset_Axis(int i) { if (valid(i)) { advance(); ax[i].err = 0; ax[i].probed = 0; motion_err = 0; } }
 void Velbetor_Disable_Limits(int i, int off) { if (valid(i)) ax[i].limits_off = off != 0; }
 void Velbetor_Set_Direction(int d) { dir = d; }
-/* A probe calibration file holds one "direction radius" pair a line; returns the pairs read. */
+/* A probe calibration file holds one "direction radius" pair a line; returns the pairs read,
+ * -1 for a file that cannot be read, -40 for one without pairs. */
 int Velbetor_Load_Probe_Calibration(const char *path)
 {
     FILE *f = fopen(path, "r");
@@ -317,6 +319,7 @@ int Velbetor_Load_Probe_Calibration(const char *path)
     char line[256];
     while (fgets(line, sizeof line, f)) if (sscanf(line, "%lf %lf", &a, &b) == 2) n++;
     fclose(f);
+    if (n == 0) return -40;
     calib_count = n;
     return n;
 }
