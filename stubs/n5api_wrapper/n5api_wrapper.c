@@ -1,10 +1,11 @@
 /* Stand-in for the controller's Velbetor_* API library (libn5api_wrapper, called by 002
  * AxisTuner's Module1 and _libn5api_wrapperPINVOKE). A simulated machine whose axes come from
- * %windir%\axis.cfg (name, channel, scale, min, max): axes move toward their targets at the
- * commanded speed (moves between two positions, one-way, incremental, probing against a part
- * surface midway), jog, force, datum, zero, close loop and drive enable, soft limits that can be
- * disabled, axis limit/home/probe inputs, loop-back system/TTL/PICS digital I/O, and a trace FIFO
- * sampled every 1 ms update while it is enabled. Also the icon calls, made through libgdiplus. */
+ * %windir%\axis.cfg (name, channel, scale, min, max, datum_posn, position): axes move toward
+ * their targets at the commanded speed (moves between two positions, one-way, incremental,
+ * probing against a part surface midway), jog, force, datum, zero, close loop and drive enable,
+ * soft limits that can be disabled, axis encoder/mark/probe/limit inputs, loop-back
+ * system/TTL/PICS digital I/O, and a trace FIFO sampled every 1 ms update while it is enabled.
+ * Also the icon calls, made through libgdiplus. */
 #include <dlfcn.h>
 #include <math.h>
 #include <stdint.h>
@@ -24,8 +25,8 @@
 
 typedef struct {
     char name[16];
-    int channel, aux_channel, close_loop, drive_en, limits_off, datumed, at_target, err;
-    double min, max, count, offset;      /* counts per mm, zero offset */
+    int placed, channel, aux_channel, close_loop, drive_en, limits_off, datumed, at_target, err;
+    double min, max, datum, count, offset;      /* datum position, counts per mm, zero offset */
     double model, act, vel, avel, maxlag, target, speed, jog, force;
     double seg[2]; int nseg;             /* queued targets of the current move */
     int probing; double surface; int probed;
@@ -58,7 +59,7 @@ static void load_config(void)
     FILE *f = fopen(path, "r");
     if (!f) return;
     while (fgets(line, sizeof line, f)) {
-        if (sscanf(line, " %15[^.;].%31[a-z] = %lf", name, key, &v) != 3) continue;
+        if (sscanf(line, " %15[^.;].%31[a-z_] = %lf", name, key, &v) != 3) continue;
         int i;
         for (i = 0; i < nax && strcmp(ax[i].name, name); i++) ;
         if (i == nax) {
@@ -73,14 +74,16 @@ static void load_config(void)
         else if (!strcmp(key, "scale") && v > 0) ax[i].count = 1 / v;
         else if (!strcmp(key, "min")) ax[i].min = v;
         else if (!strcmp(key, "max")) ax[i].max = v;
+        else if (!strcmp(key, "datum_posn")) ax[i].datum = v;
+        else if (!strcmp(key, "position")) { ax[i].model = ax[i].act = v; ax[i].placed = 1; }
     }
     fclose(f);
-    for (int i = 0; i < nax; i++) ax[i].model = ax[i].act = (ax[i].min + ax[i].max) / 2;
+    for (int i = 0; i < nax; i++) if (!ax[i].placed) ax[i].model = ax[i].act = (ax[i].min + ax[i].max) / 2;
     /* A second encoder on the second axis serves as its aux channel. */
     if (nax > 1) ax[1].aux_channel = nax;
 }
 
-static double datum_pos(axis_t *a) { return a->min > 0 ? a->min : a->max < 0 ? a->max : 0; }
+static double datum_pos(axis_t *a) { return a->datum; }
 static int in_limits(axis_t *a, double p) { return a->limits_off || (p >= a->min && p <= a->max); }
 
 /* One 1 ms servo update of every axis. */

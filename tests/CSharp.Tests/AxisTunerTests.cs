@@ -33,7 +33,7 @@ namespace Cmm.Tests
             Assert.True(done());
         }
 
-        // Starts the tuner (X selected, positions 240 and 260, speed 100), runs the test, closes
+        // Starts the tuner (X at 120 selected, positions 110 and 130, speed 100), runs the test, closes
         // it (Close disposes the form).
         static void Run(Action<AxisTunerForm> test, bool closeLoop = true)
         {
@@ -41,8 +41,8 @@ namespace Cmm.Tests
             try
             {
                 if (closeLoop) Ui.Find<Button>(form, "AxisLoopButton0").PerformClick();
-                Ui.Find<NumericUpDown>(form, "AutoPosition1NumericUpDown").Value = 240;
-                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 260;
+                Ui.Find<NumericUpDown>(form, "AutoPosition1NumericUpDown").Value = 110;
+                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 130;
                 Ui.Find<NumericUpDown>(form, "AutoSpeedNumericUpDown").Value = 100;
                 test(form);
             }
@@ -58,7 +58,7 @@ namespace Cmm.Tests
                 Assert.Equal("Machine on", Ui.Find<Label>(form, "MachineStatusLabel").Text);
                 Assert.Equal(new[] { "X", "Y", "Z" }, Ui.Find<ComboBox>(form, "AxisComboBox").Items.Cast<string>());
                 Assert.Equal("0", Ui.Find<TextBox>(form, "CollisionsTextBox").Text);
-                Assert.Equal("250.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
+                Assert.Equal("120.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
                 Assert.False(Ui.Find<Label>(form, "AuxIOLabel").Enabled);
                 Ui.Find<ComboBox>(form, "AxisComboBox").SelectedIndex = 1;   // Y has an aux channel
                 Assert.True(Ui.Find<Label>(form, "AuxIOLabel").Enabled);
@@ -75,7 +75,7 @@ namespace Cmm.Tests
                 Assert.False(Ui.Find<Button>(form, "AutoSingleButton").Enabled);
                 var graph = Field<GraphForm>(form, "m_GraphForm");
                 TickUntil(form, () => Field<int>(form, "m_nFifoEmptyReads") == -1 && Ui.Find<Button>(form, "AutoSingleButton").Enabled);
-                Assert.Equal("260.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
+                Assert.Equal("130.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
                 Assert.Equal(100, graph.GetYAxisMax(), 3);
             });
         }
@@ -107,11 +107,11 @@ namespace Cmm.Tests
             Run(form =>
             {
                 Ui.Find<Button>(form, "AutoCycleButton").PerformClick();
-                TickUntil(form, () => Text(form, "PositionTextBox") == "260.0000");
-                TickUntil(form, () => Text(form, "TargetTextBox") == "240.0000");
+                TickUntil(form, () => Text(form, "PositionTextBox") == "130.0000");
+                TickUntil(form, () => Text(form, "TargetTextBox") == "110.0000");
                 Ui.Find<Button>(form, "AutoStopButton").PerformClick();
                 TickUntil(form, () => Idle(form));
-                Assert.NotEqual("240.0000", Text(form, "PositionTextBox"));
+                Assert.NotEqual("110.0000", Text(form, "PositionTextBox"));
             });
         }
 
@@ -126,7 +126,7 @@ namespace Cmm.Tests
                 Call(form, "OnManulaPlusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
                 Thread.Sleep(100);
                 Call(form, "OnFormTimerTick");
-                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 254, 260);
+                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 124, 130);
                 Ui.Find<Button>(form, "ManualZeroButton").PerformClick();
                 Call(form, "OnFormTimerTick");
                 Assert.Equal("0.0000", Text(form, "PositionTextBox"));
@@ -148,7 +148,7 @@ namespace Cmm.Tests
                 Thread.Sleep(100);
                 Call(form, "OnForceMinusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
                 Call(form, "OnFormTimerTick");
-                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 240, 246);
+                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 110, 116);
             }, false);
         }
 
@@ -174,8 +174,8 @@ namespace Cmm.Tests
                 Ui.Find<Button>(form, "AxisLoopButton1").PerformClick();
                 Ui.Find<CheckBox>(form, "AxisCheckBox1").Checked = true;
                 Assert.True(Ui.Find<GroupBox>(form, "MultiGroupBox").Visible);
-                Ui.Find<NumericUpDown>(form, "MultiPosition1_0").Value = 240;
-                Ui.Find<NumericUpDown>(form, "MultiPosition2_0").Value = 260;
+                Ui.Find<NumericUpDown>(form, "MultiPosition1_0").Value = 110;
+                Ui.Find<NumericUpDown>(form, "MultiPosition2_0").Value = 130;
                 Ui.Find<NumericUpDown>(form, "MultiPosition1_1").Value = 200;
                 Ui.Find<NumericUpDown>(form, "MultiPosition2_1").Value = 170;
                 Ui.Find<Button>(form, "GraphButton").PerformClick();
@@ -225,10 +225,10 @@ namespace Cmm.Tests
             {
                 Ui.Find<CheckBox>(form, "ProbeEnableCheckBox").Checked = true;
                 Ui.Find<NumericUpDown>(form, "ProbeSpeedNumericUpDown").Value = 50;
-                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 300;
+                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 150;
                 Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
                 TickUntil(form, () => Idle(form));
-                Assert.Equal("270.0000", Text(form, "PositionTextBox"));
+                Assert.Equal("130.0000", Text(form, "PositionTextBox"));
                 Assert.Equal(System.Drawing.Color.Red, Ui.Find<TextBox>(form, "IOTextBox3").BackColor);
             });
         }
@@ -243,8 +243,8 @@ namespace Cmm.Tests
                 TickUntil(form, () => Idle(form));
                 var graph = Field<GraphForm>(form, "m_GraphForm");
                 Ui.Find<ComboBox>(graph, "Option4ComboBox").SelectedIndex = 1;
-                Assert.Equal(250, Field<double>(graph, "m_dPosMin"), 0);
-                Assert.Equal(260, Field<double>(graph, "m_dPosMax"), 0);
+                Assert.Equal(120, Field<double>(graph, "m_dPosMin"), 0);
+                Assert.Equal(130, Field<double>(graph, "m_dPosMax"), 0);
                 Ui.Find<ComboBox>(graph, "Option4IntervalComboBox").SelectedIndex = 2;   // zoom 5
                 Assert.True(Ui.Find<HScrollBar>(graph, "hScrollBar").Enabled);
                 Assert.Equal(80, graph.GetScrollMax(), 6);   // 20 scroll units a window, 5 windows
