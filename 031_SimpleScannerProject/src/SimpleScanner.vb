@@ -16,6 +16,10 @@ Imports BribeDor
 	Private TeachState As Short
 	Private ScanState As Short
 	Private ResetRequired As Boolean
+	' Teach point count and the motion handle a scan step waits for (set when its MoveComplete comes); kept across timer ticks.
+	Private PtCnt As Short
+	Private WaitHandle As Short
+	Private WaitFlag As Boolean
 	
 	Private ScanCircleXYReadyFlag As Boolean
 	Private ScanCircleYZReadyFlag As Boolean

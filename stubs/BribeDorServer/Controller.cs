@@ -1,7 +1,7 @@
 // Stands in for the controller's COM class ClassControllerClass (CLSID 1B6BCBC9-…): the program
 // creates it with new ClassControllerClass() through stubs/ole32; it owns the simulated machine
 // (Machine.cs) and hands out the axis, motion, probe, joystick, probe-head and user-display
-// objects. Subsystems no program here drives yet (IO, scanner, rotary table, tool changer,
+// objects and the scanner (Scanner.cs). Subsystems no program here drives yet (IO, rotary table, tool changer,
 // coordinate systems) are null until a part that uses them adds their class.
 using System;
 using System.Linq;
@@ -107,7 +107,8 @@ namespace BribeDorServer
         public ClassJoystick Joystick => joystick;
         public ClassProbeHeadController ProbeHeadController => probeHead;
         public ClassRotaryTable RotaryTable => null;
-        public ClassScanner Scanner => null;
+        BribeDorServer.Scanner scanner;
+        public ClassScanner Scanner => scanner ?? (scanner = new BribeDorServer.Scanner(Machine));
         public ClassIO IO => null;
         public ClassUserDisplay UserDisplay => userDisplay;
         public ClassTools Tools => null;

@@ -44,6 +44,7 @@ namespace BribeDorServer
         public bool Backoff;         // leaves the surface after a trigger: no contact check
         public int DatumAxes;        // axes homed when it ends
         public int JogAxis = -1;
+        public Action Done;          // called when the path has been run to its end (scan data points)
 
         public static Segment Line(Vec a, Vec b) => Make(t => a + (b - a) * t);
 
@@ -194,7 +195,7 @@ namespace BribeDorServer
         }
 
         public static bool InPart(Vec p) =>
-            p.X > PartMin.X && p.X < PartMax.X && p.Y > PartMin.Y && p.Y < PartMax.Y && p.Z > PartMin.Z && p.Z < PartMax.Z;
+            p.X > PartMin.X && p.X < PartMax.X && p.Y > PartMin.Y && p.Y < PartMax.Y && p.Z > PartMin.Z && p.Z < PartMax.Z && !Bore.InAny(p);
 
         /// <summary>The first t in (t0, t1] where the probe tip enters the part, or null.</summary>
         double? Contact(Segment s, double t0, double t1)
@@ -220,6 +221,7 @@ namespace BribeDorServer
         /// <summary>The outward normal of the part face nearest to p.</summary>
         public static Vec FaceNormal(Vec p)
         {
+            if (Bore.NormalAt(p) is Vec bore) return bore;
             double[] d = { p.X - PartMin.X, PartMax.X - p.X, p.Y - PartMin.Y, PartMax.Y - p.Y, p.Z - PartMin.Z, PartMax.Z - p.Z };
             int f = Array.IndexOf(d, d.Min());
             var n = new Vec();
@@ -251,6 +253,7 @@ namespace BribeDorServer
         {
             Segments.RemoveAt(0);
             segT = 0;
+            s.Done?.Invoke();
             for (int i = 0; i < Axes.Count; i++)
                 if ((s.DatumAxes & 1 << i) != 0)
                     Axes[i].Homed = true;
