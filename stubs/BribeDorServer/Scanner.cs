@@ -66,6 +66,9 @@ namespace BribeDorServer
             Vec n = new Vec(iv, jv, kv), p = new Vec(x, y, z);
             if (n.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
             n = n.Unit;
+            // The probe comes from the side of the point that is free of the part (the programs here
+            // give the vector as the surface normal or as the direction of travel).
+            if (Machine.InPart(p + n * m.DistanceApproach) && !Machine.InPart(p - n * m.DistanceApproach)) n = n * -1;
             // Approach to DistanceApproach off the point, then search along -n up to MakeContactTolerance past it.
             Vec start = p + n * m.DistanceApproach, end = p - n * m.MakeContactTolerance;
             Segment approach = Segment.Line(m.QueueEnd, start - m.ProbeOffset);
@@ -181,8 +184,13 @@ namespace BribeDorServer
                 // Land on the end when it lies within this step.
                 double step = Interval;
                 if (!wasIn && EndType == ScanUnknownEndTypes.ScanUnknownEndSphereType && (s - e).Length < step) step = Math.Max((s - e).Length, 1e-3);
-                if (!wasIn && EndType == ScanUnknownEndTypes.ScanUnknownEndPlaneType && tangent.Dot(axis) > 1e-6 && -side(s) / tangent.Dot(axis) < step) step = Math.Max(-side(s) / tangent.Dot(axis), 1e-3);
                 Vec? next = Walk(s, nn, tangent, step);
+                if (next != null && !wasIn && EndType == ScanUnknownEndTypes.ScanUnknownEndPlaneType && side(next.Value) >= 0)
+                    for (double lo = 0, hi = step, k = 0; k < 30; k++)
+                    {
+                        Vec? q = Walk(s, nn, tangent, step = (lo + hi) / 2);
+                        if (q != null && side(q.Value) >= 0) { hi = step; next = q; } else lo = step;
+                    }
                 if (next == null) return QueueScan(Handle, MoveComplete, points, true);
                 var p = Point(next.Value);
                 bool isIn = inside(p.s) || EndType == ScanUnknownEndTypes.ScanUnknownEndCylinderType && CrossesLine(s, p.s, e, axis, radius);
@@ -338,11 +346,13 @@ namespace BribeDorServer
                 return ControllerErrorCodes.motionOk;
             }
             string path = FilePath(CalibrationFilePath, CalibrationFileName);
-            if (!File.Exists(path)) return ControllerErrorCodes.ControllerScanCalibrationFileIoFailed;
+            // Codes of the motion range: 031 puts this result in Err.Number, which Mono's VB runtime
+            // refuses for numbers above 65535 (the Controller… codes).
+            if (!File.Exists(path)) return ControllerErrorCodes.motionConfigFileNotOpened;
             string tip = File.ReadAllLines(path).Select(l => l.Split('=')).Where(f => f.Length == 2 && f[0].Trim() == "tip_diameter")
                 .Select(f => f[1].Trim()).FirstOrDefault();
             if (!double.TryParse(tip, NumberStyles.Float, CultureInfo.InvariantCulture, out double diameter))
-                return ControllerErrorCodes.ControllerScanNotCalibrated;
+                return ControllerErrorCodes.motionIllegalConfigParameter;
             tipRadius = diameter / 2;
             SelectedCalibrationFile = path;
             return ControllerErrorCodes.motionOk;
