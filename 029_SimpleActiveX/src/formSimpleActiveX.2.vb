@@ -76,7 +76,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Dig output checkbox event handler - Sets digital output according to checkbox status
-    Private Sub checkDigOutput_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub checkDigOutput_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles checkDigOutput.CheckStateChanged
         Dim index As Short = checkDigOutput.GetIndex(eventSender)
         ' The checkbox's array index is used as the output number, so checkbox n drives output n
         ' of the Misc I/O system.
@@ -84,7 +84,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Enable axes check box event handler - Enables/Disables axes
-    Private Sub checkEnableAxes_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub checkEnableAxes_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles checkEnableAxes.CheckStateChanged
         Controller1.EnableAxes = CBool(checkEnableAxes.CheckState)
     End Sub
 
@@ -109,7 +109,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Axis datum button event handler - Selects given axis to datum
-    Private Sub cmdAxisDatum_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub cmdAxisDatum_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdAxisDatum.Click
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short = cmdAxisDatum.GetIndex(eventSender)
 
@@ -125,7 +125,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Axis Position Offset button event handler - offets current position by given amount
-    Private Sub cmdAxisPositionOffset_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub cmdAxisPositionOffset_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdAxisPositionOffset.Click
         Dim Index As Short = cmdAxisPositionOffset.GetIndex(eventSender)
 
         ' The same text box feeds both this offset and the move-to target for this axis.
@@ -133,7 +133,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Axis MoveTarget button event handler - Selects given axis to move to target
-    Private Sub cmdAxisMoveToTarget_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub cmdAxisMoveToTarget_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdAxisMoveToTarget.Click
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short = cmdAxisMoveToTarget.GetIndex(eventSender)
 
@@ -200,7 +200,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Axis JogNeg button event handler - Jogs an axis in a negative direction
-    Private Sub cmdJogNeg_MouseDown(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs)
+    Private Sub cmdJogNeg_MouseDown(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs) Handles cmdJogNeg.MouseDown
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -226,7 +226,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Axis JogNeg button event handler
-    Private Sub cmdJogNeg_MouseUp(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs)
+    Private Sub cmdJogNeg_MouseUp(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs) Handles cmdJogNeg.MouseUp
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -249,7 +249,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' JogPos Button event handler - Jogs an axis in a positive direction
-    Private Sub cmdJogPos_MouseDown(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs)
+    Private Sub cmdJogPos_MouseDown(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs) Handles cmdJogPos.MouseDown
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -273,7 +273,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' JogPos Button event handler - Ends the jog
-    Private Sub cmdJogPos_MouseUp(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs)
+    Private Sub cmdJogPos_MouseUp(ByVal eventSender As Object, ByVal eventArgs As MouseEventArgs) Handles cmdJogPos.MouseUp
         Dim muRet As BribeDor.ControllerErrorCodes
         Dim Index As Short
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -342,12 +342,12 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Handles reset button press - Resets the system!
-    Private Sub cmdReset_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub cmdReset_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdReset.Click
         Controller1.Reset()
     End Sub
 
     ' Handles showing the Controller's Teach Pendant
-    Private Sub cmdShowPanel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub cmdShowPanel_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles cmdShowPanel.Click
         Controller1.ShowPanel()
     End Sub
 
@@ -541,7 +541,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Error event handler 
-    Private Sub Controller1_ErrorEvent(ByVal eventArgs As BribeDor.ClassErrorItem)
+    Private Sub Controller1_ErrorEvent(ByVal eventArgs As BribeDor.ClassErrorItem) Handles Controller1.ErrorEvent
         ' Prints EventCount and ErrorText
         labelEventID(0).Text = VB6.Format(EventCount, "####0")
         labelErrorEvent.Text = eventArgs.Handle & ", " & eventArgs.ErrType & ", " & eventArgs.ErrCode & ": " & eventArgs.ErrStr
@@ -551,7 +551,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' IOEvent handler - Shows the state of a given input
-    Private Sub Controller1_IOEvent(ByVal eventArgs As BribeDor.ClassIOItem)
+    Private Sub Controller1_IOEvent(ByVal eventArgs As BribeDor.ClassIOItem) Handles Controller1.IOEvent
         ' Prints the state of a given input
         labelEventID(1).Text = VB6.Format(EventCount, "####0")
         labelIOEvent.Text = "Input " & eventArgs.InputNum & "'s state is " & eventArgs.InputState
@@ -561,7 +561,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' Joystick event handler
-    Private Sub Controller1_JoystickEvent(ByVal eventArgs As BribeDor.ClassJoystickItem)
+    Private Sub Controller1_JoystickEvent(ByVal eventArgs As BribeDor.ClassJoystickItem) Handles Controller1.JoystickEvent
         ' Prints the value of a button or POV switch pressed, one time only
         labelEventID(2).Text = VB6.Format(EventCount, "####0")
         ' Joystick events of any other type leave the label unchanged but still advance the
@@ -579,7 +579,7 @@ Partial Friend Class formSimpleActiveX
     End Sub
 
     ' MotionEvent event handler - Shows MoveComplete or MoveError, depending on what happened
-    Private Sub Controller1_MotionEvent(ByVal eventArgs As BribeDor.ClassMotionItem)
+    Private Sub Controller1_MotionEvent(ByVal eventArgs As BribeDor.ClassMotionItem) Handles Controller1.MotionEvent
         Dim StringName As String
 
         ' Prints a string and the Handle number of the MotionEvent

@@ -16,9 +16,8 @@ Partial Friend Class formSimpleActiveX
   Public WithEvents checkDigInput As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
   Public WithEvents comboAxis As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
   Public WithEvents labelComboAxisData As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
-  Private EventCount As Short
 
-    Private Sub Controller1_ProbeEvent(ByVal eventArgs As BribeDor.ClassProbeItem)
+    Private Sub Controller1_ProbeEvent(ByVal eventArgs As BribeDor.ClassProbeItem) Handles Controller1.ProbeEvent
         ' EventCount is shared with UpdatePosition, so this shows how many probe and position
         ' events arrived before this one.
         labelEventID(4).Text = CStr(VB6.Format(EventCount, "####0"))
@@ -52,7 +51,7 @@ Partial Friend Class formSimpleActiveX
     ' then the counter no longer advances.
     EventCount = CShort(EventCount + 1)
   End Sub
-  Private Sub Controller1_UpdatePosition(ByVal eventArgs As BribeDor.ClassPoint)
+  Private Sub Controller1_UpdatePosition(ByVal eventArgs As BribeDor.ClassPoint) Handles Controller1.UpdatePosition
     ' Uses the same counter as ProbeEvent, so gaps between successive values here show probe
     ' events in between.
     labelEventID(5).Text = CStr(VB6.Format(EventCount, "####0"))
@@ -129,7 +128,7 @@ Partial Friend Class formSimpleActiveX
 		End With
 		eventArgs.Cancel = Cancel
   End Sub
-  Private Sub textJoystickSpeed_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+  Private Sub textJoystickSpeed_Validating(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles textJoystickSpeed.Validating
     Dim Cancel As Boolean = eventArgs.Cancel
     With textJoystickSpeed
       If Not IsNumeric(.Text) Then
@@ -229,7 +228,7 @@ Partial Friend Class formSimpleActiveX
     End With
     eventArgs.Cancel = Cancel
   End Sub
-  Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
     Dim ErrCode As ControllerErrorCodes
     Dim ErrType As ControllerErrorTypes
     Dim i As Short
@@ -267,9 +266,10 @@ Partial Friend Class formSimpleActiveX
     For i = 0 To Controller1.IO.get_NumIOSystemDigitalInputs(IOSystemTypes.ControllerIOSystemType) - 1
       checkDigInput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalInput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
     Next i
-    ' Same as the inputs: bank 0, and checkDigOutput must cover every reported output.
-    For i = 0 To Controller1.IO.get_NumIOSystemDigitalOutputs(IOSystemTypes.ControllerIOSystemType) - 1
-      checkDigOutput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalOutput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
+    ' Bank 0 of the Misc I/O system that the output boxes write, and checkDigOutput must cover
+    ' every reported output.
+    For i = 0 To Controller1.IO.get_NumIOSystemDigitalOutputs(IOSystemTypes.Misc) - 1
+      checkDigOutput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalOutput(IOSystemTypes.Misc, 0, i), 1, 0), CheckState)
     Next i
     checkMoveActive.CheckState = CType(IIf(Controller1.Motion.Active, 1, 0), CheckState)
     checkReadyForMove.CheckState = CType(IIf(Controller1.Motion.Ready, 1, 0), CheckState)
@@ -277,7 +277,7 @@ Partial Friend Class formSimpleActiveX
     checkAxesInMotion.CheckState = CType(IIf(Controller1.AxesInMotion, 1, 0), CheckState)
     checkInError.CheckState = CType(IIf(Controller1.InError, 1, 0), CheckState)
   End Sub
-  Private Sub checkJoystickLock_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub checkJoystickLock_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles checkChannelLock.Click
     checkJoystickLock_Click(checkChannelLock.GetIndex(CType(sender, System.Windows.Forms.CheckBox)))
   End Sub
 End Class

@@ -1,7 +1,7 @@
 // Stands in for the controller's COM class ClassControllerClass (CLSID 1B6BCBC9-…): the program
 // creates it with new ClassControllerClass() through stubs/ole32; it owns the simulated machine
 // (Machine.cs) and hands out the axis, motion, probe, joystick, probe-head and user-display
-// objects and the scanner (Scanner.cs). Subsystems no program here drives yet (IO, rotary table, tool changer,
+// objects, the scanner (Scanner.cs) and the digital I/O (DigitalIO.cs). Subsystems no program here drives yet (rotary table, tool changer,
 // coordinate systems) are null until a part that uses them adds their class.
 using System;
 using System.Linq;
@@ -109,7 +109,8 @@ namespace BribeDorServer
         public ClassRotaryTable RotaryTable => null;
         BribeDorServer.Scanner scanner;
         public ClassScanner Scanner => scanner ?? (scanner = new BribeDorServer.Scanner(Machine));
-        public ClassIO IO => null;
+        DigitalIO io;
+        public ClassIO IO => io ?? (io = new DigitalIO(Machine));
         public ClassUserDisplay UserDisplay => userDisplay;
         public ClassTools Tools => null;
         public ClassRacks Racks => null;

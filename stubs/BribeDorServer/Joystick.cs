@@ -12,7 +12,8 @@ namespace BribeDorServer
         public Joystick(Machine machine)
         {
             m = machine;
-            axes = machine.Axes.Select(a => new JoystickAxis()).ToArray();
+            // Four channels: the stick's three axes and the angle conversion (channel 3).
+            axes = Enumerable.Range(0, 4).Select(c => new JoystickAxis()).ToArray();
         }
 
         public bool Enable { get; set; }
