@@ -20,7 +20,7 @@ namespace BribeDorServer
         };
         bool[] lastInputs;
 
-        public DigitalIO(Machine machine) { m = machine; }
+        public DigitalIO(Machine machine) { m = machine; Inputs(); }
 
         public event __ClassIO_IOEventEventHandler IOEvent;
 
