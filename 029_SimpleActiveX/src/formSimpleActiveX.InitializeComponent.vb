@@ -9,6 +9,9 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Partial Friend Class formSimpleActiveX
 	Inherits System.Windows.Forms.Form
 
+	''' <summary>How much the form grows from its layout units when scaled to its font (for controls placed later).</summary>
+	Private layoutScale As System.Drawing.SizeF
+
 	''' <summary>Adds c to parent at (x, y) with size (w, h), its name and text; the control is returned.</summary>
 	Private Shared Function Put(Of T As Control)(ByVal parent As Control, ByVal c As T, ByVal name As String, ByVal text As String, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer) As T
 		c.Name = name
@@ -253,6 +256,7 @@ Partial Friend Class formSimpleActiveX
 
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
 		Me.AutoScaleMode = AutoScaleMode.Font
+		Me.layoutScale = New System.Drawing.SizeF(Me.CurrentAutoScaleDimensions.Width / 6.0!, Me.CurrentAutoScaleDimensions.Height / 13.0!)
 		Me.ClientSize = New System.Drawing.Size(756, 514)
 		Me.FormBorderStyle = FormBorderStyle.FixedSingle
 		Me.MaximizeBox = False

@@ -12,14 +12,17 @@ Partial Friend Class formSimpleActiveX
 		Application.Run(New formSimpleActiveX)
 	End Sub
 
-	''' <summary>VB6 Load of element Index: placed dx, dy per index from element 0, named like it, shown.</summary>
-	Private Shared Sub LoadElement(ByVal array As Object, ByVal Index As Short, ByVal dx As Integer, ByVal dy As Integer)
+	''' <summary>
+	''' VB6 Load of element Index: placed dx, dy (layout units, scaled as the form is to its font)
+	''' per index from element 0, named like it, shown.
+	''' </summary>
+	Private Sub LoadElement(ByVal array As Object, ByVal Index As Short, ByVal dx As Integer, ByVal dy As Integer)
 		Dim first As Control = array.Item(CShort(0))
 		array.Load(Index)
 		With array.Item(Index)
 			.Name = first.Name.Substring(0, first.Name.Length - 1) & Index
-			.Left = first.Left + dx * Index
-			.Top = first.Top + dy * Index
+			.Left = first.Left + CInt(dx * Index * layoutScale.Width)
+			.Top = first.Top + CInt(dy * Index * layoutScale.Height)
 			.Visible = True
 		End With
 	End Sub
@@ -47,7 +50,7 @@ Partial Friend Class formSimpleActiveX
 			comboAxis(i).Items.AddRange(New Object() {"Actual", "Model", "Probe"})
 			comboAxis(i).SelectedIndex = 0
 		Next
-		frameAxis.Height = 46 + 28 * Controller1.NumAxes
+		frameAxis.Height = cmdJogPos(Controller1.NumAxes - 1).Bottom + 8
 
 		' Joystick channels 0 and 1 and the angle channel (3) that checkChannelLock(0..2) lock.
 		For i = 1 To 2
