@@ -62,7 +62,8 @@ Partial Friend Class formSimpleActiveX
 		Me.textChannelDeadbandNeg = New VB6.TextBoxArray(components)
 		Me.textChannelDeadbandPos = New VB6.TextBoxArray(components)
 		Me.textProbe = New VB6.TextBoxArray(components)
-		For Each a As System.ComponentModel.ISupportInitialize In New Object() {checkAtTarget, checkAxisType, checkChannelInvert, checkChannelLock, checkDigInput, checkDigOutput, cmdAxisDatum, cmdAxisMoveToTarget, cmdAxisPositionOffset, cmdJogNeg, cmdJogPos, comboAxis, comboChannel, frameJoystickControl, labelAccel, labelAxisName, labelChannelPosition, labelComboAxisData, labelEventID, labelJoystickConfigChannelName, labelJoystickControlChannelName, labelProbe, textAxisMoveTo, textChannelDeadbandNeg, textChannelDeadbandPos, textProbe}
+		Dim arrays As Object() = New Object() {checkAtTarget, checkAxisType, checkChannelInvert, checkChannelLock, checkDigInput, checkDigOutput, cmdAxisDatum, cmdAxisMoveToTarget, cmdAxisPositionOffset, cmdJogNeg, cmdJogPos, comboAxis, comboChannel, frameJoystickControl, labelAccel, labelAxisName, labelChannelPosition, labelComboAxisData, labelEventID, labelJoystickConfigChannelName, labelJoystickControlChannelName, labelProbe, textAxisMoveTo, textChannelDeadbandNeg, textChannelDeadbandPos, textProbe}
+		For Each a As System.ComponentModel.ISupportInitialize In arrays
 			a.BeginInit()
 		Next
 
@@ -250,7 +251,7 @@ Partial Friend Class formSimpleActiveX
 			Me.labelProbe.SetIndex(frameProbeConfig.Controls("_labelProbe_" & i), i)
 			Me.textProbe.SetIndex(frameProbeConfig.Controls("_textProbe_" & i), i)
 		Next
-		For Each a As System.ComponentModel.ISupportInitialize In New Object() {checkAtTarget, checkAxisType, checkChannelInvert, checkChannelLock, checkDigInput, checkDigOutput, cmdAxisDatum, cmdAxisMoveToTarget, cmdAxisPositionOffset, cmdJogNeg, cmdJogPos, comboAxis, comboChannel, frameJoystickControl, labelAccel, labelAxisName, labelChannelPosition, labelComboAxisData, labelEventID, labelJoystickConfigChannelName, labelJoystickControlChannelName, labelProbe, textAxisMoveTo, textChannelDeadbandNeg, textChannelDeadbandPos, textProbe}
+		For Each a As System.ComponentModel.ISupportInitialize In arrays
 			a.EndInit()
 		Next
 
