@@ -68,7 +68,7 @@ namespace BribeDorServer
 
     public class Machine
     {
-        // The part on the table: a block, corners in machine coordinates (mm).
+        // The part on the table: a block, corners in machine coordinates (mm), with the bores of Bore.cs.
         public static readonly Vec PartMin = new Vec(200, 150, -300), PartMax = new Vec(300, 250, -200);
         // Where the axes stand before their datum cycle, and the datum (home) position.
         public static readonly Vec PowerOnPosition = new Vec(250, 200, -100), Home = new Vec(0, 0, 0);

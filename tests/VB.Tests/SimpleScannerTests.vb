@@ -36,6 +36,7 @@ Public Class SimpleScannerTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not f.IsDisposed Then f.Close()
+        Application.DoEvents()   ' the closed form goes (a message box would take it as its owner)
         Environment.CurrentDirectory = home
         Directory.Delete(dir, True)
     End Sub
