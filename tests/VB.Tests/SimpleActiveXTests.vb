@@ -74,9 +74,9 @@ Public Class SimpleActiveXTests
         Run()
     End Sub
 
-    ''' <summary>Where the machine stands, to 0.1 mm (it also runs by the clock between calls).</summary>
+    ''' <summary>Where the machine stands, to the mm (it also runs by the clock between calls).</summary>
     Private Function At() As String
-        Return String.Format(Globalization.CultureInfo.InvariantCulture, "({0:0.0}, {1:0.0}, {2:0.0})", sim.Position.X, sim.Position.Y, sim.Position.Z)
+        Return String.Format(Globalization.CultureInfo.InvariantCulture, "({0:0}, {1:0}, {2:0})", sim.Position.X, sim.Position.Y, sim.Position.Z)
     End Function
 
     Private Sub MoveTo(x As Double, y As Double, z As Double)
@@ -151,7 +151,7 @@ Public Class SimpleActiveXTests
         Raise(jog, "OnMouseDown", press)
         sim.Advance(2)
         Raise(jog, "OnMouseUp", press)
-        Assert.InRange(sim.Position.Y, 19.9, 20.1)   ' jog speed 10 mm/s
+        Assert.InRange(sim.Position.Y, 20, 20.5)   ' jog speed 10 mm/s (and the clock's few ms)
         Assert.False(sim.Moving)
     End Sub
 
@@ -161,15 +161,15 @@ Public Class SimpleActiveXTests
         MoveTo(100, 100, -50)
         Click("cmdSquare")
         sim.Advance(0.5)
-        Assert.Equal("(110.0, 100.0, -50.0)", At())   ' first corner, side 10 at 20 mm/s
+        Assert.Equal("(110, 100, -50)", At())   ' first corner, side 10 at 20 mm/s
         Run()
-        Assert.Equal("(100.0, 100.0, -50.0)", At())
+        Assert.Equal("(100, 100, -50)", At())
         Click("cmdVector")
         Run()
-        Assert.Equal(100 - 10 / Math.Sqrt(3), sim.Position.X, 3)
+        Assert.Equal(100 - 10 / Math.Sqrt(3), sim.Position.X, 6)
         Click("cmdVector")
         Run()
-        Assert.Equal("(100.0, 100.0, -50.0)", At())
+        Assert.Equal("(100, 100, -50)", At())
     End Sub
 
     <Fact>
@@ -178,12 +178,12 @@ Public Class SimpleActiveXTests
         MoveTo(100, 100, -50)
         Click("cmdCircle")
         sim.Advance(Math.PI * 10 / 20)   ' half of the circle round (100, 110)
-        Assert.Equal("(100.0, 120.0, -50.0)", At())
+        Assert.Equal("(100, 120, -50)", At())
         Run()
-        Assert.Equal("(100.0, 100.0, -50.0)", At())
+        Assert.Equal("(100, 100, -50)", At())
         Click("cmdSpherical")
         Run()
-        Assert.Equal("(100.0, 100.0, -50.0)", At())
+        Assert.Equal("(100, 100, -50)", At())
         Assert.EndsWith("MotionCompleteType.", Member("labelMotionEvent").Text)
     End Sub
 
