@@ -38,8 +38,8 @@ Public Class ProjectExample1Tests
             For ch As Short = 1 To 3
                 Assert.InRange(read_encoder(COMMANDS.FEEDBACK, ch - 1) - CInt(o.LabelPosition(ch).Text), 0, 3000)
                 Assert.InRange(CInt(o.LabelMark(ch).Text), 12500 * ch - 100, 12500 * ch + 100)
-                Assert.True(CInt(o.LabelVelocity(ch).Text) > 0)
-                Assert.True(CInt(o.LabelAccel(ch).Text) < 0)
+                Assert.NotEqual(0, CInt(o.LabelVelocity(ch).Text))
+                Assert.True(CLng(o.LabelAccel(ch).Text) * CLng(o.LabelPosition(ch).Text) < 0) ' pulled back towards the centre
             Next
         End Using
     End Sub
