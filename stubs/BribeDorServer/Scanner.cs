@@ -240,7 +240,7 @@ namespace BribeDorServer
         }
 
         /// <summary>Queues the path through the points at the scan speed, one data item per point; lost: contact is lost after the last.</summary>
-        ControllerErrorCodes QueueScan(short handle, bool report, List<(Vec s, Vec n)> points, bool lost)
+        ControllerErrorCodes QueueScan(short handle, bool report, List<(Vec s, Vec n)> points, bool lost, double speed = 0)
         {
             Vec from = contact.Axis;
             ControllerErrorCodes failure = lost ? ControllerErrorCodes.ControllerScanNotInContact : ControllerErrorCodes.motionOk;
@@ -252,7 +252,7 @@ namespace BribeDorServer
                 seg.Backoff = true;
                 var item = new ScanItem(new Point(axis), new Point(p.n * Deflection), p.n);
                 seg.Done = () => Record(seg, item);
-                ControllerErrorCodes r = m.Queue(seg, handle, report, m.SpeedScan);
+                ControllerErrorCodes r = m.Queue(seg, handle, report, speed > 0 ? speed : m.SpeedScan);
                 if (r != ControllerErrorCodes.motionOk)
                 {
                     if (!any) return r;
@@ -361,10 +361,46 @@ namespace BribeDorServer
         static string FilePath(string dir, string name) =>
             Path.Combine((dir ?? "").Replace('\\', Path.DirectorySeparatorChar), name ?? "");
 
-        // No program here scans on a curve or makes contact with a separate path vector.
-        public ControllerErrorCodes ScanOnCurve(short Handle, ScanDataIntervalTypes IntervalType, double Interval, double x, double y, double z, double Speed, double iend, double jend, double kend, bool MoveComplete) => throw new NotImplementedException();
+        /// <summary>
+        /// Scans on from the contact to (x, y, z): at each step the surface is found across the path,
+        /// the search direction turning from the contact's normal to (iend, jend, kend); Speed, when
+        /// above 0, is the scan speed.
+        /// </summary>
+        public ControllerErrorCodes ScanOnCurve(short Handle, ScanDataIntervalTypes IntervalType, double Interval, double x, double y, double z, double Speed, double iend, double jend, double kend, bool MoveComplete)
+        {
+            ControllerErrorCodes r = CanScan(Interval);
+            if (r != ControllerErrorCodes.motionOk) return r;
+            Vec s0 = contact.Surface, n0 = contact.Normal, n1 = new Vec(iend, jend, kend), d = new Vec(x, y, z) - s0;
+            if (n1.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
+            // The end vector may be given out of the surface or into it.
+            n1 = n1.Dot(n0) < 0 ? n1.Unit * -1 : n1.Unit;
+            int steps = Math.Max(1, (int)Math.Ceiling(d.Length / Interval));
+            var points = new List<(Vec s, Vec n)>();
+            for (int k = 1; k <= steps; k++)
+            {
+                double t = (double)k / steps;
+                Vec q = s0 + d * t, n = n0 * (1 - t) + n1 * t;
+                n = n.Length > 1e-9 ? n.Unit : n1;
+                Vec? s = Enter(q + n * Window, q - n * Window);
+                if (s == null) break;
+                points.Add(Point(s.Value));
+            }
+            return QueueScan(Handle, MoveComplete, points, points.Count < steps, Speed);
+        }
+
+        // Turning the rotary table while scanning needs the rotary table (not in this stand-in yet).
         public ControllerErrorCodes ScanOnCurveRotaryTable(short Handle, ScanDataIntervalTypes IntervalType, double Interval, double x, double y, double z, double r, double Speed, double iend, double jend, double kend, bool MoveComplete) => throw new NotImplementedException();
-        public ControllerErrorCodes MakeContactVectorEx(short Handle, ScanContactTypes ContactType, double x, double y, double z, double iv, double jv, double kv, double ip, double jp, double kp, bool TakePoint, bool MoveComplete) => throw new NotImplementedException();
+
+        /// <summary>MakeContactVector along (iv, jv, kv); with TakePoint the contact is also a probe trigger, its vector (ip, jp, kp).</summary>
+        public ControllerErrorCodes MakeContactVectorEx(short Handle, ScanContactTypes ContactType, double x, double y, double z, double iv, double jv, double kv, double ip, double jp, double kp, bool TakePoint, bool MoveComplete)
+        {
+            ControllerErrorCodes r = MakeContactVector(Handle, ContactType, x, y, z, iv, jv, kv, MoveComplete);
+            if (r != ControllerErrorCodes.motionOk || !TakePoint || contact == null) return r;
+            Segment touch = m.Segments[m.Segments.Count - 1];
+            Vec surface = contact.Surface;
+            touch.Done = () => m.Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, Handle, new Point(surface), new Point(new Vec(ip, jp, kp))));
+            return r;
+        }
     }
 
     /// <summary>One scan data point: axis position, stylus deflection and surface normal.</summary>
