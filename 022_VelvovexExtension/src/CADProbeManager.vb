@@ -85,7 +85,7 @@ Partial Public Class CADProbeManager
         Return Nothing
     End Function
 
-    Public Overrides Function CreateProbeChangeControl(ByVal type As ProbeManager.SelectorType, ByVal showBuildOption As Boolean) As ucProbeSelector
+    Public Overrides Function CreateProbeChangeControl(ByVal type As ProbeManager.SelectorType, ByVal showBuildOption As Boolean) As DME.ucProbeSelector
         ' Only the selector created most recently is kept here, and it is the one Dispose
         ' releases.
         _ProbePullDown = New ucProbeSelector(type, ProbeManager.SelectorMode.ChangeProbe, showBuildOption)
@@ -93,7 +93,7 @@ Partial Public Class CADProbeManager
         Return _ProbePullDown
     End Function
 
-    Public Overloads Overrides Function CreateProbeSelectorControl(Optional ByVal InitialSelectedProbe As String = "") As ucProbeSelector
+    Public Overloads Overrides Function CreateProbeSelectorControl(Optional ByVal InitialSelectedProbe As String = "") As DME.ucProbeSelector
         _ProbePullDown = New ucProbeSelector(SelectorType.Alignment, SelectorMode.Normal, True)
         _ProbePullDown.Initialise(Me, ProbeNames(), ActiveProbeName())
         Return _ProbePullDown
@@ -120,6 +120,15 @@ Partial Public Class CADProbeManager
         End If
 
     End Sub
+
+    ''' <summary>Replaces the probe list with the one saved in a file (empty when there is none).</summary>
+    Public Sub Load(ByVal filename As String)
+        CADProbes = OfflineProbes.Load(filename)
+    End Sub
+
+    Friend Function GetProbeTooltipText(ByVal probeName As String) As String
+        Return GetProbeTooltipText(GetProbe(probeName))
+    End Function
 
     Public Function ProbeNameExists(ByVal probeName As String) As Boolean
         Return Not (Probes.FindIndex(Function(x) x.Name = probeName) = -1)

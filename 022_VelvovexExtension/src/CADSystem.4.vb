@@ -15,10 +15,10 @@ Partial Public Class CADSystem
 
     'to support coordinate system alignment with CAD
     ' This event is fired with data about the points fit operation
-    Public Event PointsFitStateEvent As PointsFitStateEventEventHandler
+    Friend Event PointsFitStateEvent As PointsFitStateEventEventHandler
 
     ' This event is fired when the points fit operation completes
-    Public Event PointsFitCompleted As PointsFitCompletedEventHandler
+    Friend Event PointsFitCompleted As PointsFitCompletedEventHandler
 
 
     Friend Function DoPointsFit(points As List(Of RegistrationPoint), wp As Workpiece, asynchronous As Boolean, showDebugOptions As Boolean) As CADTypes.CADError
@@ -449,7 +449,7 @@ Partial Public Class CADSystem
 
     Private Function PointsFitCalc(asynchronous As Boolean) As VelvovexCAD.CADError
         Dim result As VelvovexCAD.CADError
-        Dim geometryEngineModel As IntPtr = GeometryEngine_GetModel(GeometryModel.ThreeDeeModel)
+        Dim geometryEngineModel As IntPtr = GeometryEngine_GetModel(1)
         Dim outcome As BestFitOutcome = New BestFitOutcome()
         ' The engine's current transform is read first so Transform holds a value even if the
         ' first calculation fails.

@@ -20,7 +20,6 @@ Partial Public Class CADSystem
     Implements ICadCoordinateSystem
     Implements A3DCore.ICADManager
 
-    Private Const k_default_stylus_length As Double = 20.0
     ''' <summary>
     ''' The default effective working length is shorter than the default stylus length, 16
     ''' against 20.
@@ -28,7 +27,7 @@ Partial Public Class CADSystem
     Private Const k_default_effective_working_length As Double = 16.0
 
 
-    Friend Event PointsFitUpdated(bestFitResults As PointsFitResultsData)
+    Friend Event PointsFitUpdated As PointsFitUpdatedEventHandler
 
     Friend LinkingFaces As Boolean
 

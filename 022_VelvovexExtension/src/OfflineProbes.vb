@@ -433,6 +433,10 @@ Public Enum OfflineProbeTypes
     <A3DUtilities.LRDescriptionAttribute("Scanning")> Scanning
     <A3DUtilities.LRDescriptionAttribute("Head Touch")> HeadTouch
     <A3DUtilities.LRDescriptionAttribute("Camera")> Camera
+    <A3DUtilities.LRDescriptionAttribute("Flush 40mm")> Offline_Flush_40mm
+    <A3DUtilities.LRDescriptionAttribute("Flush star")> Offline_Flush_Star
+    <A3DUtilities.LRDescriptionAttribute("Six station CRP")> Offline_Six_station_CRP
+    <A3DUtilities.LRDescriptionAttribute("Unknown")> Offline_Unknown
 End Enum
 
 ''' <summary>
@@ -595,8 +599,43 @@ Public Class OfflineProbes
             For Each p As CADProbe In List
                 p.RestoreReferences()
             Next
+            ' Star groups are saved as the names of their probes.
+            StarGroups.Clear()
+            For Each names As String In zSer_StarGroups
+                StarGroups.Add(names.Split("|"c).Select(Function(n) List.Find(Function(p) p.Name = n)).Where(Function(p) p IsNot Nothing).ToList())
+            Next
         End If
     End Sub
+
+    ''' <summary>
+    ''' Adds the probes of another list (an OfflineProbes or a list of DME probes) that this list
+    ''' does not have yet. True when any was added.
+    ''' </summary>
+    Public Function AddOfflineProbes(probes As Object) As Boolean
+        Dim candidates As IEnumerable(Of DME.CMMProbe)
+        If TypeOf probes Is OfflineProbes Then
+            candidates = DirectCast(probes, OfflineProbes).List
+        ElseIf TypeOf probes Is IEnumerable(Of DME.CMMProbe) Then
+            candidates = DirectCast(probes, IEnumerable(Of DME.CMMProbe))
+        Else
+            Return False
+        End If
+        Dim missing = candidates.Where(Function(p) List.Find(Function(p2) p2.Name = p.Name) Is Nothing).ToList()
+        Return AddDMEProbes(missing) > 0
+    End Function
+
+    ''' <summary>Records probes that sit on the same star stylus.</summary>
+    Public Sub AddStarGroup(probes As List(Of CADProbe))
+        StarGroups.Add(New List(Of CADProbe)(probes))
+        zSer_StarGroups.Add(String.Join("|", probes.Select(Function(p) p.Name)))
+    End Sub
+
+    <Xml.Serialization.XmlIgnore>
+    Public ReadOnly StarGroups As New List(Of List(Of CADProbe))
+
+    <Xml.Serialization.XmlArray("StarGroups")>
+    <Xml.Serialization.XmlArrayItem("Group")>
+    Public zSer_StarGroups As New List(Of String)
 
 #Region "Serialisation"
 

@@ -39,7 +39,7 @@ Public Class PickFaceInteraction
     ''' </summary>
     Public Sub OnEvent(ByVal e As MouseButtonEvent) Implements IInteractionHandler.OnEvent
 
-        Dim model As IntPtr = VelvovexCAD.GeometryEngine_GetModel(CInt(VelvovexCAD.ModelWorkingArea.Original))
+        Dim model As IntPtr = VelvovexCAD.GeometryEngine_GetModel(1)
         Dim cadRay As CoordAndVec = _view.RayAt(e.X, e.Y, 1.0)
         Dim cp As VelvovexCAD.ClosestPointQuery
         cp.testPoint = cadRay.Coordinate
@@ -47,7 +47,7 @@ Public Class PickFaceInteraction
         ' Fixed at 2, matching twice the 1.0 snap distance passed to RayAt.
         cp.searchRadius = 2
         cp.whatToFind = VelvovexCAD.EntityType.Face
-        If VelvovexCAD.Model_FindClosestPoint(model, cp) <> VelvovexCAD.ClosestPointOutcome.NoFaceFound Then
+        If VelvovexCAD.Model_FindClosestPoint(model, cp) <> VelvovexCAD.EntityType.None Then
 
             '// Get any faces coincident with or concentric with the Face we found
             Dim commonFaces As New List(Of Integer) From {cp.closestFace}
@@ -56,7 +56,7 @@ Public Class PickFaceInteraction
             ' clicked face is highlighted.
             Dim maxFaces As Integer = 10
             Dim coFaces(maxFaces - 1) As Integer
-            If VelvovexCAD.Model_FindCommonFaces(model, cp.closestFace, maxFaces, coFaces) = VelvovexCAD.FunctionStatus.Success Then
+            If VelvovexCAD.Model_FindCommonFaces(model, cp.closestFace, maxFaces, coFaces) = VelvovexCAD.CADError.CAD_OK Then
                 For i As Integer = 0 To maxFaces - 1
                     commonFaces.Add(coFaces(i))
                 Next

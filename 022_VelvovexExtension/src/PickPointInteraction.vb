@@ -39,7 +39,7 @@ Public Class PickPointInteraction
         ' Only presses pick a point.
         If (e.ButtonPressed) Then
 
-            Dim model As IntPtr = VelvovexCAD.GeometryEngine_GetModel(CInt(VelvovexCAD.ModelWorkingArea.Original))
+            Dim model As IntPtr = VelvovexCAD.GeometryEngine_GetModel(1)
             Dim snapDistance As Double = 1.0
             Dim ray As CoordAndVec = _view.RayAt(e.X, e.Y, snapDistance)
             Dim cp As VelvovexCAD.ClosestPointQuery
@@ -49,7 +49,7 @@ Public Class PickPointInteraction
             ' 2.0.
             cp.searchRadius = 2.0 * snapDistance
             cp.whatToFind = VelvovexCAD.EntityType.Face
-            If VelvovexCAD.Model_FindClosestPoint(model, cp) <> VelvovexCAD.ClosestPointOutcome.NoFaceFound Then
+            If VelvovexCAD.Model_FindClosestPoint(model, cp) <> VelvovexCAD.EntityType.None Then
 
                 Dim surfaceNormal As Vector = New Vector(cp.surfaceNormal, True)
 

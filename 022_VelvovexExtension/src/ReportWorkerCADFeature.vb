@@ -20,13 +20,13 @@ Public Class ReportWorkerCADFeature
         ' The report feature must be set before the data set and the image are fetched, because
         ' both are read for the feature set here.
         _CADSystem.SetReportFeature(theFeature, theFeature.ID)
-        Dim cfd As CADEvaluationDataSet = _CADSystem.WorkpieceTypeProperties.GetDataSetCreateIfNotExist(theFeature, theFeature.ID)
+        Dim cfd As CADFeatureData = _CADSystem.GetFeatureData(theFeature, theFeature.ID)
         Return BuildTypst(theFeature.ToString, cfd, pageStatus, tempFolder, firstFeature, section.ImageOption, section.IncludeTable,
                           Sub(sb) If theFeature.Type = FeatureType.Curve Then AddCurveTable(WP, theFeature, cfd, sb, False, Nothing) _
                                 Else If theFeature.Type = FeatureType.Surface Then AddSurfaceTable(WP, theFeature, cfd, sb, False, Nothing) _
                                 Else If theFeature.Type = FeatureType.Point Then AddPointTable(WP, theFeature, cfd, sb) _
                                 Else AddGenericTable(WP, theFeature, cfd, sb),
-                          Function(imgSize) _CADSystem.GetImage(theFeature, theFeature.ID, imgSize, True),
+                          Function(imgSize) _CADSystem.GetImage(theFeature, theFeature.ID, imgSize),
                           Function() GeneratePointsTable(theFeature, WP, cfd, section.CoordinateSystemCADComp, pageStatus))
     End Function
 
@@ -36,12 +36,12 @@ Public Class ReportWorkerCADFeature
         _CADSystem.SetReportFeature(theFeature, theDimension.ID)
         ' The data set is keyed by the dimension ID, so a dimension gets its own data set rather
         ' than the one keyed by its feature's ID.
-        Dim cfd As CADEvaluationDataSet = _CADSystem.WorkpieceTypeProperties.GetDataSetCreateIfNotExist(theFeature, theDimension.ID)
+        Dim cfd As CADFeatureData = _CADSystem.GetFeatureData(theFeature, theDimension.ID)
         Dim dimension = New ReportDimension(theDimension, theDimension.UpToDateDimension(DirectCast(GlobalVariables.A3D, A3DCoreApp).Insp.WP), True)
         Return BuildTypst(theDimension.ToString, cfd, pageStatus, tempFolder, isFirstItem, section.ImageOption, section.IncludeTable,
                           Sub(sb) If theDimension.DimensionType = Dimension.DimType.PROF_DIM Then AddCurveTable(WP, theFeature, cfd, sb, True, dimension.DatumFormattedFont) _
                                 Else If theDimension.DimensionType = Dimension.DimType.SURFPROF_DIM Then AddSurfaceTable(WP, theFeature, cfd, sb, True, dimension.DatumFormattedFont),
-                          Function(imgSize) _CADSystem.GetImage(theFeature, theDimension.ID, imgSize, True),
+                          Function(imgSize) _CADSystem.GetImage(theFeature, theDimension.ID, imgSize),
                           Function() GeneratePointsTable(theFeature, WP, cfd, section.CoordinateSystemCADComp, pageStatus))
     End Function
 
@@ -51,7 +51,7 @@ Public Class ReportWorkerCADFeature
     ''' useColumns opens block+columns, and the portrait table path opens two blocks. Change an
     ''' opener only together with its closer further down.
     ''' </summary>
-    Private Function BuildTypst(title As String, cfd As CADEvaluationDataSet, pageStatus As ReportPageHelper, tempFolder As String, isFirstItem As Boolean,
+    Private Function BuildTypst(title As String, cfd As CADFeatureData, pageStatus As ReportPageHelper, tempFolder As String, isFirstItem As Boolean,
                                 imageOption As ImageOptions, includeTable As Boolean, addDataTable As Action(Of System.Text.StringBuilder), getImage As Func(Of System.Drawing.Size, System.Drawing.Bitmap), InsertPointsTable As Func(Of String)) As String
         'Landscape: Image on top, profile table(s) and feature point table to be columns below
         'Portrait: Image left, profile table(s) and feature point table to be columns to the right
@@ -125,7 +125,7 @@ Public Class ReportWorkerCADFeature
         Return sbMain.ToString
     End Function
 
-    Private Shared Sub InsertScale(cfd As CADEvaluationDataSet, tempFolder As String, sbMain As System.Text.StringBuilder, isLandscape As Boolean)
+    Private Shared Sub InsertScale(cfd As CADFeatureData, tempFolder As String, sbMain As System.Text.StringBuilder, isLandscape As Boolean)
         ' GetRandomFileName carries a random extension. It is dropped and replaced with .png. Only
         ' the bare name goes into the markup, while the file is written in tempFolder.
         Dim strScaleName As String = IO.Path.ChangeExtension(IO.Path.GetFileNameWithoutExtension(IO.Path.GetRandomFileName), ".png")
@@ -150,7 +150,7 @@ Public Class ReportWorkerCADFeature
         End If
     End Sub
 
-    Private Shared Sub InsertImage(cfd As CADEvaluationDataSet, pageStatus As ReportPageHelper, tempFolder As String, imageOption As ImageOptions, includeTable As Boolean,
+    Private Shared Sub InsertImage(cfd As CADFeatureData, pageStatus As ReportPageHelper, tempFolder As String, imageOption As ImageOptions, includeTable As Boolean,
                                    getImage As Func(Of Drawing.Size, Drawing.Bitmap), sbMain As System.Text.StringBuilder, isLandscape As Boolean, useColumns As Boolean)
         Dim strImageName As String = IO.Path.ChangeExtension(IO.Path.GetFileNameWithoutExtension(IO.Path.GetRandomFileName), ".png")
 
@@ -215,7 +215,7 @@ Public Class ReportWorkerCADFeature
         Return sb.ToString
     End Function
 
-    Private Sub AddCurveTable(wp As Workpiece, theFeature As Feature, cfd As CADEvaluationDataSet, sb As System.Text.StringBuilder, includeProfile As Boolean, datumFormatted As String)
+    Private Sub AddCurveTable(wp As Workpiece, theFeature As Feature, cfd As CADFeatureData, sb As System.Text.StringBuilder, includeProfile As Boolean, datumFormatted As String)
 
         ' The cell count below equals the column count (8, or 12 with the profile), so the summary
         ' stays a single row.
@@ -258,7 +258,7 @@ Public Class ReportWorkerCADFeature
 
     End Sub
 
-    Private Sub AddSurfaceTable(wp As Workpiece, theFeature As Feature, cfd As CADEvaluationDataSet, sb As System.Text.StringBuilder, includeProfile As Boolean, datumFormatted As String)
+    Private Sub AddSurfaceTable(wp As Workpiece, theFeature As Feature, cfd As CADFeatureData, sb As System.Text.StringBuilder, includeProfile As Boolean, datumFormatted As String)
         ' Actual                  surface   C3 Fit
         '#Type		Numbers of Pts   0.58     -5.1000 
         '           Surface profile tolerance 0.14 
@@ -290,7 +290,7 @@ Public Class ReportWorkerCADFeature
 
     End Sub
 
-    Private Sub AddGenericTable(wp As Workpiece, theFeature As Feature, cfd As CADEvaluationDataSet, sb As System.Text.StringBuilder)
+    Private Sub AddGenericTable(wp As Workpiece, theFeature As Feature, cfd As CADFeatureData, sb As System.Text.StringBuilder)
         ' Actual                  surface   C3 Fit
         '#Type		Numbers of Pts   0.58     -5.1000 
         '           Surface profile tolerance 0.14 
@@ -329,7 +329,7 @@ Public Class ReportWorkerCADFeature
 
     End Sub
 
-    Private Sub AddPointTable(wp As Workpiece, theFeature As Feature, cfd As CADEvaluationDataSet, sb As System.Text.StringBuilder)
+    Private Sub AddPointTable(wp As Workpiece, theFeature As Feature, cfd As CADFeatureData, sb As System.Text.StringBuilder)
         ' Actual                  surface   C3 Fit
         '#Type		Numbers of Pts   0.58     -5.1000 
         '           Surface profile tolerance 0.14 
@@ -352,7 +352,7 @@ Public Class ReportWorkerCADFeature
 
     End Sub
 
-    Private Function GeneratePointsTable(theFeature As Feature, wP As Workpiece, cfd As CADEvaluationDataSet, coordinateSystemCADComp As Boolean, pageStatus As ReportPageHelper) As String
+    Private Function GeneratePointsTable(theFeature As Feature, wP As Workpiece, cfd As CADFeatureData, coordinateSystemCADComp As Boolean, pageStatus As ReportPageHelper) As String
         ' Points table
         ' #	        X	Y	Z	    dX	    dY	dZ	    Error
         ' 1-Lin022  1	2	-100    0.001	0	1.00000 0.00 

@@ -633,19 +633,19 @@ Friend Class fmBestFit
                         End If
                         Dim ids As New List(Of Integer)
                         Dim res As New CADTypes.Coordinate3D(machCoord.X, machCoord.Y, machCoord.Z)       ' not required for calling function
-                        Dim mdl As IntPtr = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.Layer.CurrentLayer)    ' Make sure the current layer is correct before getting the model
+                        Dim mdl As IntPtr = VelvovexCAD.GeometryEngine_GetModel(1)    ' Make sure the current layer is correct before getting the model
                         Dim closestFaceId As Integer
                         ' A face is linked only if the engine finds one within the stylus radius
                         ' plus 0.1 of the teach point. Points with no face in reach are skipped
                         ' silently.
-                        If VelvovexCAD.Model_FindClosestFace(mdl, machCoord, tp.StylusRadius + 0.1, closestFaceId) = VelvovexCAD.CADError.SUCCESS Then
+                        If VelvovexCAD.Model_FindClosestFace(mdl, machCoord, tp.StylusRadius + 0.1, closestFaceId) = VelvovexCAD.CADError.CAD_OK Then
                             ids.Add(closestFaceId)
                             If CADProgramSettings.AppSettings.SetUp.FindMatchingFaces Then
                                 ' Same in/out contract as in face picking: capacity 10 goes in,
                                 ' the number of matching faces found comes out.
                                 Dim count2 As Integer = 10
                                 Dim similarFaceIds(0 To 10 - 1) As Integer
-                                If VelvovexCAD.Model_FindCommonFaces(mdl, closestFaceId, count2, similarFaceIds) = VelvovexCAD.CADError.SUCCESS Then
+                                If VelvovexCAD.Model_FindCommonFaces(mdl, closestFaceId, count2, similarFaceIds) = VelvovexCAD.CADError.CAD_OK Then
                                     For n As Integer = 0 To count2 - 1
                                         ids.Add(similarFaceIds(n))
                                     Next
@@ -1116,7 +1116,7 @@ Friend Class fmBestFit
         Try
 
 
-            Dim modelPtr As IntPtr = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.Layer.CurrentLayer)    ' Make sure the current layer is correct before getting the model
+            Dim modelPtr As IntPtr = VelvovexCAD.GeometryEngine_GetModel(1)    ' Make sure the current layer is correct before getting the model
 
             Dim bestFitResults As New VelvovexCAD.BestFitOutcome
 
@@ -1349,12 +1349,12 @@ Friend Class fmBestFit
         faceids.Add(shapeDetails.FaceId)
 
         If _CADSystem.LinkingFaces AndAlso CADProgramSettings.AppSettings.SetUp.FindMatchingFaces Then
-            Dim mdl As IntPtr = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.Layer.CurrentLayer)    ' Make sure the current layer is correct before getting the model
+            Dim mdl As IntPtr = VelvovexCAD.GeometryEngine_GetModel(1)    ' Make sure the current layer is correct before getting the model
             ' count is in/out: 10 slots of capacity go in, and the number of faces found comes
             ' out. Only the first count entries of the array are read.
             Dim count As Integer = 10
             Dim similarFaceIds(0 To 10 - 1) As Integer
-            If VelvovexCAD.Model_FindCommonFaces(mdl, shapeDetails.FaceId, count, similarFaceIds) = VelvovexCAD.CADError.SUCCESS Then
+            If VelvovexCAD.Model_FindCommonFaces(mdl, shapeDetails.FaceId, count, similarFaceIds) = VelvovexCAD.CADError.CAD_OK Then
                 For n As Integer = 0 To count - 1
                     faceids.Add(similarFaceIds(n))
                 Next

@@ -49,7 +49,16 @@ Partial Friend Class ucCAD
         FitAll = 64
         ShowGrid = 128
         ProbePath = 256
+        Model = 512
+        Probe = 1024
+        Tool = 2048
     End Enum
+
+    ' Shortcut menu items named by ShortcutButton_Click (ucCAD.10) that this version has no
+    ' menu entries for; they stay Nothing.
+    Friend WithEvents tbRedrawLabels As ToolStripMenuItem
+    Friend WithEvents tbMarkerLineWidth As ToolStripMenuItem
+    Private _licenced As Boolean
 
 #End Region
 

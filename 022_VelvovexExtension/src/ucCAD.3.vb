@@ -394,7 +394,7 @@ Partial Friend Class ucCAD
         Dim setting As Boolean = CADProgramSettings.UserPreferences.DisplayWhiskers
 
         ' The user preference picks whisker or point markup.
-        SetMarkupStyle(If(setting, CADCompareMarkupStyle.Whiskers, CADCompareMarkupStyle.Points))
+        SetMarkupStyle(If(setting, CADCompareMarkupStyle.Whiskers, CADCompareMarkupStyle.PointsOnly))
 
         ControlText.Tooltip(tbCADOutput, MsgID.miCADOutput)
 

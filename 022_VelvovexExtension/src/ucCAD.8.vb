@@ -381,7 +381,7 @@ Partial Friend Class ucCAD
         ' drawn.
         If wkpce Is Nothing Then Exit Sub
 
-        Dim model = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.CADLibrary.ACIS)
+        Dim model = VelvovexCAD.GeometryEngine_GetModel(1)
 
         For Each feature In GlobalVariables.A3D.CurrentWP.Type.Features
 

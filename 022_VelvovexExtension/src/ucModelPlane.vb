@@ -5,7 +5,7 @@ Imports Velvovex.A3DUtilities.ControlText
 Imports Velvovex.A3DUtilities.Conversions
 Imports Velvovex.GlobalTypes
 Imports Velvovex.A3DUtilities.UIFormatting
-Imports CADTypes = VelvovexCADInterface.DocumentTypes
+Imports CADTypes = VelvovexCADInterface.CADTypes
 
 ''' <summary>
 ''' Panel that holds one ModelPlaneDetails and reports every change through PlaneChanged.

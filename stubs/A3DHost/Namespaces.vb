@@ -1,0 +1,4 @@
+Namespace Velvovex.GlobalTypes
+    Friend Class NsMarker1
+    End Class
+End Namespace
