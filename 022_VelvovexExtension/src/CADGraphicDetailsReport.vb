@@ -29,7 +29,7 @@ Public Class CADGraphicDetailsReport
     ''' </summary>
     Private _GetDataRangeName As String = "CADGraphicDetailsReport"
 
-    Public Sub New(ByVal CADSystem As CADInterface.CADSystem)
+    Public Sub New(ByVal CADSystem As CADSystem)
         MyBase.New(CADSystem)
 
         _parameters = New CADGraphicDetailsParameters

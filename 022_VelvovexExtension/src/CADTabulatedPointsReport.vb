@@ -25,7 +25,7 @@ Public Class CADTabulatedPointsReport
     Private Const ReportName As String = "CADTabulatedPoints"
     Private _GetDataRangeName As String = "CADTabulatedPointsReport"
 
-    Public Sub New(ByVal CADSystem As CADInterface.CADSystem)
+    Public Sub New(ByVal CADSystem As CADSystem)
         MyBase.New(CADSystem)
         _parameters = New CADTabulatedPointsParameters
         Me.Name = ReportName

@@ -426,7 +426,7 @@ Partial Friend Class ucCAD
         If Not _CADSystem.WorkpieceTypeProperties.TransformCADToMachineSet Then
             ' When settings allow it, a missing alignment is marked as set and points may be
             ' added. Otherwise adding is refused.
-            If AppSettings.SetUp.AllowNoVisualAlignment Then
+            If CADProgramSettings.AppSettings.SetUp.AllowNoVisualAlignment Then
                 _CADSystem.WorkpieceTypeProperties.TransformCADToMachineSet = True
                 SetBackColour()
             Else

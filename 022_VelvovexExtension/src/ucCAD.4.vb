@@ -279,7 +279,7 @@ Partial Friend Class ucCAD
 
     Friend Sub UpdateColours()
         Tracer.MyTrace.LogCallInfo(GlobalTypes.Instrumentation.TS_CAD, TraceEventType.Information)
-        Dim backColour = DirectCast(AppSettings.SetUp.DisplayColours.Background, Color)
+        Dim backColour = CType(AppSettings.SetUp.DisplayColours.Background, Color)
 
         _compareMarkup?.UpdateColours()
 

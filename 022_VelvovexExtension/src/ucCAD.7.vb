@@ -1,6 +1,5 @@
 Option Compare Text
 
-Imports System.Numerics
 Imports System.Windows.Forms
 Imports Velvovex.A3DControls
 Imports Velvovex.A3DCore
@@ -247,7 +246,7 @@ Partial Friend Class ucCAD
             probe = A3D.DME.Controller.ProbeManager.ActiveProbe
             leftButton = ((packet.Buttons And 1) = 1)
             If A3D.GlobalState.ShowProbeBoxes AndAlso (_probeState = CADSystem.ProbeStates.ShowActive) Then
-                Dim wp As WorkpieceType = _CADSystem.WorkpieceTypeProperties
+                Dim wp As CADWorkpieceTypeData = _CADSystem.WorkpieceTypeProperties
                 Dim stylusOffset As CoOrdinate = wp.TransformCADToMachine.Shift(probe.StylusVector) * probe.StylusRadius
                 Instrumentation.Tracer.MyTrace.InformationMsg(GlobalTypes.Instrumentation.TS_CAD, $"OnUpdatePacket() stylusOffset: {stylusOffset.ToString}")
 

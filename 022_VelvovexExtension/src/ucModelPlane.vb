@@ -2,7 +2,7 @@ Imports A3DCore2.Velvovex3D
 Imports Velvovex.A3DCommonUI.CustomiseUI
 Imports Velvovex.A3DCommonUI.UIProperties
 Imports Velvovex.A3DUtilities.ControlText
-Imports Velvovex.A3DUtilities.Conversions
+Imports Velvovex.Extension.Conversions
 Imports Velvovex.GlobalTypes
 Imports Velvovex.A3DUtilities.UIFormatting
 Imports CADTypes = VelvovexCADInterface.CADTypes

@@ -16,6 +16,10 @@ End Namespace
 
 Namespace Global.Velvovex.A3DCore
 
+    ''' <summary>What the host passes to an extension's Open.</summary>
+    Public Class A3DRoot
+    End Class
+
     ''' <summary>The host application: inspection, current workpiece, machine (DME), events.</summary>
     Partial Public Class A3DCoreApp
         Inherits A3DRoot
@@ -28,6 +32,8 @@ Namespace Global.Velvovex.A3DCore
         Public AppForm As Form
         Public MainUIForm As Form
         Public CADManager As ICADManager
+        ''' <summary>The host's own settings (touch mode, contact points display).</summary>
+        Public AppSettings As New HostSettings
 
         Public ReadOnly Property CurrentWP As Workpiece
             Get
@@ -61,11 +67,22 @@ Namespace Global.Velvovex.A3DCore
     Partial Public Class Workpiece
         Public Type As WorkpieceType
         Public Owner As Object
-        ''' <summary>Machine to component: Shift(machine) gives component coordinates.</summary>
-        Public TransformMTC As New Transform
+        Private _mtc As New Transform
+        ''' <summary>
+        ''' Machine to component: Shift(machine) gives component coordinates. The host keeps one
+        ''' per alignment; the stand-in has one for all features.
+        ''' </summary>
+        Public Property TransformMTC(Optional feature As Feature = Nothing) As Transform
+            Get
+                Return _mtc
+            End Get
+            Set(value As Transform)
+                _mtc = value
+            End Set
+        End Property
         Public ReadOnly Property TransformCurrentMTC As Transform
             Get
-                Return TransformMTC
+                Return _mtc
             End Get
         End Property
         Public Sub New()
@@ -76,7 +93,7 @@ Namespace Global.Velvovex.A3DCore
         End Sub
         ''' <summary>Moves the component origin to the given machine point.</summary>
         Public Sub SetTranslationFromOffsetCoord(offset As CoOrdinate)
-            TransformMTC.SetTranslation(-offset.X, -offset.Y, -offset.Z)
+            _mtc.SetTranslation(-offset.X, -offset.Y, -offset.Z)
         End Sub
     End Class
 

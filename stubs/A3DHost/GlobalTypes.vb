@@ -193,6 +193,12 @@ Namespace Global.Velvovex.GlobalTypes
             r.i *= d : r.j *= d : r.k *= d
             Return r
         End Operator
+        Public Shared Operator +(a As Vector, b As Vector) As Vector
+            Return New Vector(a.i + b.i, a.j + b.j, a.k + b.k)
+        End Operator
+        Public Shared Operator -(a As Vector, b As Vector) As Vector
+            Return New Vector(a.i - b.i, a.j - b.j, a.k - b.k)
+        End Operator
         Public Shared Operator *(d As Double, v As Vector) As Vector
             Return v * d
         End Operator
