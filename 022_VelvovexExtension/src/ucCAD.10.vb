@@ -231,7 +231,7 @@ Partial Friend Class ucCAD
         tb.Tag = Nothing
         tb.Image = CustomisableResources.blank_48x48
         tb.Enabled = False
-        tb.DropDown = Nothing
+        tb.DropDown = New ToolStripDropDown ' detach the shared drop-down (Mono's setter rejects Nothing)
         tb.ShowDropDownArrow = False
         ControlText.Tooltip(tb, 4912)
     End Sub

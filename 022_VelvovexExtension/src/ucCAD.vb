@@ -105,8 +105,8 @@ Partial Friend Class ucCAD
     ''' </summary>
     Private _customViewMenuItems As List(Of ToolStripMenuItem)
 
-    Private _CADFileView As CADTypes.CameraView
-    Private _CADOutputView As CADTypes.CameraView
+    Private _CADFileView As New CADTypes.CameraView
+    Private _CADOutputView As New CADTypes.CameraView
 
     ''' <summary>
     ''' Like the other collections here, this is Nothing until it is assigned.

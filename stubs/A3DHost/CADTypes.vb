@@ -47,10 +47,48 @@ Namespace Global.VelvovexCADInterface.CADTypes
     Partial Public Class CameraView
         Public Valid As Boolean
         Public Transparency As Double
-        Public ViewMatrix As Double() = New Double(15) {}
+        Public ViewMatrix As Double()
         <Xml.Serialization.XmlIgnore>
         Public ViewImage As Image
         Public zSer_ImageData As Byte()
     End Class
+
+End Namespace
+
+Namespace Global.VelvovexCADInterface.CADTypes
+
+    ''' <summary>How the viewer draws the model, the probe and the axis cross.</summary>
+    Partial Public Structure DisplayOptions
+        Public Structure AxisCross
+            Public ShowAxisCross As Object
+            Public AxisCrossSize As Object
+            Public Origin As Object
+            Public MinSizePixels As Object
+            Public MarginPixels As Object
+            Public ShowRotationCube As Object
+            Public RotationCubeSize As Object
+        End Structure
+        Public ShowProbeApproach As Object
+        Public MeshDeviation As Object
+        Public PointSize As Object
+        Public ProbeTransparency As Object
+        Public AxisCrossOptions As AxisCross
+    End Structure
+
+    ''' <summary>The viewer's colours.</summary>
+    Partial Public Structure DisplayColours
+        Public Model As Object
+        Public ModelWires As Object
+        Public Background As Object
+        Public CADOutput As Object
+        Public MarkupText As Object
+        Public MarkupTextBackground As Object
+        Public Probe As Object
+        Public ProbeTriggered As Object
+        Public Selection As Object
+        Public PreSelection As Object
+        Public Stylus As Object
+        Public ApproachLine As Object
+    End Structure
 
 End Namespace

@@ -65,8 +65,13 @@ Namespace Global.Velvovex.A3DCore
     End Class
 
     Partial Public Class Workpiece
+        Public Enum WPOwner
+            Master
+            CAD
+            CADExt
+        End Enum
         Public Type As WorkpieceType
-        Public Owner As Object
+        Public Owner As WPOwner
         Private _mtc As New Transform
         ''' <summary>
         ''' Machine to component: Shift(machine) gives component coordinates. The host keeps one
@@ -177,8 +182,14 @@ Namespace Global.Velvovex.GlobalTypes
         Public Workpieces As New List(Of Velvovex.A3DCore.Workpiece)
         Public InspectionInfo As New InspectionInfo
         Public Sub SetCurrentWorkpiece(wp As Velvovex.A3DCore.Workpiece)
-            WP = wp
+            Me.WP = wp
         End Sub
+        ''' <summary>A new workpiece of the current type, with an owner.</summary>
+        Public Function AddNewWorkPiece(owner As Velvovex.A3DCore.Workpiece.WPOwner) As Velvovex.A3DCore.Workpiece
+            Dim wp As New Velvovex.A3DCore.Workpiece(Me.WP.Type) With {.Owner = owner}
+            Workpieces.Add(wp)
+            Return wp
+        End Function
     End Class
 
     ''' <summary>The inspection's revision history.</summary>

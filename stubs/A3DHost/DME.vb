@@ -140,6 +140,11 @@ Namespace Global.Velvovex.DME
             RaiseEvent ActiveProbeChanged(p)
             Return True
         End Function
+        ''' <summary>The host's machine probes (set up by the host).</summary>
+        Public Sub AddProbe(probe As CMMProbe)
+            _probes.Add(probe)
+            If _active Is Nothing Then _active = probe
+        End Sub
         Public Sub RaiseEvent_ProbesChanged(probeList As List(Of CMMProbe), activeProbe As CMMProbe)
             RaiseEvent ProbesChanged(probeList, activeProbe)
         End Sub
@@ -182,8 +187,24 @@ Namespace Global.Velvovex.DME
         End Enum
         Protected _name As String = ""
         Protected _probeType As ProbeTypes = ProbeTypes.Touch
-        Public Real As Boolean
+        Private ReadOnly _radius As Double = 1
+        Public Sub New()
+        End Sub
+        ''' <summary>A real touch probe of the host's machine.</summary>
+        Public Sub New(name As String, stylusRadius As Double)
+            _name = name
+            _radius = stylusRadius
+            _real = True
+        End Sub
+        Private _real As Boolean
+        ''' <summary>A physical probe (not one defined for offline programming).</summary>
+        Public ReadOnly Property Real As Boolean
+            Get
+                Return _real
+            End Get
+        End Property
         Public StyusName As String
+        <Xml.Serialization.XmlIgnore>
         Public StarDirection As ProbeManager.StylusDirectionEnum = CType(-1, ProbeManager.StylusDirectionEnum)
         Public Overridable ReadOnly Property Name As String
             Get
@@ -197,7 +218,7 @@ Namespace Global.Velvovex.DME
         End Property
         Public Overridable ReadOnly Property StylusRadius As Double
             Get
-                Return 1
+                Return _radius
             End Get
         End Property
         Public ReadOnly Property StylusDiameter As Double
@@ -282,7 +303,7 @@ End Namespace
 
 Namespace Global.Velvovex.GlobalTypes
 
-    Partial Public Class ProbeHeadABPosition
+    Partial Public Structure ProbeHeadABPosition
         Public AAxis As Double
         Public BAxis As Double
         Public ReadOnly Property AAxisDeg As Double
@@ -295,7 +316,7 @@ Namespace Global.Velvovex.GlobalTypes
                 Return BAxis
             End Get
         End Property
-    End Class
+    End Structure
 
     ''' <summary>Moves the drives carry out for the controller.</summary>
     Partial Public Class Drives

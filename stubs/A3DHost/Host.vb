@@ -1,32 +1,4 @@
 ' Stands in for the host metrology application's API (the A3D host of 022_VelvovexExtension).
-Namespace Global.Velvovex
-    Partial Public Class Extension
-        Partial Public Class CADCompareReport
-            Public Overridable Sub DoReport(reportFolder As String)
-            End Sub
-            Public Function GetDataLocation(ParamArray a() As Object) As Object
-                Return Nothing
-            End Function
-            Protected Overridable ReadOnly Property GetDataRangeName() As String
-                Get
-                    Return Nothing
-                End Get
-            End Property
-            Public Overridable Function GetParametersState() As String
-                Return Nothing
-            End Function
-            Public Function InsertRows(ParamArray a() As Object) As Object
-                Return Nothing
-            End Function
-            Public Function PauseWithEvents(ParamArray a() As Object) As Object
-                Return Nothing
-            End Function
-            Public Overridable Sub RestoreParametersState(state As String)
-            End Sub
-        End Class
-    End Class
-End Namespace
-
 Namespace Global.Velvovex.A3DCommonUI
     Partial Public Class ARLabel
         Inherits Label
@@ -121,7 +93,6 @@ Namespace Global.Velvovex.A3DControls.ToolStripExtensions
         Public Sub New(ParamArray a() As Object)
             MyBase.New(New TrackBar())
         End Sub
-        Public Property Trackbar As Object
     End Class
 End Namespace
 
@@ -240,7 +211,6 @@ Namespace Global.Velvovex.A3DCore
         End Function
         Public Property SPCRunID As Object
         Public Property TransformMTCNoLeapfrogAreYouSureYouDontNeedOne As Object
-        Public Shared Property WPOwner As Object
     End Class
     Partial Public Class WorkpieceType
         Public Property Dimensions As Object
@@ -534,6 +504,7 @@ Namespace Global.Velvovex.GlobalTypes
         End Class
     End Class
     Partial Public Class BoxVisual
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Property Material As Object
@@ -553,6 +524,7 @@ Namespace Global.Velvovex.GlobalTypes
         Public Property ToCAD As Object
     End Structure
     Partial Public Class ColouredPointsVisual
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Function Add(ParamArray a() As Object) As Object
@@ -674,20 +646,14 @@ Namespace Global.Velvovex.GlobalTypes
         Sub OnEvent(e As TouchEvent)
         Sub OnEvent(e As KeyboardEvent)
     End Interface
-    Partial Public Interface IMaterial
-    End Interface
+    Partial Public Class IMaterial
+    End Class
     Partial Public Interface IPluginProperties
     End Interface
-    Partial Public Interface IScene
-        Property Annotation As Object
-        Property General As Object
-        Property Markup As Object
-        Property Probe As Object
-    End Interface
-    Partial Public Interface ISceneLayer
-        Function Add(ParamArray a() As Object) As Object
-        Property Transform As Object
-    End Interface
+    Partial Public Class IScene
+    End Class
+    Partial Public Class ISceneLayer
+    End Class
     Partial Public Class IView
         Public Property RayAt As Object
     End Class
@@ -706,7 +672,6 @@ Namespace Global.Velvovex.GlobalTypes
         Public Shared Property FromBitmap As Object
     End Class
     Partial Public Class Inspection
-        Public Property AddNewWorkPiece As Object
     End Class
     Partial Public Module Instrumentation
         Public Property DebugTracer As Object
@@ -727,6 +692,7 @@ Namespace Global.Velvovex.GlobalTypes
         End Sub
     End Class
     Partial Public Class LineVisual3D
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Property Material As Object
@@ -740,6 +706,7 @@ Namespace Global.Velvovex.GlobalTypes
         Public Shared Property IsEffectivelyZero As Object
     End Class
     Partial Public Class ModelVisual
+        Inherits Visual
         Public Function ClearHighlightedFaces(ParamArray a() As Object) As Object
             Return Nothing
         End Function
@@ -843,6 +810,7 @@ Namespace Global.Velvovex.GlobalTypes
         Linear
     End Enum
     Partial Public Class OutlineTranslucentColorMaterial
+        Inherits IMaterial
         Public Sub New(ParamArray a() As Object)
         End Sub
     End Class
@@ -893,6 +861,7 @@ Namespace Global.Velvovex.GlobalTypes
         PointsFitStateStart
     End Enum
     Partial Public Class PolyLineVisual3D
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Property Material As Object
@@ -903,8 +872,8 @@ Namespace Global.Velvovex.GlobalTypes
         Public Property Stylus As Object
         Public Property Tip As Object
     End Class
-    Partial Public Class ProbeHeadABPosition
-    End Class
+    Partial Public Structure ProbeHeadABPosition
+    End Structure
     Partial Public Class ProbeKinematics
         Public Sub New(ParamArray a() As Object)
         End Sub
@@ -942,6 +911,7 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class ReadingStyle
     End Class
     Partial Public Class RectangularPlaneVisual
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Property Material As Object
@@ -989,15 +959,13 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class SettingsGroup
     End Class
     Partial Public Class SoScene
-        Public Sub New(ParamArray a() As Object)
-        End Sub
+        Inherits IScene
     End Class
     Partial Public Class SoView
         Inherits IView
-        Public Sub New(ParamArray a() As Object)
-        End Sub
     End Class
     Partial Public Class SolidColorMaterial
+        Inherits IMaterial
         Public Sub New(ParamArray a() As Object)
         End Sub
     End Class
@@ -1008,6 +976,7 @@ Namespace Global.Velvovex.GlobalTypes
         Public Shared Property Instance As Object
     End Class
     Partial Public Class SphereVisual
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Property Description As Object
@@ -1026,40 +995,19 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Module Tracer
     End Module
     Partial Public Class TranslucentColorMaterial
+        Inherits IMaterial
         Public Sub New(ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class UIAddin
-        Public Sub New(ParamArray a() As Object)
-        End Sub
     End Class
     Partial Public Structure Vector
     End Structure
-    Partial Public Class VelvovexCADViewerControl
-        Inherits UserControl
-        Public Function Create(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Property GetCADInterface As Object
-        Public Property GetCADViewer As Object
-    End Class
     Partial Public Class Visual
         Public Property Description As Object
         Public Property Transform As Object
     End Class
     Partial Public Class VisualCollection
-        Public Sub New(ParamArray a() As Object)
-        End Sub
-        Public Function Add(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function Clear(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function Remove(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Property Visible As Object
     End Class
     Partial Public Class VrmlVisual
         Inherits Visual
@@ -1067,6 +1015,7 @@ Namespace Global.Velvovex.GlobalTypes
         End Sub
     End Class
     Partial Public Class WhiskersVisual
+        Inherits Visual
         Public Sub New(ParamArray a() As Object)
         End Sub
         Public Function Add(ParamArray a() As Object) As Object
@@ -1078,6 +1027,7 @@ Namespace Global.Velvovex.GlobalTypes
         Public Property ShowMarkers As Object
     End Class
     Partial Public Class WireframeMaterial
+        Inherits IMaterial
         Public Sub New(ParamArray a() As Object)
         End Sub
     End Class
@@ -1297,19 +1247,8 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Shared Property CAD_OK As Object
     End Class
     Partial Public Class CADInterface
-        Public Property DebugOptions As Object
-        Public Property GetCADViewer As Object
-        Public Function SetDebugOptions(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
     End Class
     Partial Public Class CADViewer
-        Public Function AddShape(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function Clear(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function CreateScenegraph(ParamArray a() As Object) As Object
             Return Nothing
         End Function
@@ -1339,35 +1278,13 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Sub RaiseEvent_FileLoadStateEvent(ByVal loadState As CADTypes.FileLoadState, ByVal percentDone As Integer, ByRef cancel As Boolean)
             RaiseEvent FileLoadStateEvent(loadState, percentDone, cancel)
         End Sub
-        Public Function FitAll(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function GetCameraView(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function GetCameraViewMatrix(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Property GetModelScale As Object
-        Public Function GetModelVolume(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Property GetMouseMode As Object
-        Public Function GetRotationCubeOriginAndSizeInPixels(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function ImportFile(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Property Map3DToXY As Object
-        Public Property MapXYTo3D As Object
         Public Event MouseButtonEvent(ByVal xPos As Integer, ByVal yPos As Integer, ByVal mb As CADTypes.MouseButtonValue, ByVal pressed As Boolean,                                             ByVal modifiers As CADTypes.KeyState, ByVal clickObject As CADTypes.ClickObject, ByRef Handled As Integer)
         Public Sub RaiseEvent_MouseButtonEvent(ByVal xPos As Integer, ByVal yPos As Integer, ByVal mb As CADTypes.MouseButtonValue, ByVal pressed As Boolean,                                             ByVal modifiers As CADTypes.KeyState, ByVal clickObject As CADTypes.ClickObject, ByRef Handled As Integer)
             RaiseEvent MouseButtonEvent(xPos, yPos, mb, pressed, modifiers, clickObject, Handled)
         End Sub
-        Public Function MoveProbe(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function MoveProbeWithMouse(ParamArray a() As Object) As Object
             Return Nothing
         End Function
@@ -1379,46 +1296,10 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Sub RaiseEvent_PickedShapeEvent(selected As Boolean, shapeDetails As CADShapeDetails)
             RaiseEvent PickedShapeEvent(selected, shapeDetails)
         End Sub
-        Public Function RedrawCurrentModel(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function RemoveShape(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function RequestRedraw(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SelectFaces(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function SetAxisCrossMatrix(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Function SetBackgroundColour(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function SetCameraProperties(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetCameraView(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetClippingPlane(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetColour(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetDisplayColours(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetDisplayMode(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetDisplayOptions(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetMouseMode(ParamArray a() As Object) As Object
             Return Nothing
         End Function
         Public Function SetStylusProperties(ParamArray a() As Object) As Object
@@ -1427,19 +1308,10 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Function SetStylusTipColour(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Function SetTransparency(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function SetVisualisationMode(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Event ViewChangeEvent(changeState As CADTypes.ViewChangeState, changes As CADTypes.ViewChanges)
         Public Sub RaiseEvent_ViewChangeEvent(changeState As CADTypes.ViewChangeState, changes As CADTypes.ViewChanges)
             RaiseEvent ViewChangeEvent(changeState, changes)
         End Sub
-        Public Function WriteImage(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
     End Class
     Partial Public Class CameraView
     End Class
@@ -1450,7 +1322,6 @@ Namespace Global.VelvovexCADInterface.CADTypes
     Partial Public Structure Coordinate2D
     End Structure
     Partial Public Structure Coordinate3D
-        Public Property FromCAD As Object
     End Structure
     Public Enum DMEInterfaceState
         IS_CADToDME
@@ -1462,12 +1333,9 @@ Namespace Global.VelvovexCADInterface.CADTypes
         On_Inactive
     End Enum
     Partial Public Structure DebugOptions
-        Public Property DMEinterface As Object
         Public Property DrawLineBetweenPointsBeforeAndAfter As Object
         Public Property PointDisplay As Object
         Public Property PointError As Object
-        Public Property PointsFit As Object
-        Public Property ProbeMarker As Object
         Public Property RandomisePointError As Object
         Public Property RotationOffset As Object
         Public Property ShowBoundingBoxes As Object
@@ -1479,20 +1347,8 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Property Y As Object
         Public Property Z As Object
     End Structure
-    Partial Public Class DisplayColours
-        Public Property ApproachLine As Object
-        Public Property Background As Object
-        Public Property CADOutput As Object
-        Public Property MarkupText As Object
-        Public Property MarkupTextBackground As Object
-        Public Property Model As Object
-        Public Property ModelWires As Object
-        Public Property PreSelection As Object
-        Public Property Probe As Object
-        Public Property ProbeTriggered As Object
-        Public Property Selection As Object
-        Public Property Stylus As Object
-    End Class
+    Partial Public Structure DisplayColours
+    End Structure
     Public Enum DisplayMode
         All
         FlatLines
@@ -1501,13 +1357,8 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Shaded
         Wireframe
     End Enum
-    Partial Public Class DisplayOptions
-        Public Property AxisCrossOptions As Object
-        Public Property MeshDeviation As Object
-        Public Property PointSize As Object
-        Public Property ProbeTransparency As Object
-        Public Property ShowProbeApproach As Object
-    End Class
+    Partial Public Structure DisplayOptions
+    End Structure
     Public Enum FileLoadState
         Aborted
         Aborting
@@ -1557,6 +1408,9 @@ Namespace Global.VelvovexCADInterface.CADTypes
     End Enum
     Partial Public Structure Vector3D
     End Structure
+    Partial Public Class VelvovexCADViewerControl
+        Inherits UserControl
+    End Class
     Public Enum ViewChangeState
         Ended
     End Enum

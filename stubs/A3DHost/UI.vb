@@ -79,6 +79,9 @@ Namespace Global.Velvovex.A3DCommonUI
             Dim parts = {a, b, c, d}.Where(Function(x) x IsNot Nothing).Select(Function(x) If(TypeOf x Is Exception, DirectCast(x, Exception).Message, x.ToString()))
             Dim text = String.Join(Environment.NewLine, parts)
             Trace.WriteLine(text, "ErrorMessage")
+            For Each ex In {a, b, c, d}.OfType(Of Exception)()
+                Console.Error.WriteLine("ErrorMessage: " & ex.ToString())
+            Next
             If options <> Options.Ignore Then MessageBox.Show(owner, text, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Sub
     End Class
@@ -282,6 +285,33 @@ Namespace Global.Velvovex.A3DCommonUI
 End Namespace
 
 Namespace Global.Velvovex.GlobalTypes
+
+End Namespace
+
+Namespace Global.Velvovex.A3DControls.ToolStripExtensions
+
+    ''' <summary>A track bar on a tool strip.</summary>
+    Partial Public Class ToolStripTrackbar
+        Public ReadOnly Property Trackbar As TrackBar
+            Get
+                Return DirectCast(Control, TrackBar)
+            End Get
+        End Property
+    End Class
+
+End Namespace
+
+Namespace Global.Velvovex.GlobalTypes
+
+    ''' <summary>A toolbar an extension adds to one of the host's ribbons.</summary>
+    Partial Public Class UIAddin
+        Public ReadOnly Key As String
+        Public ReadOnly Toolbar As ToolStrip
+        Public Sub New(key As String, toolbar As ToolStrip)
+            Me.Key = key
+            Me.Toolbar = toolbar
+        End Sub
+    End Class
 
     ''' <summary>The host's list of setup pages, by path.</summary>
     Public Class SetupInfoList(Of T)

@@ -218,8 +218,17 @@ Namespace Global.Velvovex.A3DUtilities
 
     ''' <summary>Sets control texts and tooltips from the language file.</summary>
     Partial Public Module ControlText
-        Public Sub SetText(target As Object, id As Integer, Optional addColon As Boolean = False)
-            Dim text = MsgString(id) & If(addColon, ":", "")
+        Public Sub SetText(target As Object, text As String)
+            If TypeOf target Is Control Then
+                DirectCast(target, Control).Text = text
+            ElseIf TypeOf target Is ToolStripItem Then
+                DirectCast(target, ToolStripItem).Text = text
+            End If
+        End Sub
+        ''' <summary>Text number id on a control; the third argument is a colon flag or a tooltip text number.</summary>
+        Public Sub SetText(target As Object, id As Integer, Optional colonOrTooltip As Object = Nothing)
+            If TypeOf colonOrTooltip Is Integer OrElse (colonOrTooltip IsNot Nothing AndAlso colonOrTooltip.GetType().IsEnum) Then Tooltip(target, CInt(colonOrTooltip))
+            Dim text = MsgString(id) & If(TypeOf colonOrTooltip Is Boolean AndAlso CBool(colonOrTooltip), ":", "")
             If TypeOf target Is Control Then
                 DirectCast(target, Control).Text = text
             ElseIf TypeOf target Is ToolStripItem Then
@@ -231,9 +240,12 @@ Namespace Global.Velvovex.A3DUtilities
         Public Sub Tooltip(tip As ToolTip, target As Control, id As Integer)
             tip.SetToolTip(target, MsgString(id))
         End Sub
+        Public Sub Tooltip(target As Object, text As String)
+            If TypeOf target Is ToolStripItem Then DirectCast(target, ToolStripItem).ToolTipText = text
+        End Sub
         Public Sub Tooltip(target As Object, id As Integer, Optional tip As ToolTip = Nothing)
             If TypeOf target Is ToolStripItem Then
-                DirectCast(target, ToolStripItem).ToolTipText = MsgString(id)
+                Tooltip(target, MsgString(id))
             ElseIf tip IsNot Nothing AndAlso TypeOf target Is Control Then
                 tip.SetToolTip(DirectCast(target, Control), MsgString(id))
             End If
@@ -314,10 +326,20 @@ Namespace Global.Velvovex.A3DUtilities
     Partial Public Class ApplicationSettingsManager
         Protected ReadOnly Settings As ApplicationSettings
         Private ReadOnly _groups As New Dictionary(Of Type, SettingsGroup)
+        ''' <summary>Every manager made, so the host can save all settings at once.</summary>
+        Private Shared ReadOnly _managers As New List(Of WeakReference(Of ApplicationSettingsManager))
         Public Sub New()
         End Sub
         Public Sub New(settings As ApplicationSettings)
             Me.Settings = settings
+            _managers.Add(New WeakReference(Of ApplicationSettingsManager)(Me))
+        End Sub
+        ''' <summary>What the host does after its setup dialog's OK: saves every manager's groups.</summary>
+        Public Shared Sub SaveAll()
+            For Each w In _managers
+                Dim m As ApplicationSettingsManager = Nothing
+                If w.TryGetTarget(m) Then m.SaveSettings()
+            Next
         End Sub
         Public Overridable Sub GetSettings()
         End Sub

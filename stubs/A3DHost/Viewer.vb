@@ -1,0 +1,311 @@
+' Stands in for the host's CAD viewer (the viewer control, its CAD interface and viewer, the
+' 3-D scene) that 022_VelvovexExtension drives. No renderer: the control paints the model's
+' faces in a plain projection. ImportFile reads a small text model file (one primitive a line,
+' see ModelFile) into the geometry kernel's model 1, as the host viewer fills it.
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports Velvovex.GlobalTypes
+
+Namespace Global.VelvovexCADInterface.CADTypes
+
+    Partial Public Structure Coordinate3D
+        Public Function FromCAD() As CoOrdinate
+            Return New CoOrdinate(X, Y, Z)
+        End Function
+    End Structure
+
+    Public Structure XYZ
+        Public X As Double
+        Public Y As Double
+        Public Z As Double
+    End Structure
+
+    ''' <summary>The viewer's debug drawing options.</summary>
+    Partial Public Structure DebugOptions
+        Public Structure PointsFitOptions
+            Public DrawLineBetweenPointsBeforeAndAfter As Boolean
+            Public PointDisplay As Object
+            Public ShowBoundingBoxes As Boolean
+            Public ShowPointsAfter As Boolean
+            Public ShowPointsBefore As Boolean
+        End Structure
+        Public Structure DMEInterfaceOptions
+            Public TranslationOffset As XYZ
+            Public RotationOffset As XYZ
+            Public PointError As XYZ
+            Public RandomisePointError As Boolean
+        End Structure
+        Public Structure ProbeMarkerOptions
+            Public Unused As Boolean
+        End Structure
+        Public PointsFit As PointsFitOptions
+        Public DMEinterface As DMEInterfaceOptions
+        Public ProbeMarker As ProbeMarkerOptions
+    End Structure
+
+    Partial Public Class CADInterface
+        Private ReadOnly _viewer As CADViewer
+        Public DebugOptions As DebugOptions
+        Public Sub New(viewer As CADViewer)
+            _viewer = viewer
+        End Sub
+        Public Function GetCADViewer() As CADViewer
+            Return _viewer
+        End Function
+        Public Sub SetDebugOptions(options As DebugOptions)
+            DebugOptions = options
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The viewer: loads model files into the kernel, keeps display settings, the camera view,
+    ''' the probe position and selected faces, and raises the events the plug-in handles.
+    ''' </summary>
+    Partial Public Class CADViewer
+        Private Const Kernel As String = "A3DGeomOccNative.dll"
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function GeometryEngine_GetModel(id As Integer) As IntPtr
+        End Function
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Sub Model_Reset(model As IntPtr)
+        End Sub
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_AddBox(model As IntPtr, p1 As CoOrdinate, p2 As CoOrdinate) As Integer
+        End Function
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_AddSphere(model As IntPtr, o As CoOrdinate, r As Double) As Integer
+        End Function
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_AddCylinder(model As IntPtr, o As CoOrdinate, d As CoOrdinate, s As CoOrdinate, h As Double, r As Double, a As Double) As Integer
+        End Function
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_AddCone(model As IntPtr, o As CoOrdinate, d As CoOrdinate, h As Double, r1 As Double, r2 As Double) As Integer
+        End Function
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_AddFace(model As IntPtr, p As CoOrdinate(), n As Integer) As Integer
+        End Function
+
+        Public ReadOnly Property Model As IntPtr
+            Get
+                Return GeometryEngine_GetModel(1)
+            End Get
+        End Property
+
+        ''' <summary>The primitives loaded, as read from the file (for drawing and the model volume).</summary>
+        Public ReadOnly Shapes As New List(Of Double())
+        Public LoadedFile As String
+        Public DisplayMode As DisplayMode
+        Public VisualisationMode As VisualisationMode
+        Public MouseMode As MouseMode = MouseMode.Rotate
+        Public BackgroundColour As Color = Color.White
+        Public Transparency As Double
+        Public DisplayOptions As DisplayOptions
+        Public DisplayColours As DisplayColours
+        Public ProbePosition As Coordinate3D
+        Public SelectedFaces As Integer() = {}
+        Public ClipNormal As Vector3D
+        Public CameraMatrix As Double() = {1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1}
+        Public ShapeSelectEnabled As Boolean
+        Public PointSelectEnabled As Boolean
+        Public ReadOnly ShapeColours As New Dictionary(Of String, Color)
+        Public Scale As Double = 1
+
+        ''' <summary>
+        ''' Reads a model file into the kernel's model 1, reporting progress. Lines:
+        ''' "box x1 y1 z1 x2 y2 z2", "sphere x y z r", "cylinder x y z i j k length r",
+        ''' "cone x y z i j k length r1 r2", "face x1 y1 z1 x2 y2 z2 x3 y3 z3 ...";
+        ''' "#" starts a comment.
+        ''' </summary>
+        Public Sub ImportFile(Optional filename As String = Nothing, Optional async As Boolean = False)
+            Dim cancel As Boolean
+            RaiseEvent FileLoadStateEvent(FileLoadState.LoadingFile, 0, cancel)
+            Try
+                Dim lines = File.ReadAllLines(filename)
+                Model_Reset(Model)
+                Shapes.Clear()
+                For i As Integer = 0 To lines.Length - 1
+                    Dim parts = lines(i).Split("#"c)(0).Split({" "c, ","c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+                    If parts.Length = 0 Then Continue For
+                    Dim v = parts.Skip(1).Select(Function(s) Double.Parse(s, Globalization.CultureInfo.InvariantCulture)).ToArray()
+                    Select Case parts(0).ToLowerInvariant()
+                        Case "box" : Model_AddBox(Model, New CoOrdinate(v(0), v(1), v(2)), New CoOrdinate(v(3), v(4), v(5)))
+                        Case "sphere" : Model_AddSphere(Model, New CoOrdinate(v(0), v(1), v(2)), v(3))
+                        Case "cylinder" : Model_AddCylinder(Model, New CoOrdinate(v(0), v(1), v(2)), New CoOrdinate(v(3), v(4), v(5)), New CoOrdinate(1, 0, 0), v(6), v(7), 360)
+                        Case "cone" : Model_AddCone(Model, New CoOrdinate(v(0), v(1), v(2)), New CoOrdinate(v(3), v(4), v(5)), v(6), v(7), v(8))
+                        Case "face"
+                            Dim pts = Enumerable.Range(0, v.Length \ 3).Select(Function(k) New CoOrdinate(v(3 * k), v(3 * k + 1), v(3 * k + 2))).ToArray()
+                            Model_AddFace(Model, pts, pts.Length)
+                        Case Else : Throw New InvalidDataException($"{filename} line {i + 1}: unknown primitive '{parts(0)}'")
+                    End Select
+                    Shapes.Add({CDbl(Array.IndexOf({"box", "sphere", "cylinder", "cone", "face"}, parts(0).ToLowerInvariant()))}.Concat(v).ToArray())
+                    RaiseEvent FileLoadStateEvent(FileLoadState.BuildingModel, (i + 1) * 100 \ lines.Length, cancel)
+                    If cancel Then
+                        Model_Reset(Model)
+                        Shapes.Clear()
+                        RaiseEvent FileLoadStateEvent(FileLoadState.Aborted, 0, cancel)
+                        Exit Sub
+                    End If
+                Next
+                LoadedFile = filename
+                RaiseEvent FileLoadStateEvent(FileLoadState.Rendering, 100, cancel)
+                RaiseEvent FileLoadStateEvent(FileLoadState.Done, 100, cancel)
+            Catch ex As Exception
+                Trace.WriteLine(ex.Message, "CADViewer.ImportFile")
+                RaiseEvent FileLoadStateEvent(FileLoadState.Error, 0, cancel)
+            End Try
+        End Sub
+
+        Public Sub Clear()
+            Model_Reset(Model)
+            Shapes.Clear()
+            LoadedFile = Nothing
+        End Sub
+
+        ''' <summary>The axis-aligned extent of the loaded primitives (zero when empty).</summary>
+        Public Sub GetModelVolume(ByRef xMin As Double, ByRef yMin As Double, ByRef zMin As Double, ByRef xMax As Double, ByRef yMax As Double, ByRef zMax As Double)
+            Dim pts As New List(Of Double())
+            For Each s In Shapes
+                Select Case CInt(s(0))
+                    Case 0 : pts.Add({s(1), s(2), s(3)}) : pts.Add({s(4), s(5), s(6)})
+                    Case 1 : pts.Add({s(1) - s(4), s(2) - s(4), s(3) - s(4)}) : pts.Add({s(1) + s(4), s(2) + s(4), s(3) + s(4)})
+                    Case 2, 3
+                        Dim r = Math.Max(s(8), If(s.Length > 9, s(9), 0))
+                        pts.Add({s(1) - r, s(2) - r, s(3) - r}) : pts.Add({s(1) + r, s(2) + r, s(3) + r})
+                        pts.Add({s(1) + s(4) * s(7) - r, s(2) + s(5) * s(7) - r, s(3) + s(6) * s(7) - r})
+                        pts.Add({s(1) + s(4) * s(7) + r, s(2) + s(5) * s(7) + r, s(3) + s(6) * s(7) + r})
+                    Case 4
+                        For k As Integer = 1 To s.Length - 3 Step 3
+                            pts.Add({s(k), s(k + 1), s(k + 2)})
+                        Next
+                End Select
+            Next
+            If pts.Count = 0 Then pts.Add({0, 0, 0})
+            xMin = pts.Min(Function(p) p(0)) : yMin = pts.Min(Function(p) p(1)) : zMin = pts.Min(Function(p) p(2))
+            xMax = pts.Max(Function(p) p(0)) : yMax = pts.Max(Function(p) p(1)) : zMax = pts.Max(Function(p) p(2))
+        End Sub
+
+        Public Function GetModelScale() As Double
+            Return Scale
+        End Function
+        ''' <summary>Screen position of a model point in the plain top view (X right, Y up), pixels = mm * scale.</summary>
+        Public Function Map3DToXY(c As Coordinate3D) As Coordinate2D
+            Return New Coordinate2D(c.X * Scale, -c.Y * Scale)
+        End Function
+        Public Function MapXYTo3D(p As Object) As Coordinate3D
+            Dim x As Double = CDbl(p.X), y As Double = CDbl(p.Y)
+            Return New Coordinate3D(x / Scale, -y / Scale, 0)
+        End Function
+        Public Sub GetRotationCubeOriginAndSizeInPixels(ByRef originX As Integer, ByRef originY As Integer, ByRef size As Integer)
+            originX = 0 : originY = 0 : size = 0
+        End Sub
+
+        Public Sub SetDisplayMode(mode As DisplayMode)
+            DisplayMode = mode
+        End Sub
+        Public Sub SetVisualisationMode(mode As VisualisationMode)
+            VisualisationMode = mode
+        End Sub
+        Public Sub SetMouseMode(mode As MouseMode)
+            MouseMode = mode
+        End Sub
+        Public Function GetMouseMode() As MouseMode
+            Return MouseMode
+        End Function
+        Public Sub SetBackgroundColour(c As Color)
+            BackgroundColour = c
+        End Sub
+        Public Sub SetTransparency(t As Double)
+            Transparency = t
+        End Sub
+        Public Sub SetTransparency(shapeType As Object, shapeId As Integer, t As Double)
+        End Sub
+        Public Sub SetDisplayOptions(options As DisplayOptions)
+            DisplayOptions = options
+        End Sub
+        Public Sub SetDisplayColours(colours As DisplayColours)
+            DisplayColours = colours
+        End Sub
+        Public Sub SetColour(layer As Integer, shapeId As Integer, c As Color)
+            ShapeColours($"{layer}/{shapeId}") = c
+        End Sub
+        Public Sub AddShape(layer As Object, shapeId As Integer, c As Color)
+            ShapeColours($"{CInt(layer)}/{shapeId}") = c
+        End Sub
+        Public Sub RemoveShape(layer As Object, shapeId As Integer)
+            ShapeColours.Remove($"{CInt(layer)}/{shapeId}")
+        End Sub
+        Public Sub SelectFaces(selected As Boolean, faces As Integer())
+            SelectedFaces = If(selected AndAlso faces IsNot Nothing, faces, New Integer() {})
+        End Sub
+        Public Sub MoveProbe(c As Coordinate3D)
+            ProbePosition = c
+        End Sub
+        Public Sub SetClippingPlane(normal As Vector3D, offset As Double)
+            ClipNormal = normal
+        End Sub
+        ''' <summary>Saves the current view (camera matrix) into a camera view.</summary>
+        Public Sub GetCameraView(view As CameraView)
+            If view Is Nothing Then Exit Sub
+            view.ViewMatrix = CType(CameraMatrix.Clone(), Double())
+            view.Valid = True
+        End Sub
+        Public Sub SetCameraView(view As CameraView)
+            If view IsNot Nothing AndAlso view.Valid AndAlso view.ViewMatrix IsNot Nothing Then CameraMatrix = CType(view.ViewMatrix.Clone(), Double())
+        End Sub
+        ''' <summary>Writes a picture of a region of the model (the vision system's camera image).</summary>
+        Public Sub WriteImage(corner1 As Coordinate3D, corner2 As Coordinate3D, width As Integer, height As Integer, filename As String, background As Object, dpi As Double)
+            WriteImage(width, height, filename, background, dpi)
+        End Sub
+        ''' <summary>Writes a picture of the view: background and the loaded model's extent, top view.</summary>
+        Public Sub WriteImage(width As Integer, height As Integer, filename As String, background As Object, dpi As Double)
+            Using bmp As New Bitmap(width, height), g = Graphics.FromImage(bmp)
+                g.Clear(BackgroundColour)
+                Dim xMin, yMin, zMin, xMax, yMax, zMax As Double
+                GetModelVolume(xMin, yMin, zMin, xMax, yMax, zMax)
+                Dim s = Math.Min((width - 4) / Math.Max(xMax - xMin, 1), (height - 4) / Math.Max(yMax - yMin, 1))
+                g.DrawRectangle(Pens.DimGray, CSng(2), CSng(2), CSng((xMax - xMin) * s), CSng((yMax - yMin) * s))
+                bmp.Save(filename)
+            End Using
+        End Sub
+        Public Sub FitAll()
+        End Sub
+        Public Sub RequestRedraw()
+        End Sub
+        Public Sub RedrawCurrentModel()
+        End Sub
+    End Class
+
+    ''' <summary>The viewer's drawing surface: paints the loaded primitives in a top view.</summary>
+    Partial Public Class VelvovexCADViewerControl
+        Private _viewer As CADViewer
+        Private _interface As CADInterface
+        Public Sub Create()
+            _viewer = New CADViewer
+            _interface = New CADInterface(_viewer)
+            BackColor = Color.White
+            DoubleBuffered = True
+        End Sub
+        Public Function GetCADInterface() As CADInterface
+            Return _interface
+        End Function
+        Public Function GetCADViewer() As CADViewer
+            Return _viewer
+        End Function
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If _viewer Is Nothing OrElse _viewer.Shapes.Count = 0 Then Exit Sub
+            Dim xMin, yMin, zMin, xMax, yMax, zMax As Double
+            _viewer.GetModelVolume(xMin, yMin, zMin, xMax, yMax, zMax)
+            Dim s = 0.8 * Math.Min(Width / Math.Max(xMax - xMin, 1), Height / Math.Max(yMax - yMin, 1))
+            Dim ox = (Width - (xMax - xMin) * s) / 2 - xMin * s, oy = (Height + (yMax - yMin) * s) / 2 + yMin * s
+            Dim P = Function(x As Double, y As Double) New PointF(CSng(ox + x * s), CSng(oy - y * s))
+            For Each sh In _viewer.Shapes
+                Select Case CInt(sh(0))
+                    Case 0
+                        Dim a = P(Math.Min(sh(1), sh(4)), Math.Max(sh(2), sh(5)))
+                        e.Graphics.DrawRectangle(Pens.SteelBlue, a.X, a.Y, CSng(Math.Abs(sh(4) - sh(1)) * s), CSng(Math.Abs(sh(5) - sh(2)) * s))
+                    Case 1, 2, 3
+                        Dim r = CSng(If(CInt(sh(0)) = 1, sh(4), sh(8)) * s), c = P(sh(1), sh(2))
+                        e.Graphics.DrawEllipse(Pens.SteelBlue, c.X - r, c.Y - r, 2 * r, 2 * r)
+                    Case 4
+                        Dim pts = Enumerable.Range(0, (sh.Length - 1) \ 3).Select(Function(k) P(sh(1 + 3 * k), sh(2 + 3 * k))).ToArray()
+                        If pts.Length > 1 Then e.Graphics.DrawPolygon(Pens.SteelBlue, pts)
+                End Select
+            Next
+        End Sub
+    End Class
+
+End Namespace
