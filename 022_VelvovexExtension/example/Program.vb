@@ -12,7 +12,7 @@ Imports Velvovex.GlobalTypes
 ''' LoadSettings and Show, then Close on exit. "--offline" sets the host's offline state, so the
 ''' extension installs its own simulated controller; a file argument is loaded as the CAD model.
 ''' </summary>
-Module Program
+Public Module Program
 
     <STAThread>
     Sub Main(args As String())

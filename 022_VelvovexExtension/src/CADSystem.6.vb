@@ -139,7 +139,7 @@ Partial Class CADSystem
     Friend Sub SetStylusProperties(diameter As Double, direction As Vector, secondary As Vector?)
         If _CADViewer Is Nothing Then Exit Sub
         Dim v = MachineToCad(direction)
-        Dim v2 = If(secondary.HasValue AndAlso secondary.Value.Valid, MachineToCad(secondary.Value), New Vector(False))
+        Dim v2 = If(secondary.HasValue AndAlso secondary.Value.Valid, MachineToCad(secondary.Value), New Vector(True))
         _CADViewer.SetStylusProperties(diameter, k_default_stylus_length, 4.0, Conversions.ToCAD(v), Conversions.ToCAD(v2))
     End Sub
 

@@ -149,9 +149,9 @@ Partial Friend Class ucCAD
 
     Private _modelMoveData As ModelMoveData
 
-    Private _measurePlaneDetails As ModelPlaneDetails
+    Private _measurePlaneDetails As New ModelPlaneDetails
 
-    Private _clipPlaneDetails As ModelPlaneDetails
+    Private _clipPlaneDetails As New ModelPlaneDetails
 
     Private _moveViaEnabled As Boolean
     Private _moveViaMargin As Integer

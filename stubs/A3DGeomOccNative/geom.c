@@ -40,7 +40,7 @@ typedef struct {
   V3 *rp, *ra, *rm, *rn; double *rr, *re;
 } Model;
 
-#define MAXMODELS 16
+#define MAXMODELS 4096
 static Model models[MAXMODELS];
 
 static Face *newFace(Model *m, int kind, int shape) {

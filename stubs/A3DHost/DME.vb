@@ -42,7 +42,7 @@ Namespace Global.Velvovex.DME
         Public UISyncObject As Form
         Public CurrentProbePosition As CoOrdinate = New CoOrdinate(0, 0, 0)
         Public Overridable Function CurrentHeadAlignment() As ProbeHeadAB
-            Return New ProbeHeadAB(True)
+            Return New ProbeHeadAB(False)
         End Function
         Public Overridable Sub Open(parentDME As DMESystem, uiSyncObject As Form, theError As A3DError)
             Me.ParentDME = parentDME
@@ -292,8 +292,9 @@ Namespace Global.Velvovex.A3DUtilities
     Partial Public Class ProbeHeadAB
         Public Sub New()
         End Sub
-        Public Sub New(valid As Boolean)
-            Me.Valid = valid
+        ''' <summary>An invalid head position (True), to be set later, or a valid vertical one (False).</summary>
+        Public Sub New(invalid As Boolean)
+            Valid = Not invalid
         End Sub
         Public Sub New(direction As Vector)
             PrimaryVector = direction

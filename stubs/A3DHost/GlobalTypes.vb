@@ -15,9 +15,9 @@ Namespace Global.Velvovex.GlobalTypes
         Public Sub New(x As Double, y As Double, z As Double)
             Me.X = x : Me.Y = y : Me.Z = z
         End Sub
-        ''' <summary>A valid origin (True) or an invalid coordinate (False).</summary>
-        Public Sub New(valid As Boolean)
-            If Not valid Then InValidate()
+        ''' <summary>An invalid coordinate (True), to be set later, or the origin (False).</summary>
+        Public Sub New(invalid As Boolean)
+            If invalid Then InValidate()
         End Sub
         Public Sub New(c As CoOrdinate)
             X = c.X : Y = c.Y : Z = c.Z
@@ -57,6 +57,16 @@ Namespace Global.Velvovex.GlobalTypes
         End Sub
         Public Function Distance(c As CoOrdinate) As Double
             Return Math.Sqrt((X - c.X) ^ 2 + (Y - c.Y) ^ 2 + (Z - c.Z) ^ 2)
+        End Function
+        ''' <summary>Distance from the origin.</summary>
+        Public ReadOnly Property Length As Double
+            Get
+                Return Math.Sqrt(X * X + Y * Y + Z * Z)
+            End Get
+        End Property
+        ''' <summary>The same point as the CAD viewer's type.</summary>
+        Public Function ToCAD() As VelvovexCADInterface.CADTypes.Coordinate3D
+            Return New VelvovexCADInterface.CADTypes.Coordinate3D(X, Y, Z)
         End Function
         ''' <summary>The point reached by going <paramref name="length"/> along <paramref name="v"/>.</summary>
         Public Function Project(v As Vector, length As Double) As CoOrdinate
@@ -118,9 +128,9 @@ Namespace Global.Velvovex.GlobalTypes
             Me.i = i : Me.j = j : Me.k = k
             If normalise Then Me.Normalise()
         End Sub
-        ''' <summary>A valid zero vector (True) or an invalid one (False).</summary>
-        Public Sub New(valid As Boolean)
-            If Not valid Then InValidate()
+        ''' <summary>An invalid vector (True), to be set later, or a zero vector (False).</summary>
+        Public Sub New(invalid As Boolean)
+            If invalid Then InValidate()
         End Sub
         Public Sub New(ijk As Double(), normalise As Boolean)
             i = ijk(0) : j = ijk(1) : k = ijk(2)

@@ -7,8 +7,8 @@ Namespace Global.Velvovex.GlobalTypes
         Public Coordinate As CoOrdinate
         Public Vector As Vector
         Public Sub New()
-            Coordinate = New CoOrdinate(False)
-            Vector = New Vector(False)
+            Coordinate = New CoOrdinate(True)
+            Vector = New Vector(True)
         End Sub
         Public Sub New(c As CoOrdinate, v As Vector)
             Coordinate = c
@@ -34,8 +34,8 @@ Namespace Global.Velvovex.GlobalTypes
 
     ''' <summary>An axis-aligned box.</summary>
     Partial Public Class BoundingBox
-        Public Min As CoOrdinate = New CoOrdinate(False)
-        Public Max As CoOrdinate = New CoOrdinate(False)
+        Public Min As CoOrdinate = New CoOrdinate(True)
+        Public Max As CoOrdinate = New CoOrdinate(True)
         Public Sub New()
         End Sub
         Public Sub New(min As CoOrdinate, max As CoOrdinate)
@@ -79,13 +79,15 @@ Namespace Global.Velvovex.GlobalTypes
             Dim text = If(TypeOf msg Is Exception, DirectCast(msg, Exception).Message, CStr(msg))
             _messages.Add(If(context.Length > 0, String.Join(" ", context) & ": ", "") & text)
         End Sub
+        ''' <summary>Further error texts by key.</summary>
+        Public ReadOnly Data As New Dictionary(Of String, String)
         Public ReadOnly Property IsEmpty As Boolean
             Get
-                Return _messages.Count = 0
+                Return _messages.Count = 0 AndAlso Data.Count = 0
             End Get
         End Property
         Public Function GetAdditionalData(separator As String) As String
-            Return String.Join(If(separator, "") & Environment.NewLine, _messages)
+            Return String.Join(If(separator, "") & Environment.NewLine, _messages.Concat(Data.Values))
         End Function
     End Class
 

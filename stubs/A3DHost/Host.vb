@@ -128,7 +128,9 @@ Namespace Global.Velvovex.A3DCore
         Inherits FeatureDefinition
     End Class
     Partial Public Class Feature
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Constructed As Object
         Public Property DisplayColour As Object
@@ -261,7 +263,9 @@ Namespace Global.Velvovex.A3DUtilities
     Partial Public Class LRDescriptionAttribute
     End Class
     Partial Public Class MruFileList
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Function Add(ParamArray a() As Object) As Object
             Return Nothing
@@ -352,7 +356,9 @@ Namespace Global.Velvovex.DME
             Public Shared Property Z As Object
         End Class
         Partial Public Class ProbeEventProperties
-            Public Sub New(ParamArray a() As Object)
+            Public Sub New()
+            End Sub
+            Public Sub New(a0 As Object, ParamArray a() As Object)
             End Sub
             Public Property ApproachVector As Object
             Public Property CircleCentre As Object
@@ -372,7 +378,9 @@ Namespace Global.Velvovex.DME
     Partial Public Class MetrologyCompensations
     End Class
     Partial Public Class ProbeData
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class ProbeManager
@@ -434,7 +442,6 @@ End Namespace
 
 Namespace Global.Velvovex.GlobalTypes
     Partial Public Class A3DError
-        Public Property Data As Object
     End Class
     Partial Public Class A3DEventManagerCore
         Public Event CurrentWorkpieceChanged(wp As Workpiece, workpieceIndex As Integer)
@@ -495,7 +502,9 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class BoundingBox
     End Class
     Partial Public Class BoundingBoxFreelyOriented
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Edges As Object
         Partial Public Class AnEdge
@@ -505,7 +514,9 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class BoxVisual
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Material As Object
         Public Property Transform As Object
@@ -520,12 +531,12 @@ Namespace Global.Velvovex.GlobalTypes
         Public Shared Property XY As Object
     End Class
     Partial Public Structure CoOrdinate
-        Public Property Length As Object
-        Public Property ToCAD As Object
     End Structure
     Partial Public Class ColouredPointsVisual
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Function Add(ParamArray a() As Object) As Object
             Return Nothing
@@ -559,12 +570,16 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class DataPointAlignedProbeCircle
         Inherits DataPoint
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class DataPointAlignedTouchCAD
         Inherits DataPoint
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class DataPointArmScan
@@ -580,21 +595,29 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class DataPointProbeCircle
         Inherits DataPoint
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class DataPointProbeCommonData
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class DataPointTouch
         Inherits DataPoint
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class DataPointTouchCAD
         Inherits DataPoint
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class DataPointsFitInfo
@@ -627,7 +650,9 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class FileDetails
         Public Shared Property FileType As Object
         Partial Public Class FileEntry
-            Public Sub New(ParamArray a() As Object)
+            Public Sub New()
+            End Sub
+            Public Sub New(a0 As Object, ParamArray a() As Object)
             End Sub
         End Class
     End Class
@@ -688,18 +713,24 @@ Namespace Global.Velvovex.GlobalTypes
         eRMS
     End Enum
     Partial Public Class Line
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class LineVisual3D
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Material As Object
         Public Property Transform As Object
     End Class
     Partial Public Class MRUFile
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class MathsUtils
@@ -811,18 +842,24 @@ Namespace Global.Velvovex.GlobalTypes
     End Enum
     Partial Public Class OutlineTranslucentColorMaterial
         Inherits IMaterial
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class Pair
     End Class
     Partial Public Class Plane
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property d As Object
     End Class
     Partial Public Class PlotObject
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property CurrentX As Object
         Public Property CurrentY As Object
@@ -862,7 +899,9 @@ Namespace Global.Velvovex.GlobalTypes
     End Enum
     Partial Public Class PolyLineVisual3D
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Material As Object
     End Class
@@ -875,10 +914,14 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Structure ProbeHeadABPosition
     End Structure
     Partial Public Class ProbeKinematics
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Partial Public Class BoundingBoxAndAttachment
-            Public Sub New(ParamArray a() As Object)
+            Public Sub New()
+            End Sub
+            Public Sub New(a0 As Object, ParamArray a() As Object)
             End Sub
         End Class
     End Class
@@ -912,7 +955,9 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class RectangularPlaneVisual
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Material As Object
     End Class
@@ -925,7 +970,9 @@ Namespace Global.Velvovex.GlobalTypes
         End Class
     End Class
     Partial Public Class ReportDimension
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property DatumFormattedFont As Object
         Public Property DimType As Object
@@ -966,7 +1013,9 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class SolidColorMaterial
         Inherits IMaterial
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Public Enum SoundID
@@ -977,7 +1026,9 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class SphereVisual
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Description As Object
         Public Property Material As Object
@@ -996,7 +1047,9 @@ Namespace Global.Velvovex.GlobalTypes
     End Module
     Partial Public Class TranslucentColorMaterial
         Inherits IMaterial
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class UIAddin
@@ -1011,12 +1064,16 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class VrmlVisual
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class WhiskersVisual
         Inherits Visual
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Function Add(ParamArray a() As Object) As Object
             Return Nothing
@@ -1028,11 +1085,15 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class WireframeMaterial
         Inherits IMaterial
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
     Partial Public Class XYZValue
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property X As Object
         Public Property Y As Object
@@ -1190,7 +1251,9 @@ Namespace Global.Velvovex3D
     Partial Public Module GlobalVariables
     End Module
     Partial Public Class SimpleSelector
-        Public Sub New(ParamArray a() As Object)
+        Public Sub New()
+        End Sub
+        Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Event ObjectSelected(SelectedObjects As List(Of Object))
         Public Sub RaiseEvent_ObjectSelected(SelectedObjects As List(Of Object))

@@ -267,7 +267,7 @@ Namespace Global.Velvovex.A3DUtilities
         Public AAxisDeg As Double
         Public BAxisDeg As Double
         Public PrimaryVector As Vector = New Vector(0, 0, -1)
-        Public SecondaryVector As Vector = New Vector(False)
+        Public SecondaryVector As Vector = New Vector(True)
         Public Valid As Boolean = True
     End Class
 

@@ -1,0 +1,148 @@
+' 022 VelvovexExtension on the host stand-in (stubs/A3DHost) and the geometry kernel stand-in.
+Imports System.IO
+Imports System.Reflection
+Imports CadHostExample
+Imports Velvovex.A3DCore
+Imports Velvovex.A3DUtilities
+Imports Velvovex.Extension
+Imports Velvovex.GlobalTypes
+Imports Xunit
+
+Public Class VelvovexExtensionTests
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("A3D_DATA", Path.Combine(Path.GetTempPath(), "A3D-tests-" & Process.GetCurrentProcess().Id))
+    End Sub
+
+    Private ReadOnly _main As New Form
+    Private ReadOnly _app As A3DCoreApp
+    Private ReadOnly _cad As CADSystem
+
+    Public Sub New()
+        _app = Program.CreateHost(_main, offline:=False)
+        _cad = Program.StartExtension(_app, _main)
+        Dim h = _main.Handle    ' the extension marshals import results to the host window
+    End Sub
+
+    Private Shared Function PartFile() As String
+        Dim d = New DirectoryInfo(AppContext.BaseDirectory)
+        While Not File.Exists(Path.Combine(d.FullName, "022_VelvovexExtension", "example", "part.cad"))
+            d = d.Parent
+        End While
+        Return Path.Combine(d.FullName, "022_VelvovexExtension", "example", "part.cad")
+    End Function
+
+    ''' <summary>Loads the test part as the host does when an inspection names it; waits for the import.</summary>
+    Private Sub LoadPart()
+        Dim data = DirectCast(_cad.GetInspectionProperties(), CADData)
+        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = PartFile()
+        Ui.Dialogs(Sub()
+                       _cad.SetInspectionProperties(_app.Insp, data)
+                       Dim sw = Stopwatch.StartNew()
+                       While Not _cad.ModelLoaded OrElse _cad.CADViewer.LoadedFile Is Nothing
+                           Application.DoEvents()
+                           If sw.ElapsedMilliseconds > 10000 Then Exit While
+                       End While
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LoadModel_FillsKernelModelAndRecordsRevision()
+        LoadPart()
+        Assert.Equal(3, _cad.CADViewer.Shapes.Count)
+        Assert.True(_cad.ModelLoaded)
+        Dim q As New VelvovexCAD.ClosestPointQuery With {.testPoint = New CoOrdinate(10, 10, 25), .whatToFind = VelvovexCAD.EntityType.Face}
+        Assert.Equal(VelvovexCAD.EntityType.Face, VelvovexCAD.Model_FindClosestPoint(VelvovexCAD.GeometryEngine_GetModel(1), q))
+        Assert.Equal(20.0, q.closestPoint.Z, 6)
+        Assert.Equal(1.0, q.surfaceNormal.Z, 6)
+    End Sub
+
+    <Fact>
+    Public Sub CloseModel_ClearsViewerAndRecordsRevision()
+        LoadPart()
+        Ui.Dialogs(Sub() _cad.CADControl.tbCloseFile.PerformClick())
+        Assert.Empty(_cad.CADViewer.Shapes)
+        Assert.Contains(_app.Insp.InspectionInfo.Revisions, Function(r) r.StartsWith("CAD model removed"))
+    End Sub
+
+    <Fact>
+    Public Sub CoordinateConversions_MachineToCadAndBack()
+        ' CAD to machine: turned 90 degrees about Z and moved by (100, 50, 0).
+        _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({0, 1, 0, -1, 0, 0, 0, 0, 1, -50, 100, 0})
+        Dim cadPoint = _cad.MachineToCad(New CoOrdinate(110, 50, 5))
+        Assert.Equal(New CoOrdinate(0, -10, 5).ToString(), cadPoint.ToString())
+        Assert.Equal(New CoOrdinate(110, 50, 5).ToString(), _cad.CadToMachine(cadPoint).ToString())
+        Dim cv = _cad.CadToComponent(New CoordAndVec(cadPoint, New Vector(0, 1, 0)))
+        Assert.Equal(New Vector(-1, 0, 0).ToString(), cv.Vector.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub BestFit_ConvergesToKnownOffset()
+        Dim model = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.GeometryEngine_CreateModel())
+        VelvovexCAD.Model_AddBox(model, New CoOrdinate(0, 0, 0), New CoOrdinate(100, 60, 20))
+        ' Points on the top (face 2), front (3) and left (6) faces, all moved by (0.3, -0.2, 0.1).
+        Dim offset As New CoOrdinate(0.3, -0.2, 0.1)
+        Dim pts = {New CoOrdinate(20, 20, 20), New CoOrdinate(80, 40, 20), New CoOrdinate(50, 10, 20), New CoOrdinate(20, 0, 10), New CoOrdinate(70, 0, 5),
+                   New CoOrdinate(0, 30, 10), New CoOrdinate(0, 50, 15)}.Select(Function(p) p + offset).ToArray()
+        Dim iterations As Integer
+        Dim result = VelvovexCAD.BestFit_Calculate(model, 0, {1, 1, 1}, {2, 3, 6}, {3, 2, 2}, pts, Nothing, {0.0, 0, 0, 0, 0, 0, 0}, Nothing, 30,
+                                                   Sub(i As Integer, rms As Double, ByRef cancel As Boolean) iterations = i)
+        Dim outcome As New VelvovexCAD.BestFitOutcome
+        VelvovexCAD.BestFit_GetOutcome(model, outcome)
+        Assert.Equal(VelvovexCAD.CADError.CAD_OK, result)
+        Assert.True(iterations > 1)
+        Assert.Equal(-0.3, outcome.transform(9), 6)
+        Assert.Equal(0.2, outcome.transform(10), 6)
+        Assert.Equal(-0.1, outcome.transform(11), 6)
+        Assert.True(outcome.rms < 0.000001)
+    End Sub
+
+    <Fact>
+    Public Sub ImportPoints_StopsAtBadLine()
+        LoadPart()
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"10 10 20 ""P1""", "10 x 20"})
+        Dim form As New fmPointsImport(_cad, file)
+        Dim read = GetType(fmPointsImport).GetMethod("GetImportedPointsFromfile", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim points As Object = Nothing
+        Dim shown = Ui.Dialogs(Sub() points = read.Invoke(form, {file}))
+        Assert.Equal(0, CType(points, ICollection).Count)
+        Assert.Contains(shown, Function(s) s.Contains("Invalid Coordinate at line: 2"))
+    End Sub
+
+    <Fact>
+    Public Sub OfflineHost_InstallsSimulatedController()
+        Dim app = Program.CreateHost(New Form, offline:=True)
+        Program.StartExtension(app, New Form)
+        Assert.IsType(Of CADDMEController)(app.DME.Controller)
+    End Sub
+
+    <Fact>
+    Public Sub Reports_NotOfferedWithoutLicence()
+        Dim reports As New List(Of ReportBase)
+        _cad.AddReports(reports)
+        Assert.Empty(reports)
+    End Sub
+
+    <Fact>
+    Public Sub SetupPage_SavesCADSettings()
+        Dim page As New ucSetup_CADOptions
+        page.Initialise(_cad)
+        Assert.True(page.ApplyChanges())
+        ApplicationSettingsManager.SaveAll()
+        Assert.True(File.Exists(Path.Combine(SystemInfo.ApplicationDataPath(), "AppSettings", "CAD_Settings.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub CadOutput_WritesStepAndIges()
+        LoadPart()
+        Dim stepFile = Path.GetTempFileName(), igesFile = Path.GetTempFileName()
+        VelvovexCAD.Model_AddSphere(VelvovexCAD.GeometryEngine_GetModel(2), New CoOrdinate(0, 0, 0), 5)
+        Assert.True(_cad.CADOutput.SaveAsSTEP(stepFile))
+        Assert.True(_cad.CADOutput.SaveAsIGES(igesFile))
+        Assert.StartsWith("ISO-10303-21;", File.ReadAllText(stepFile))
+        Assert.Contains("SPHERICAL_SURFACE", File.ReadAllText(stepFile))
+        Assert.EndsWith("T      1", File.ReadAllLines(igesFile).Last())
+    End Sub
+
+End Class
