@@ -158,8 +158,9 @@ Namespace Global.Velvovex.DME
         Public Overridable Function GetProbeKinematics() As ProbeKinematics
             Return New ProbeKinematics
         End Function
+        ''' <summary>The named probe's parts as boxes (none known to the stand-in).</summary>
         Public Overridable Function GetProbeKinematics(probeName As String) As ProbeKinematics
-            Return GetProbeKinematics()
+            Return New ProbeKinematics
         End Function
     End Class
 
@@ -358,6 +359,15 @@ Namespace Global.Velvovex.GlobalTypes
         Public Overridable Function Position(readModelPosition As Boolean, ByRef zRotation As Double, age As ReadingStyle) As CoOrdinate
             Return New CoOrdinate(0, 0, 0)
         End Function
+    End Class
+
+End Namespace
+
+Namespace Global.Velvovex.GlobalTypes
+
+    ''' <summary>The settings of the host's own CMM program (the machine's drives, scales, compensations).</summary>
+    Partial Public Class BaseCMM_ProgramSettings
+        Public Shared ReadOnly BaseCMMAppSettings As New BaseDMEAppSettingsManager(New Velvovex.A3DUtilities.ApplicationSettings(IO.Path.Combine(SystemInfo.ApplicationDataPath(), "BaseCMM")))
     End Class
 
 End Namespace

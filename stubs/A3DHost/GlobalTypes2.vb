@@ -104,10 +104,28 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Module Instrumentation
         Public TS_CAD As New TraceSwitch("TS_CAD", "CAD extension", "Warning")
         Public TS_Settings As New TraceSwitch("TS_Settings", "Settings", "Warning")
+        ''' <summary>The trace logs, as Instrumentation.Tracer.MyTrace.</summary>
+        Public ReadOnly Tracer As New TraceLogs
+        Public ReadOnly DebugTracer As New TraceLogs
     End Module
+
+    Public Class TraceLogs
+        Public ReadOnly Property MyTrace As TraceLog
+            Get
+                Return TraceLog.Main
+            End Get
+        End Property
+        Public ReadOnly Property MyDebugTrace As TraceLog
+            Get
+                Return TraceLog.Debug
+            End Get
+        End Property
+    End Class
 
     ''' <summary>The host's trace log: writes to System.Diagnostics.Trace when the switch allows.</summary>
     Public Class TraceLog
+        Public Shared ReadOnly Main As New TraceLog
+        Public Shared ReadOnly Debug As New TraceLog
         Public Sub LogCallInfo(ts As TraceSwitch)
             LogCallInfo(ts, TraceEventType.Verbose)
         End Sub
@@ -134,11 +152,11 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
 
     Partial Public Module Tracer
-        Public ReadOnly MyTrace As New TraceLog
+        Public ReadOnly MyTrace As TraceLog = TraceLog.Main
     End Module
 
     Partial Public Module DebugTracer
-        Public ReadOnly MyDebugTrace As New TraceLog
+        Public ReadOnly MyDebugTrace As TraceLog = TraceLog.Debug
     End Module
 
     ''' <summary>A shape picked in the viewer, with its analytic parameters where known.</summary>

@@ -471,7 +471,6 @@ Namespace Global.Velvovex.GlobalTypes
         Programmed
     End Enum
     Partial Public Class BaseCMM_ProgramSettings
-        Public Shared Property BaseCMMAppSettings As Object
     End Class
     Partial Public Class BaseDMEAppSettingsManager
         Inherits ApplicationSettingsManager
@@ -699,8 +698,6 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class Inspection
     End Class
     Partial Public Module Instrumentation
-        Public Property DebugTracer As Object
-        Public Property Tracer As Object
     End Module
     Partial Public Class KeyboardEvent
     End Class

@@ -79,9 +79,8 @@ Namespace Global.Velvovex.A3DCommonUI
             Dim parts = {a, b, c, d}.Where(Function(x) x IsNot Nothing).Select(Function(x) If(TypeOf x Is Exception, DirectCast(x, Exception).Message, x.ToString()))
             Dim text = String.Join(Environment.NewLine, parts)
             Trace.WriteLine(text, "ErrorMessage")
-            For Each ex In {a, b, c, d}.OfType(Of Exception)()
-                Console.Error.WriteLine("ErrorMessage: " & ex.ToString())
-            Next
+            Dim handled = If({a, b, c, d}.OfType(Of Exception)().FirstOrDefault(), Err.GetException())
+            If handled IsNot Nothing Then Console.Error.WriteLine("ErrorMessage: " & handled.ToString())
             If options <> Options.Ignore Then MessageBox.Show(owner, text, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Sub
     End Class
