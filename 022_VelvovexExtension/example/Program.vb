@@ -22,6 +22,8 @@ Public Module Program
         Dim cad = StartExtension(app, main)
         Dim model = args.FirstOrDefault(Function(a) Not a.StartsWith("--"))
         If model IsNot Nothing Then
+            main.CreateControl()    ' the extension reports the finished import to the host window
+            Dim handle = main.Handle
             ' As when the host loads an inspection that names a CAD model.
             Dim data = DirectCast(cad.GetInspectionProperties(), CADData)
             data.GetDataForWorkpieceType(app.CurrentWP.Type).CADFilename = IO.Path.GetFullPath(model)

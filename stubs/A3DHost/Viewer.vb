@@ -111,8 +111,8 @@ Namespace Global.VelvovexCADInterface.CADTypes
         ''' </summary>
         Public Sub ImportFile(Optional filename As String = Nothing, Optional async As Boolean = False)
             Dim cancel As Boolean
-            RaiseEvent FileLoadStateEvent(FileLoadState.LoadingFile, 0, cancel)
             Try
+                RaiseEvent FileLoadStateEvent(FileLoadState.LoadingFile, 0, cancel)
                 Dim lines = File.ReadAllLines(filename)
                 Model_Reset(Model)
                 Shapes.Clear()
@@ -140,10 +140,11 @@ Namespace Global.VelvovexCADInterface.CADTypes
                     End If
                 Next
                 LoadedFile = filename
+                Redraw()
                 RaiseEvent FileLoadStateEvent(FileLoadState.Rendering, 100, cancel)
                 RaiseEvent FileLoadStateEvent(FileLoadState.Done, 100, cancel)
             Catch ex As Exception
-                Trace.WriteLine(ex.Message, "CADViewer.ImportFile")
+                Trace.WriteLine(ex.ToString(), "CADViewer.ImportFile")
                 RaiseEvent FileLoadStateEvent(FileLoadState.Error, 0, cancel)
             End Try
         End Sub
@@ -260,11 +261,20 @@ Namespace Global.VelvovexCADInterface.CADTypes
                 bmp.Save(filename)
             End Using
         End Sub
+        ''' <summary>The control that shows this viewer.</summary>
+        Friend Surface As Control
+        Private Sub Redraw()
+            If Surface Is Nothing OrElse Not Surface.IsHandleCreated Then Exit Sub
+            If Surface.InvokeRequired Then Surface.BeginInvoke(New Action(AddressOf Surface.Invalidate)) Else Surface.Invalidate()
+        End Sub
         Public Sub FitAll()
+            Redraw()
         End Sub
         Public Sub RequestRedraw()
+            Redraw()
         End Sub
         Public Sub RedrawCurrentModel()
+            Redraw()
         End Sub
     End Class
 
@@ -273,7 +283,7 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Private _viewer As CADViewer
         Private _interface As CADInterface
         Public Sub Create()
-            _viewer = New CADViewer
+            _viewer = New CADViewer With {.Surface = Me}
             _interface = New CADInterface(_viewer)
             BackColor = Color.White
             DoubleBuffered = True
