@@ -22,12 +22,12 @@ Public Module Program
         Dim cad = StartExtension(app, main)
         Dim model = args.FirstOrDefault(Function(a) Not a.StartsWith("--"))
         If model IsNot Nothing Then
-            main.CreateControl()    ' the extension reports the finished import to the host window
-            Dim handle = main.Handle
-            ' As when the host loads an inspection that names a CAD model.
-            Dim data = DirectCast(cad.GetInspectionProperties(), CADData)
-            data.GetDataForWorkpieceType(app.CurrentWP.Type).CADFilename = IO.Path.GetFullPath(model)
-            cad.SetInspectionProperties(app.Insp, data)
+            ' As when the host opens an inspection that names a CAD model, once its window is up.
+            AddHandler main.Shown, Sub()
+                                       Dim data = DirectCast(cad.GetInspectionProperties(), CADData)
+                                       data.GetDataForWorkpieceType(app.CurrentWP.Type).CADFilename = IO.Path.GetFullPath(model)
+                                       cad.SetInspectionProperties(app.Insp, data)
+                                   End Sub
         End If
         AddHandler main.FormClosed, Sub() cad.Close()
         Application.Run(main)

@@ -300,11 +300,6 @@ Namespace Global.Velvovex.A3DUtilities
         Public Property DisplayFormMetric As Object
     End Module
     Partial Public Class Utils
-        Public Shared Property GetExceptionMessage As Object
-        Public Shared Property GetFormsMonitor As Object
-        Public Shared Property GetScreenHeight As Object
-        Public Shared Property GetScreenLocation As Object
-        Public Shared Property GetScreenWidth As Object
         Public Shared Property IsNumeric As Object
     End Class
 End Namespace

@@ -207,6 +207,21 @@ End Namespace
 Namespace Global.Velvovex.A3DUtilities
 
     Partial Public Class Utils
+        Public Shared Function GetFormsMonitor(form As Form) As Screen
+            Return Screen.FromControl(form)
+        End Function
+        Public Shared Function GetScreenLocation(monitor As Screen) As Point
+            Return monitor.Bounds.Location
+        End Function
+        Public Shared Function GetScreenWidth() As Integer
+            Return Screen.PrimaryScreen.Bounds.Width
+        End Function
+        Public Shared Function GetScreenHeight() As Integer
+            Return Screen.PrimaryScreen.Bounds.Height
+        End Function
+        Public Shared Function GetExceptionMessage(ex As Exception) As String
+            Return ex.Message
+        End Function
         ''' <summary>An object's public state as XML.</summary>
         Public Shared Function GetObjectState(Of T)(obj As T) As String
             Using w As New StringWriter
