@@ -146,4 +146,27 @@ Public Class VelvovexExtensionTests
         Assert.EndsWith("T      1", File.ReadAllLines(igesFile).Last())
     End Sub
 
+    <Fact>
+    Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
+        _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
+        Dim form As New fmCoordinateConverter(_cad, _cad.View)
+        Ui.Find(Of TextBox)(form, "txXCAD").Text = "5"
+        Ui.Find(Of TextBox)(form, "txYCAD").Text = "2"
+        Ui.Find(Of TextBox)(form, "txZCAD").Text = "1"
+        Assert.Equal(UIFormatting.FormatLinearValue(15), Ui.Find(Of TextBox)(form, "txXComponent").Text)
+        Assert.Equal(UIFormatting.FormatLinearValue(2), Ui.Find(Of TextBox)(form, "txYComponent").Text)
+    End Sub
+
+    <Fact>
+    Public Sub OfflineProbes_ExportAndImportXml()
+        Dim file = Path.GetTempFileName()
+        Dim manager As New CADProbeManager(_cad, _app.DME.Controller.ProbeManager)
+        manager.CADProbes.List.Add(New CADProbe("Star 3mm", 1, 0, 1.5, 30, New Vector(0, 0, -1), 0, 90))
+        manager.Save(file)
+        Dim other As New CADProbeManager(_cad, _app.DME.Controller.ProbeManager)
+        other.Import(file)
+        Dim probe = other.CADProbes.List.Single(Function(p) p.Name = "Star 3mm")
+        Assert.Equal(3.0, probe.StylusDiameter, 6)
+    End Sub
+
 End Class
