@@ -1293,9 +1293,12 @@ Namespace Global.Velvovex3D
 End Namespace
 
 Namespace Global.VelvovexCADInterface.CADTypes
-    Partial Public Class AxisCrossPosition
-        Public Shared Property BottomLeft As Object
-    End Class
+    Public Enum AxisCrossPosition
+        BottomLeft
+        BottomRight
+        TopLeft
+        TopRight
+    End Enum
     Partial Public Class CADError
         Public Shared Property CAD_Error As Object
         Public Shared Property CAD_NoPointsToFit As Object

@@ -125,10 +125,11 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub SetupPage_SavesCADSettings()
-        Dim page As New ucSetup_CADOptions
-        page.Initialise(_cad)
-        Assert.True(page.ApplyChanges())
+    Public Sub SetupPages_ApplyAndSaveCADSettings()
+        For Each page As Velvovex.A3DCommonUI.ucSetupControl In {New ucSetup_CADDisplayOptions, New ucSetup_CADColours, New ucSetup_CADOptions, New ucSetup_CADTechOptions, New ucSetup_CADDiagnostics}
+            page.Initialise(_cad)
+            Assert.True(page.ApplyChanges(), page.Name)
+        Next
         ApplicationSettingsManager.SaveAll()
         Assert.True(File.Exists(Path.Combine(SystemInfo.ApplicationDataPath(), "AppSettings", "CAD_Settings.xml")))
     End Sub
@@ -144,6 +145,15 @@ Public Class VelvovexExtensionTests
         Assert.StartsWith("ISO-10303-21;", File.ReadAllText(stepFile))
         Assert.Contains("SPHERICAL_SURFACE", File.ReadAllText(stepFile))
         Assert.EndsWith("T      1", File.ReadAllLines(igesFile).Last())
+    End Sub
+
+    <Fact>
+    Public Sub CtrlKeys_SendMeasureCommandsToHost()
+        Dim processKey = GetType(ucCAD).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim msg As New Message
+        Assert.True(CBool(processKey.Invoke(_cad.CADControl, New Object() {msg, Keys.Control Or Keys.L})))
+        processKey.Invoke(_cad.CADControl, New Object() {msg, Keys.Control Or Keys.T})
+        Assert.Equal({"MeasureLine", "MeasurePoint"}, _app.DME.Commands.Select(Function(c) c.Split(" "c)(0)).ToArray())
     End Sub
 
     <Fact>
