@@ -371,3 +371,13 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
 
 End Namespace
+
+Namespace Global.Velvovex.GlobalTypes
+
+    ''' <summary>The machine controller's settings group: its working volume.</summary>
+    Partial Public Class BaseDME_ControllerSettings
+        Public WorkingVolumeMin As CoOrdinate
+        Public WorkingVolumeMax As CoOrdinate
+    End Class
+
+End Namespace

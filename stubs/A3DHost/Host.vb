@@ -481,8 +481,6 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class BaseDME_ControllerSettings
         Inherits SettingsGroup
-        Public Property WorkingVolumeMax As Object
-        Public Property WorkingVolumeMin As Object
     End Class
     Partial Public Class BaseDME_DrivesSettings
         Inherits SettingsGroup
