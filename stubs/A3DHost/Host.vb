@@ -672,7 +672,6 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class ISceneLayer
     End Class
     Partial Public Class IView
-        Public Property RayAt As Object
     End Class
     Partial Public Interface IVisionManager
         Event CameraPropertiesChanged(cameraSize As Size, pixelsPerMM As Double)
@@ -736,9 +735,6 @@ Namespace Global.Velvovex.GlobalTypes
         End Function
     End Class
     Partial Public Class MouseButtonEvent
-        Public Property ButtonPressed As Object
-        Public Property X As Object
-        Public Property Y As Object
     End Class
     Partial Public Class MoveQueue
         Public Shared Function RecordMoveAsCompleted(ParamArray a() As Object) As Object

@@ -37,7 +37,30 @@ Namespace Global.Velvovex.GlobalTypes
         Public ReadOnly CADInterface As Object
         Public Sub New(cadInterface As Object)
             Me.CADInterface = cadInterface
+            Viewer = TryCast(TryCast(cadInterface, VelvovexCADInterface.CADTypes.CADInterface)?.GetCADViewer(), VelvovexCADInterface.CADTypes.CADViewer)
         End Sub
+    End Class
+
+    ''' <summary>A mouse button on the view, at screen position X, Y.</summary>
+    Partial Public Class MouseButtonEvent
+        Public ButtonPressed As Boolean
+        Public X As Integer
+        Public Y As Integer
+    End Class
+
+    Partial Public Class IView
+        Friend Viewer As VelvovexCADInterface.CADTypes.CADViewer
+        ''' <summary>
+        ''' Where the view ray under screen point (x, y) meets the model, looking down -Z in the
+        ''' viewer's top view, with the ray direction; an invalid point when it misses.
+        ''' </summary>
+        Public Function RayAt(x As Integer, y As Integer, Optional snapDistance As Double = 1) As CoordAndVec
+            Dim down As New Vector(0, 0, -1)
+            If Viewer Is Nothing Then Return New CoordAndVec(New CoOrdinate(True), down)
+            Dim p = Viewer.MapXYTo3D(New VelvovexCADInterface.CADTypes.Coordinate2D(x, y))
+            Dim hit = Viewer.CastRay(New CoOrdinate(p.X, p.Y, 0), down)
+            Return New CoordAndVec(hit, down)
+        End Function
     End Class
 
     ''' <summary>Visuals put on one layer together, removed and shown or hidden together.</summary>

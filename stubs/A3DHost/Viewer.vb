@@ -155,6 +155,23 @@ Namespace Global.VelvovexCADInterface.CADTypes
             LoadedFile = Nothing
         End Sub
 
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_FindClosestFace(model As IntPtr, p As CoOrdinate, r As Double, ByRef face As Integer) As Integer
+        End Function
+
+        ''' <summary>
+        ''' The first point where a vertical ray through (x, y) downwards meets the model, by
+        ''' stepping down to 0.01 mm from above the model; invalid when it misses.
+        ''' </summary>
+        Public Function CastRay(start As CoOrdinate, direction As Vector) As CoOrdinate
+            Dim xMin, yMin, zMin, xMax, yMax, zMax As Double
+            GetModelVolume(xMin, yMin, zMin, xMax, yMax, zMax)
+            Dim face As Integer
+            For z As Double = zMax + 0.01 To zMin - 0.01 Step -0.01
+                If Model_FindClosestFace(Model, New CoOrdinate(start.X, start.Y, z), 0.005, face) = 0 Then Return New CoOrdinate(start.X, start.Y, z)
+            Next
+            Return New CoOrdinate(True)
+        End Function
+
         ''' <summary>The axis-aligned extent of the loaded primitives (zero when empty).</summary>
         Public Sub GetModelVolume(ByRef xMin As Double, ByRef yMin As Double, ByRef zMin As Double, ByRef xMax As Double, ByRef yMax As Double, ByRef zMax As Double)
             Dim pts As New List(Of Double())

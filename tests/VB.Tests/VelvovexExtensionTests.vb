@@ -157,6 +157,17 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub MouseProbing_PicksPointOnModel()
+        LoadPart()
+        Dim pick As New PickPointInteraction(_cad.View, Nothing)
+        Dim picked As CoordAndVec = Nothing
+        AddHandler pick.PointPicked, Sub(p) picked = p
+        pick.OnEvent(New MouseButtonEvent With {.ButtonPressed = True, .X = 10, .Y = -10})   ' model (10, 10) in the top view
+        Assert.Equal(20.0, picked.Coordinate.Z, 1)
+        Assert.Equal(1.0, picked.Vector.k, 6)
+    End Sub
+
+    <Fact>
     Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
         _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
         Dim form As New fmCoordinateConverter(_cad, _cad.View)
