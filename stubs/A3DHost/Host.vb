@@ -52,24 +52,26 @@ End Namespace
 
 Namespace Global.Velvovex.A3DControls
     Partial Public Class ATrackBar
-        Inherits UserControl
+        Inherits TrackBar
         Public Property Label As Object
-        Public Property Maximum As Object
-        Public Property Minimum As Object
         Public Property SliderWidthHigh As Object
         Public Property SliderWidthLow As Object
         Public Property TickThickness As Object
         Public Property TickType As Object
-        Public Property Value As Object
         Public Property ValueAdjusted As Object
-        Public Event ValueChanged(sender As Object, e As EventArgs)
-        Public Sub RaiseEvent_ValueChanged(sender As Object, e As EventArgs)
-            RaiseEvent ValueChanged(sender, e)
-        End Sub
         Public Property ValueDivisor As Object
         Public Property ValueStrFormat As Object
-        Public Shared Property eTickType As Object
-        Public Shared Property eValueDivisor As Object
+        Public Enum eTickType
+            Both
+            BottomRight
+            None
+            TopLeft
+        End Enum
+        Public Enum eValueDivisor
+            Hundred
+            One
+            Ten
+        End Enum
     End Class
     Partial Public Class BandCtl
         Inherits UserControl
@@ -300,7 +302,6 @@ Namespace Global.Velvovex.A3DUtilities
         Public Property DisplayFormMetric As Object
     End Module
     Partial Public Class Utils
-        Public Shared Property IsNumeric As Object
     End Class
 End Namespace
 
@@ -511,7 +512,6 @@ Namespace Global.Velvovex.GlobalTypes
         Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Material As Object
-        Public Property Transform As Object
     End Class
     Partial Public Class CADShapeDetails
     End Class
@@ -714,7 +714,6 @@ Namespace Global.Velvovex.GlobalTypes
         Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
         Public Property Material As Object
-        Public Property Transform As Object
     End Class
     Partial Public Class MRUFile
         Public Sub New()
@@ -1016,7 +1015,6 @@ Namespace Global.Velvovex.GlobalTypes
         End Sub
         Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
-        Public Property Description As Object
         Public Property Material As Object
     End Class
     Partial Public Class SystemInfo

@@ -219,6 +219,10 @@ Namespace Global.Velvovex.A3DUtilities
         Public Shared Function GetScreenHeight() As Integer
             Return Screen.PrimaryScreen.Bounds.Height
         End Function
+        Public Shared Function IsNumeric(text As String) As Boolean
+            Dim d As Double
+            Return Double.TryParse(text, d)
+        End Function
         Public Shared Function GetExceptionMessage(ex As Exception) As String
             Return ex.Message
         End Function

@@ -168,6 +168,21 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub CompareSettings_ToleranceEntryChangesParametersAndRejectsText()
+        Dim parameters As New CADCompareParameters
+        Dim form As New fmCompareSettings(_cad, parameters)
+        Dim tolerance = Ui.Find(Of TextBox)(form, "txTolerance")
+        Dim keyDown = GetType(fmCompareSettings).GetMethod("txTolerance_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+        tolerance.Text = "0.25"
+        keyDown.Invoke(form, {tolerance, New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(0.25, parameters.Tolerance, 6)
+        tolerance.Text = "abc"
+        Dim shown = Ui.Dialogs(Sub() keyDown.Invoke(form, {tolerance, New KeyEventArgs(Keys.Enter)}))
+        Assert.Single(shown)
+        Assert.Equal(0.25, parameters.Tolerance, 6)
+    End Sub
+
+    <Fact>
     Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
         _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
         Dim form As New fmCoordinateConverter(_cad, _cad.View)
