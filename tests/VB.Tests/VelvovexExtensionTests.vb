@@ -183,6 +183,20 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub ModelOffset_ApplySetsDefaultOffsetOrFlagsBadEntry()
+        Dim form As New fmModelOffset(_cad, Nothing)
+        form.Show()
+        Ui.Find(Of TextBox)(form, "txDefaultOffset").Text = "0.5"
+        form.tbApply.PerformClick()
+        Assert.Equal(0.5, _cad.WorkpieceTypeProperties.ModelOffset, 6)
+        Ui.Find(Of TextBox)(form, "txDefaultOffset").Text = "x"
+        form.tbApply.PerformClick()
+        Assert.True(Ui.Find(Of Label)(form, "llDefaultOffsetError").Visible)
+        Assert.Equal(0.5, _cad.WorkpieceTypeProperties.ModelOffset, 6)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
         _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
         Dim form As New fmCoordinateConverter(_cad, _cad.View)
