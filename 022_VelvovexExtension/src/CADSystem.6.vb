@@ -82,7 +82,6 @@ Partial Class CADSystem
 
     ''' <summary>The CAD to machine alignment changed: redraw what depends on it.</summary>
     Friend Sub CADToMachineTransformUpdated(isSet As Boolean)
-        If _wptProperties IsNot Nothing AndAlso isSet Then _wptProperties.TransformCADToMachineSet = True
         _CADControl?.CADToMachineTransformUpdated(isSet)
         If _CADControl IsNot Nothing Then ShowCurrentVolumesAndGrid(_CADControl)
         SyncToLiveProbePosition(True)

@@ -197,6 +197,16 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub XYAlign_FromThreePointsSetsCadToMachineTransform()
+        LoadPart()
+        ' Machine X runs along the part's Y axis: the part lies turned 90 degrees on the table.
+        Dim manager = DirectCast(_cad, ICADManager)
+        Assert.True(manager.SetCadTransformFromPlanePoints(New CoOrdinate(0, 0, 0), New CoOrdinate(0, 10, 0), New CoOrdinate(-10, 0, 0)))
+        Assert.True(_cad.WorkpieceTypeProperties.TransformCADToMachineSet)
+        Assert.Equal(New CoOrdinate(5, 0, 0).ToString(), _cad.MachineToCad(New CoOrdinate(0, 5, 0)).ToString())
+    End Sub
+
+    <Fact>
     Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
         _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
         Dim form As New fmCoordinateConverter(_cad, _cad.View)
