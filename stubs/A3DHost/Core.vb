@@ -85,6 +85,11 @@ Namespace Global.Velvovex.A3DCore
                 _mtc = value
             End Set
         End Property
+        Public ReadOnly Property TransformMTCNoLeapfrogAreYouSureYouDontNeedOne As Transform
+            Get
+                Return _mtc
+            End Get
+        End Property
         Public ReadOnly Property TransformCurrentMTC As Transform
             Get
                 Return _mtc

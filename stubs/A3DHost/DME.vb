@@ -164,6 +164,12 @@ Namespace Global.Velvovex.DME
         End Function
     End Class
 
+    ''' <summary>A measured point: stylus centre (Coordinate), approach direction and stylus radius.</summary>
+    Partial Public Class DataPoint
+        Public ApproachVector As Vector = New Vector(True)
+        Public StylusRadius As Double
+    End Class
+
     ''' <summary>A probe: name, type, stylus and head angles.</summary>
     Partial Public Class CMMProbe
         <Flags>

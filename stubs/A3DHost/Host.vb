@@ -214,7 +214,6 @@ Namespace Global.Velvovex.A3DCore
             Return Nothing
         End Function
         Public Property SPCRunID As Object
-        Public Property TransformMTCNoLeapfrogAreYouSureYouDontNeedOne As Object
     End Class
     Partial Public Class WorkpieceType
         Public Property Dimensions As Object
@@ -368,8 +367,6 @@ Namespace Global.Velvovex.DME
     End Class
     Partial Public Class DataPoint
         Inherits HasCoordinate
-        Public Property ApproachVector As Object
-        Public Property StylusRadius As Object
     End Class
     Partial Public Class MetrologyCompensations
     End Class

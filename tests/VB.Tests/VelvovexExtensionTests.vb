@@ -98,6 +98,29 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub BestFit_OfMeasuredFeaturesFindsPartOffset()
+        LoadPart()
+        ' A feature probed with a 1 mm stylus on the block's top (face 2), front (3) and left (6)
+        ' faces, the part lying 0.3, -0.2, 0.1 away from where the model has it.
+        Dim wp = _app.CurrentWP
+        Dim offset As New CoOrdinate(0.3, -0.2, 0.1)
+        Dim fit = _cad.WorkpieceTypeProperties.PointsFit
+        For Each f In {({2}, {New CoOrdinate(20, 20, 21), New CoOrdinate(80, 40, 21), New CoOrdinate(50, 10, 21)}),
+                       ({3}, {New CoOrdinate(20, -1, 10), New CoOrdinate(70, -1, 5)}),
+                       ({6}, {New CoOrdinate(-1, 30, 10), New CoOrdinate(-1, 50, 15)})}
+            Dim feature As New Feature With {.Type = FeatureType.Plane}
+            feature.SetActual(wp, New FeatureDefinition With {.Valid = True})
+            feature.DataPointsActual(wp).AddRange(f.Item2.Select(Function(p) New Velvovex.DME.DataPoint With {.Coordinate = p + offset, .StylusRadius = 1}))
+            wp.Type.Features.Add(feature)
+            fit.PointsFitFeatures.Add(New CADPointsFitFeature With {.Feature = feature, .FaceIds = f.Item1.ToList(), .Points = New List(Of Integer), .UseInFit = True, .Weight = 1})
+        Next
+        Assert.True(_cad.UpdateCADPointsFit(wp))
+        Assert.Equal(-0.3, _cad.PointsFitResults.Transform(9), 4)
+        Assert.Equal(0.2, _cad.PointsFitResults.Transform(10), 4)
+        Assert.True(_cad.PointsFitResults.RMSError < 0.001)
+    End Sub
+
+    <Fact>
     Public Sub ImportPoints_StopsAtBadLine()
         LoadPart()
         Dim file = Path.GetTempFileName()
