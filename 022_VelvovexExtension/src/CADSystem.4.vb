@@ -485,12 +485,12 @@ Partial Public Class CADSystem
                 _pointsFitResultsData.RMSError = outcome.rms
                 _pointsFitResultsData.Uncertainty = outcome.uncertainty
                 _pointsFitResultsData.Transform = fitTransform
-                _pointsFitResultsData.Points = New CoOrdinate(outcome.numPoints) {}
-                _pointsFitResultsData.ApproachVectors = New CoOrdinate(outcome.numPoints) {}
-                _pointsFitResultsData.StylusRads = New Double(outcome.numPoints) {}
-                _pointsFitResultsData.ModelPoints = New CoOrdinate(outcome.numPoints) {}
-                _pointsFitResultsData.ModelNormals = New CoOrdinate(outcome.numPoints) {}
-                _pointsFitResultsData.PointsErrors = New Double(outcome.numPoints) {}
+                _pointsFitResultsData.Points = New CoOrdinate(outcome.numPoints - 1) {}
+                _pointsFitResultsData.ApproachVectors = New CoOrdinate(outcome.numPoints - 1) {}
+                _pointsFitResultsData.StylusRads = New Double(outcome.numPoints - 1) {}
+                _pointsFitResultsData.ModelPoints = New CoOrdinate(outcome.numPoints - 1) {}
+                _pointsFitResultsData.ModelNormals = New CoOrdinate(outcome.numPoints - 1) {}
+                _pointsFitResultsData.PointsErrors = New Double(outcome.numPoints - 1) {}
                 BestFit_GetPointResults(geometryEngineModel, _pointsFitResultsData.Points, _pointsFitResultsData.ApproachVectors, _pointsFitResultsData.StylusRads, _pointsFitResultsData.ModelPoints, _pointsFitResultsData.ModelNormals, _pointsFitResultsData.PointsErrors)
             End If
 
