@@ -42,6 +42,7 @@ Public Module Program
         Dim probes As New ProbeManager
         probes.AddProbe(New CMMProbe("Ball 2mm", 1.0))
         app.DME.Controller = New DMEController With {.ProbeManager = probes, .ParentDME = app.DME}
+        app.VisionManager = New VisionSystem
         app.GlobalState.Offline = offline
         app.GlobalState.OfflineMode = offline
         Velvovex3D.GlobalVariables.A3D = app

@@ -223,7 +223,6 @@ End Namespace
 
 Namespace Global.Velvovex.A3DCore.VisionTypes
     Partial Public Class MetrologyImageDetails
-        Public Property Position As Object
     End Class
 End Namespace
 
@@ -671,10 +670,6 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class IView
     End Class
     Partial Public Interface IVisionManager
-        Event CameraPropertiesChanged(cameraSize As Size, pixelsPerMM As Double)
-        Event ExternalImageRequest(ByRef ImageDetails As Velvovex.A3DCore.VisionTypes.MetrologyImageDetails, ByRef imageStruct As ImageStructure, ByRef Handled As Boolean)
-        Property GetCameraProperties As Object
-        Function ShowThisImage(ParamArray a() As Object) As Object
     End Interface
     Public Enum ImageOptions
         FullSize
@@ -682,7 +677,6 @@ Namespace Global.Velvovex.GlobalTypes
         Normal
     End Enum
     Partial Public Class ImageStructure
-        Public Shared Property FromBitmap As Object
     End Class
     Partial Public Class Inspection
     End Class

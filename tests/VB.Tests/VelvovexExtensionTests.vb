@@ -230,6 +230,15 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub Vision_CameraImagesComeFromTheCadView()
+        LoadPart()
+        Dim vision = DirectCast(_app.VisionManager, VisionSystem)
+        Dim image = vision.RequestImage(New CoOrdinate(50, 30, 20))
+        Assert.Equal(vision.CameraSize.Width, image.Width)
+        Assert.Equal(vision.CameraSize.Height, image.Height)
+    End Sub
+
+    <Fact>
     Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
         _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
         Dim form As New fmCoordinateConverter(_cad, _cad.View)
