@@ -2,10 +2,10 @@ Imports A3DCore2.Velvovex3D
 Imports Velvovex.A3DCommonUI.CustomiseUI
 Imports Velvovex.A3DCommonUI.UIProperties
 Imports Velvovex.A3DUtilities.ControlText
-Imports Velvovex.A3DUtilities.Conversions
+Imports Velvovex.Extension.Conversions
 Imports Velvovex.GlobalTypes
 Imports Velvovex.A3DUtilities.UIFormatting
-Imports CADTypes = VelvovexCADInterface.DocumentTypes
+Imports CADTypes = VelvovexCADInterface.CADTypes
 
 ''' <summary>
 ''' Panel that holds one ModelPlaneDetails and reports every change through PlaneChanged.

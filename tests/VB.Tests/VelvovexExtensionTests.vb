@@ -1,0 +1,264 @@
+' 022 VelvovexExtension on the host stand-in (stubs/A3DHost) and the geometry kernel stand-in.
+Imports System.IO
+Imports System.Reflection
+Imports CadHostExample
+Imports Velvovex.A3DCore
+Imports Velvovex.A3DUtilities
+Imports Velvovex.Extension
+Imports Velvovex.GlobalTypes
+Imports Xunit
+
+Public Class VelvovexExtensionTests
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("A3D_DATA", Path.Combine(Path.GetTempPath(), "A3D-tests-" & Process.GetCurrentProcess().Id))
+    End Sub
+
+    Private ReadOnly _main As New Form
+    Private ReadOnly _app As A3DCoreApp
+    Private ReadOnly _cad As CADSystem
+
+    Public Sub New()
+        _app = Program.CreateHost(_main, offline:=False)
+        _cad = Program.StartExtension(_app, _main)
+        Dim h = _main.Handle    ' the extension marshals import results to the host window
+    End Sub
+
+    Private Shared Function PartFile() As String
+        Dim d = New DirectoryInfo(AppContext.BaseDirectory)
+        While Not File.Exists(Path.Combine(d.FullName, "022_VelvovexExtension", "example", "part.cad"))
+            d = d.Parent
+        End While
+        Return Path.Combine(d.FullName, "022_VelvovexExtension", "example", "part.cad")
+    End Function
+
+    ''' <summary>Loads the test part as the host does when an inspection names it; waits for the import.</summary>
+    Private Sub LoadPart()
+        Dim data = DirectCast(_cad.GetInspectionProperties(), CADData)
+        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = PartFile()
+        Ui.Dialogs(Sub()
+                       _cad.SetInspectionProperties(_app.Insp, data)
+                       Dim sw = Stopwatch.StartNew()
+                       While Not _cad.ModelLoaded OrElse _cad.CADViewer.LoadedFile Is Nothing
+                           Application.DoEvents()
+                           If sw.ElapsedMilliseconds > 10000 Then Exit While
+                       End While
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LoadModel_FillsKernelModelAndRecordsRevision()
+        LoadPart()
+        Assert.Equal(3, _cad.CADViewer.Shapes.Count)
+        Assert.True(_cad.ModelLoaded)
+        Dim q As New VelvovexCAD.ClosestPointQuery With {.testPoint = New CoOrdinate(10, 10, 25), .whatToFind = VelvovexCAD.EntityType.Face}
+        Assert.Equal(VelvovexCAD.EntityType.Face, VelvovexCAD.Model_FindClosestPoint(VelvovexCAD.GeometryEngine_GetModel(1), q))
+        Assert.Equal(20.0, q.closestPoint.Z, 6)
+        Assert.Equal(1.0, q.surfaceNormal.Z, 6)
+    End Sub
+
+    <Fact>
+    Public Sub CloseModel_ClearsViewerAndRecordsRevision()
+        LoadPart()
+        Ui.Dialogs(Sub() _cad.CADControl.tbCloseFile.PerformClick())
+        Assert.Empty(_cad.CADViewer.Shapes)
+        Assert.Contains(_app.Insp.InspectionInfo.Revisions, Function(r) r.StartsWith("CAD model removed"))
+    End Sub
+
+    <Fact>
+    Public Sub CoordinateConversions_MachineToCadAndBack()
+        ' CAD to machine: turned 90 degrees about Z and moved by (100, 50, 0).
+        _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({0, 1, 0, -1, 0, 0, 0, 0, 1, -50, 100, 0})
+        Dim cadPoint = _cad.MachineToCad(New CoOrdinate(110, 50, 5))
+        Assert.Equal(New CoOrdinate(0, -10, 5).ToString(), cadPoint.ToString())
+        Assert.Equal(New CoOrdinate(110, 50, 5).ToString(), _cad.CadToMachine(cadPoint).ToString())
+        Dim cv = _cad.CadToComponent(New CoordAndVec(cadPoint, New Vector(0, 1, 0)))
+        Assert.Equal(New Vector(-1, 0, 0).ToString(), cv.Vector.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub BestFit_ConvergesToKnownOffset()
+        Dim model = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.GeometryEngine_CreateModel())
+        VelvovexCAD.Model_AddBox(model, New CoOrdinate(0, 0, 0), New CoOrdinate(100, 60, 20))
+        ' Points on the top (face 2), front (3) and left (6) faces, all moved by (0.3, -0.2, 0.1).
+        Dim offset As New CoOrdinate(0.3, -0.2, 0.1)
+        Dim pts = {New CoOrdinate(20, 20, 20), New CoOrdinate(80, 40, 20), New CoOrdinate(50, 10, 20), New CoOrdinate(20, 0, 10), New CoOrdinate(70, 0, 5),
+                   New CoOrdinate(0, 30, 10), New CoOrdinate(0, 50, 15)}.Select(Function(p) p + offset).ToArray()
+        Dim iterations As Integer
+        Dim result = VelvovexCAD.BestFit_Calculate(model, 0, {1, 1, 1}, {2, 3, 6}, {3, 2, 2}, pts, Nothing, {0.0, 0, 0, 0, 0, 0, 0}, Nothing, 30,
+                                                   Sub(i As Integer, rms As Double, ByRef cancel As Boolean) iterations = i)
+        Dim outcome As New VelvovexCAD.BestFitOutcome
+        VelvovexCAD.BestFit_GetOutcome(model, outcome)
+        Assert.Equal(VelvovexCAD.CADError.CAD_OK, result)
+        Assert.True(iterations > 1)
+        Assert.Equal(-0.3, outcome.transform(9), 6)
+        Assert.Equal(0.2, outcome.transform(10), 6)
+        Assert.Equal(-0.1, outcome.transform(11), 6)
+        Assert.True(outcome.rms < 0.000001)
+    End Sub
+
+    <Fact>
+    Public Sub BestFit_OfMeasuredFeaturesFindsPartOffset()
+        LoadPart()
+        ' A feature probed with a 1 mm stylus on the block's top (face 2), front (3) and left (6)
+        ' faces, the part lying 0.3, -0.2, 0.1 away from where the model has it.
+        Dim wp = _app.CurrentWP
+        Dim offset As New CoOrdinate(0.3, -0.2, 0.1)
+        Dim fit = _cad.WorkpieceTypeProperties.PointsFit
+        For Each f In {({2}, {New CoOrdinate(20, 20, 21), New CoOrdinate(80, 40, 21), New CoOrdinate(50, 10, 21)}),
+                       ({3}, {New CoOrdinate(20, -1, 10), New CoOrdinate(70, -1, 5)}),
+                       ({6}, {New CoOrdinate(-1, 30, 10), New CoOrdinate(-1, 50, 15)})}
+            Dim feature As New Feature With {.Type = FeatureType.Plane}
+            feature.SetActual(wp, New FeatureDefinition With {.Valid = True})
+            feature.DataPointsActual(wp).AddRange(f.Item2.Select(Function(p) New Velvovex.DME.DataPoint With {.Coordinate = p + offset, .StylusRadius = 1}))
+            wp.Type.Features.Add(feature)
+            fit.PointsFitFeatures.Add(New CADPointsFitFeature With {.Feature = feature, .FaceIds = f.Item1.ToList(), .Points = New List(Of Integer), .UseInFit = True, .Weight = 1})
+        Next
+        Assert.True(_cad.UpdateCADPointsFit(wp))
+        Assert.Equal(-0.3, _cad.PointsFitResults.Transform(9), 4)
+        Assert.Equal(0.2, _cad.PointsFitResults.Transform(10), 4)
+        Assert.True(_cad.PointsFitResults.RMSError < 0.001)
+    End Sub
+
+    <Fact>
+    Public Sub ImportPoints_StopsAtBadLine()
+        LoadPart()
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"10 10 20 ""P1""", "10 x 20"})
+        Dim form As New fmPointsImport(_cad, file)
+        Dim read = GetType(fmPointsImport).GetMethod("GetImportedPointsFromfile", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim points As Object = Nothing
+        Dim shown = Ui.Dialogs(Sub() points = read.Invoke(form, {file}))
+        Assert.Equal(0, CType(points, ICollection).Count)
+        Assert.Contains(shown, Function(s) s.Contains("Invalid Coordinate at line: 2"))
+    End Sub
+
+    <Fact>
+    Public Sub OfflineHost_InstallsSimulatedController()
+        Dim app = Program.CreateHost(New Form, offline:=True)
+        Program.StartExtension(app, New Form)
+        Assert.IsType(Of CADDMEController)(app.DME.Controller)
+    End Sub
+
+    <Fact>
+    Public Sub Reports_NotOfferedWithoutLicence()
+        Dim reports As New List(Of ReportBase)
+        _cad.AddReports(reports)
+        Assert.Empty(reports)
+    End Sub
+
+    <Fact>
+    Public Sub SetupPages_ApplyAndSaveCADSettings()
+        For Each page As Velvovex.A3DCommonUI.ucSetupControl In {New ucSetup_CADDisplayOptions, New ucSetup_CADColours, New ucSetup_CADOptions, New ucSetup_CADTechOptions, New ucSetup_CADDiagnostics}
+            page.Initialise(_cad)
+            Assert.True(page.ApplyChanges(), page.Name)
+        Next
+        ApplicationSettingsManager.SaveAll()
+        Assert.True(File.Exists(Path.Combine(SystemInfo.ApplicationDataPath(), "AppSettings", "CAD_Settings.xml")))
+    End Sub
+
+    <Fact>
+    Public Sub CadOutput_WritesStepAndIges()
+        LoadPart()
+        Dim stepFile = Path.GetTempFileName(), igesFile = Path.GetTempFileName()
+        Dim outputModel = CType(GetType(CadOutput).GetField("_modelPtr", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(_cad.CADOutput), IntPtr)
+        VelvovexCAD.Model_AddSphere(outputModel, New CoOrdinate(0, 0, 0), 5)
+        Assert.True(_cad.CADOutput.SaveAsSTEP(stepFile))
+        Assert.True(_cad.CADOutput.SaveAsIGES(igesFile))
+        Assert.StartsWith("ISO-10303-21;", File.ReadAllText(stepFile))
+        Assert.Contains("SPHERICAL_SURFACE", File.ReadAllText(stepFile))
+        Assert.EndsWith("T      1", File.ReadAllLines(igesFile).Last())
+    End Sub
+
+    <Fact>
+    Public Sub CtrlKeys_SendMeasureCommandsToHost()
+        Dim processKey = GetType(ucCAD).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim msg As New Message
+        Assert.True(CBool(processKey.Invoke(_cad.CADControl, New Object() {msg, Keys.Control Or Keys.L})))
+        processKey.Invoke(_cad.CADControl, New Object() {msg, Keys.Control Or Keys.T})
+        Assert.Equal({"MeasureLine", "MeasurePoint"}, _app.DME.Commands.Select(Function(c) c.Split(" "c)(0)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub MouseProbing_PicksPointOnModel()
+        LoadPart()
+        Dim pick As New PickPointInteraction(_cad.View, Nothing)
+        Dim picked As CoordAndVec = Nothing
+        AddHandler pick.PointPicked, Sub(p) picked = p
+        pick.OnEvent(New MouseButtonEvent With {.ButtonPressed = True, .X = 10, .Y = -10})   ' model (10, 10) in the top view
+        Assert.Equal(20.0, picked.Coordinate.Z, 1)
+        Assert.Equal(1.0, picked.Vector.k, 6)
+    End Sub
+
+    <Fact>
+    Public Sub CompareSettings_ToleranceEntryChangesParametersAndRejectsText()
+        Dim parameters As New CADCompareParameters
+        Dim form As New fmCompareSettings(_cad, parameters)
+        Dim tolerance = Ui.Find(Of TextBox)(form, "txTolerance")
+        Dim keyDown = GetType(fmCompareSettings).GetMethod("txTolerance_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+        tolerance.Text = "0.25"
+        keyDown.Invoke(form, {tolerance, New KeyEventArgs(Keys.Enter)})
+        Assert.Equal(0.25, parameters.Tolerance, 6)
+        tolerance.Text = "abc"
+        Dim shown = Ui.Dialogs(Sub() keyDown.Invoke(form, {tolerance, New KeyEventArgs(Keys.Enter)}))
+        Assert.Single(shown)
+        Assert.Equal(0.25, parameters.Tolerance, 6)
+    End Sub
+
+    <Fact>
+    Public Sub ModelOffset_ApplySetsDefaultOffsetOrFlagsBadEntry()
+        Dim form As New fmModelOffset(_cad, Nothing)
+        form.Show()
+        Ui.Find(Of TextBox)(form, "txDefaultOffset").Text = "0.5"
+        form.tbApply.PerformClick()
+        Assert.Equal(0.5, _cad.WorkpieceTypeProperties.ModelOffset, 6)
+        Ui.Find(Of TextBox)(form, "txDefaultOffset").Text = "x"
+        form.tbApply.PerformClick()
+        Assert.True(Ui.Find(Of Label)(form, "llDefaultOffsetError").Visible)
+        Assert.Equal(0.5, _cad.WorkpieceTypeProperties.ModelOffset, 6)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub XYAlign_FromThreePointsSetsCadToMachineTransform()
+        LoadPart()
+        ' Machine X runs along the part's Y axis: the part lies turned 90 degrees on the table.
+        Dim manager = DirectCast(_cad, ICADManager)
+        Assert.True(manager.SetCadTransformFromPlanePoints(New CoOrdinate(0, 0, 0), New CoOrdinate(0, 10, 0), New CoOrdinate(-10, 0, 0)))
+        Assert.True(_cad.WorkpieceTypeProperties.TransformCADToMachineSet)
+        Assert.Equal(New CoOrdinate(5, 0, 0).ToString(), _cad.MachineToCad(New CoOrdinate(0, 5, 0)).ToString())
+    End Sub
+
+    <Fact>
+    Public Sub Vision_CameraImagesComeFromTheCadView()
+        LoadPart()
+        Dim vision = DirectCast(_app.VisionManager, VisionSystem)
+        Dim image = vision.RequestImage(New CoOrdinate(50, 30, 20))
+        Assert.Equal(vision.CameraSize.Width, image.Width)
+        Assert.Equal(vision.CameraSize.Height, image.Height)
+    End Sub
+
+    <Fact>
+    Public Sub CoordinateConverter_ShowsComponentPointForTypedCadPoint()
+        _cad.WorkpieceTypeProperties.TransformCADToMachine = New Transform({1, 0, 0, 0, 1, 0, 0, 0, 1, -10, 0, 0})
+        Dim form As New fmCoordinateConverter(_cad, _cad.View)
+        Ui.Find(Of TextBox)(form, "txXCAD").Text = "5"
+        Ui.Find(Of TextBox)(form, "txYCAD").Text = "2"
+        Ui.Find(Of TextBox)(form, "txZCAD").Text = "1"
+        Assert.Equal(UIFormatting.FormatLinearValue(15), Ui.Find(Of TextBox)(form, "txXComponent").Text)
+        Assert.Equal(UIFormatting.FormatLinearValue(2), Ui.Find(Of TextBox)(form, "txYComponent").Text)
+    End Sub
+
+    <Fact>
+    Public Sub OfflineProbes_ExportAndImportXml()
+        Dim file = Path.GetTempFileName()
+        Dim manager As New CADProbeManager(_cad, _app.DME.Controller.ProbeManager)
+        manager.CADProbes.List.Add(New CADProbe("Star 3mm", 1, 0, 1.5, 30, New Vector(0, 0, -1), 0, 90))
+        manager.Save(file)
+        Dim other As New CADProbeManager(_cad, _app.DME.Controller.ProbeManager)
+        other.Import(file)
+        Dim probe = other.CADProbes.List.Single(Function(p) p.Name = "Star 3mm")
+        Assert.Equal(3.0, probe.StylusDiameter, 6)
+    End Sub
+
+End Class
