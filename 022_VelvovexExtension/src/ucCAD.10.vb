@@ -231,7 +231,7 @@ Partial Friend Class ucCAD
         tb.Tag = Nothing
         tb.Image = CustomisableResources.blank_48x48
         tb.Enabled = False
-        tb.DropDown = Nothing
+        tb.DropDown = New ToolStripDropDown ' detach the shared drop-down (Mono's setter rejects Nothing)
         tb.ShowDropDownArrow = False
         ControlText.Tooltip(tb, 4912)
     End Sub
@@ -426,7 +426,7 @@ Partial Friend Class ucCAD
         If Not _CADSystem.WorkpieceTypeProperties.TransformCADToMachineSet Then
             ' When settings allow it, a missing alignment is marked as set and points may be
             ' added. Otherwise adding is refused.
-            If AppSettings.SetUp.AllowNoVisualAlignment Then
+            If CADProgramSettings.AppSettings.SetUp.AllowNoVisualAlignment Then
                 _CADSystem.WorkpieceTypeProperties.TransformCADToMachineSet = True
                 SetBackColour()
             Else
