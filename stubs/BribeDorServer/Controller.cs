@@ -1,8 +1,8 @@
 // Stands in for the controller's COM class ClassControllerClass (CLSID 1B6BCBC9-…): the program
 // creates it with new ClassControllerClass() through stubs/ole32; it owns the simulated machine
 // (Machine.cs) and hands out the axis, motion, probe, joystick, probe-head and user-display
-// objects. Subsystems no program here drives yet (IO, scanner, rotary table, tool changer,
-// coordinate systems) are null until a part that uses them adds their class.
+// objects, and the rotary table, scanner and IO (ControllerParts.cs). Subsystems no program here
+// drives yet (tool changer, coordinate systems) are null until a part that uses them adds their class.
 using System;
 using System.Linq;
 using System.Reflection;
@@ -14,7 +14,7 @@ using BribeDor;
 namespace BribeDorServer
 {
     [ComVisible(true), Guid("1B6BCBC9-B81F-4D04-A901-3849CF9914F1"), ClassInterface(ClassInterfaceType.None)]
-    public class Controller : _ClassController, __ClassController_Event, IConnectionPointContainer
+    public partial class Controller : _ClassController, __ClassController_Event, IConnectionPointContainer
     {
         public readonly Machine Machine;
         public readonly ConnectionPoint Events;
@@ -80,8 +80,8 @@ namespace BribeDorServer
         }
 
         public ClassCoordinateSystem get_CoordinateSystemArray(short Index) => null;
-        public short get_ChannelList(short Index) => Machine.Axes[Index].Channel;
-        public string get_NameList(short Index) => Machine.Axes[Index].Name;
+        public short get_ChannelList(short Index) => ConfigOf(Index).Channel;
+        public string get_NameList(short Index) => ConfigOf(Index).Name;
         public ControllerErrorCodes ReloadConfigFiles() { Machine.LoadConfig(); return ControllerErrorCodes.motionOk; }
 
         public bool PowerStatusQueue(ref ControllerPowerStatusTypes Status)
@@ -106,9 +106,9 @@ namespace BribeDorServer
         public ClassProbe Probe => probe;
         public ClassJoystick Joystick => joystick;
         public ClassProbeHeadController ProbeHeadController => probeHead;
-        public ClassRotaryTable RotaryTable => null;
-        public ClassScanner Scanner => null;
-        public ClassIO IO => null;
+        public ClassRotaryTable RotaryTable => rotaryTable ?? (rotaryTable = new RotaryTable(Machine));
+        public ClassScanner Scanner => scanner ?? (scanner = new Scanner(Machine));
+        public ClassIO IO => io ?? (io = new IO());
         public ClassUserDisplay UserDisplay => userDisplay;
         public ClassTools Tools => null;
         public ClassRacks Racks => null;
@@ -127,7 +127,7 @@ namespace BribeDorServer
         public bool AxesHomed { get { Machine.Update(); return Machine.AxesHomed; } }
         public bool InError => Machine.InError;
         public bool AxesInMotion { get { Machine.Update(); return Machine.Moving; } }
-        public short NumAxes => (short)Machine.Axes.Count;
+        public short NumAxes => (short)(Machine.Axes.Count + Machine.AuxAxes.Count);
         public ClassPoint PositionModel => PositionActual;
         public ClassPoint PositionActual { get { Machine.Update(); return new Point(Machine.Position); } }
         public ControllerMachineTypes MachineType => Machine.MachineType;
@@ -144,7 +144,7 @@ namespace BribeDorServer
         }
 
         public bool SysTrayIcon { get; set; }
-        public ClassAxis get_AxisArray(short Index) => axes[Index];
+        public ClassAxis get_AxisArray(short Index) => Index < axes.Length ? axes[Index] : (ClassAxis)Machine.AuxAxes[Index - axes.Length];
 
         // A program's Controller.ErrorEvent += … reaches here through COM (Mono has no event
         // support for COM objects); as the Windows runtime does for a coclass, the event

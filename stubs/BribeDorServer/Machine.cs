@@ -73,6 +73,7 @@ namespace BribeDorServer
         public static readonly Vec PowerOnPosition = new Vec(250, 200, -100), Home = new Vec(0, 0, 0);
 
         public readonly List<AxisConfig> Axes = new List<AxisConfig>();
+        public readonly List<AuxAxis> AuxAxes = new List<AuxAxis>();
         public ControllerMachineTypes MachineType = ControllerMachineTypes.ControllerCNCMachineType;
         public Vec Position = PowerOnPosition;
         public readonly List<Segment> Segments = new List<Segment>();
@@ -133,9 +134,10 @@ namespace BribeDorServer
             if (system.TryGetValue("machine_type", out string mt))
                 MachineType = (ControllerMachineTypes)int.Parse(mt);
             SpeedMax = Axes.Min(a => a.Speed);
+            if (AuxAxes.Count == 0) AuxAxes.AddRange(AuxAxis.Load(this, axis, system));
         }
 
-        static Dictionary<string, string> ReadCfg(string path)
+        internal static Dictionary<string, string> ReadCfg(string path)
         {
             var d = new Dictionary<string, string>();
             if (File.Exists(path))
@@ -148,12 +150,12 @@ namespace BribeDorServer
             return d;
         }
 
-        static double Num(Dictionary<string, string> d, string key, double def) =>
+        internal static double Num(Dictionary<string, string> d, string key, double def) =>
             d.TryGetValue(key, out string v) ? double.Parse(v, CultureInfo.InvariantCulture) : def;
 
         public int AllAxes => (1 << Axes.Count) - 1;
         public bool AxesHomed => Axes.All(a => a.Homed);
-        public bool Moving => Segments.Count > 0;
+        public bool Moving => Segments.Count > 0 || AuxAxes.Any(x => x.Moving);
         /// <summary>Where the queued motion ends: the start of the next queued path.</summary>
         public Vec QueueEnd => Segments.Count > 0 ? Segments[Segments.Count - 1].Path(1) : Position;
 
@@ -170,6 +172,7 @@ namespace BribeDorServer
         public void Advance(double dt)
         {
             Vec before = Position;
+            bool auxMoved = AuxAxes.Count(x => x.Advance(dt)) > 0;
             while (dt > 1e-12 && Segments.Count > 0 && !Feedhold)
             {
                 Segment s = Segments[0];
@@ -189,8 +192,16 @@ namespace BribeDorServer
                 if (t1 >= 1)
                     Finish(s);
             }
-            if ((Position - before).Length > 1e-9)
-                Events.Fire(sink => sink.UpdatePosition(new Point(Position)));
+            if ((Position - before).Length > 1e-9 || auxMoved)
+                Events.Fire(sink => sink.UpdatePosition(PositionPoint()));
+        }
+
+        /// <summary>The position of every axis, the auxiliary ones after X, Y, Z.</summary>
+        public Point PositionPoint()
+        {
+            var p = new Point(Position);
+            for (int k = 0; k < AuxAxes.Count; k++) p.set_Value((short)(Axes.Count + k), AuxAxes[k].Position);
+            return p;
         }
 
         public static bool InPart(Vec p) =>
@@ -340,6 +351,7 @@ namespace BribeDorServer
         public void Reset()
         {
             Segments.Clear();
+            AuxAxes.ForEach(x => x.Stop());
             segT = 0;
             InError = false;
             Feedhold = false;

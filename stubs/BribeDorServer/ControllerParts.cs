@@ -1,0 +1,17 @@
+// Stands in for the parts of the controller's COM class that 011's control panel adds: the
+// rotary table, scanner and IO objects (made when first asked for) and the settings of every
+// axis, the auxiliary ones (AuxAxis.cs) after X, Y and Z.
+using BribeDor;
+
+namespace BribeDorServer
+{
+    public partial class Controller
+    {
+        RotaryTable rotaryTable;
+        Scanner scanner;
+        IO io;
+
+        AxisConfig ConfigOf(short index) =>
+            index < Machine.Axes.Count ? Machine.Axes[index] : Machine.AuxAxes[index - Machine.Axes.Count].Config;
+    }
+}
