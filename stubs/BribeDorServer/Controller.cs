@@ -120,6 +120,7 @@ namespace BribeDorServer
             {
                 Machine.Update();
                 foreach (AxisConfig a in Machine.Axes) a.Enabled = value;
+                foreach (AuxAxis x in Machine.AuxAxes) x.Enable = value;
                 if (!value) Machine.Flush(-1);
             }
         }

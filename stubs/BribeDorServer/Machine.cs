@@ -93,7 +93,9 @@ namespace BribeDorServer
         public bool ProbeEnabled, BeepDisable;
         public double SpeedSearch = 5, SpeedBackoff = 5, SpeedScan = 5, AccelerationSearch = 50, AccelerationScan = 50;
         public double DistanceApproach = 5, DistanceSearch = 10, DistanceBackoff = 2, MakeContactTolerance = 0.1;
-        public Vec ProbeOffset;
+        /// <summary>The probe object's Offset point, live: programs write its x, y, z in place.</summary>
+        public readonly Point ProbeOffsetPoint = new Point();
+        public Vec ProbeOffset => Point.Of(ProbeOffsetPoint);
         public ClassProbeItem LastProbeItem;
 
         public readonly Queue<ClassMotionItem> MotionQueue = new Queue<ClassMotionItem>();
@@ -162,14 +164,27 @@ namespace BribeDorServer
         /// <summary>Runs the machine up to now (called on every call from the program).</summary>
         public void Update()
         {
+            if (advancing) return;
             double now = clock.Elapsed.TotalSeconds;
             double dt = now - lastTime;
             lastTime = now;
             Advance(dt);
         }
 
+        // Set while the machine advances: the events it fires reach handlers that call back (AtTarget
+        // from UpdatePosition …); the machine does not advance again inside them (no recursion).
+        bool advancing;
+
         /// <summary>Moves along the queued paths for dt seconds.</summary>
         public void Advance(double dt)
+        {
+            if (advancing) return;
+            advancing = true;
+            try { Step(dt); }
+            finally { advancing = false; }
+        }
+
+        void Step(double dt)
         {
             Vec before = Position;
             bool auxMoved = AuxAxes.Count(x => x.Advance(dt)) > 0;

@@ -8,8 +8,8 @@ namespace BribeDorServer
     public class Probe : ClassProbe
     {
         readonly Machine m;
-        readonly Point offset = new Point();
         public Probe(Machine machine) { m = machine; }
+        Point offset => m.ProbeOffsetPoint;
 
         public bool Enable { get => m.ProbeEnabled; set { m.Update(); m.ProbeEnabled = value; } }
         public double SpeedSearch { get => m.SpeedSearch; set => m.SpeedSearch = value; }
@@ -21,14 +21,13 @@ namespace BribeDorServer
         public double DistanceSearch { get => m.DistanceSearch; set => m.DistanceSearch = value; }
         public double DistanceBackoff { get => m.DistanceBackoff; set => m.DistanceBackoff = value; }
 
-        /// <summary>The tip's offset from the machine position; the values of the point given are copied.</summary>
+        /// <summary>The tip's offset from the machine position (written in place or by copying the values of the point given).</summary>
         public ClassPoint Offset
         {
             get => offset;
             set
             {
                 for (short i = 0; i < 4; i++) offset.set_Value(i, value.get_Value(i));
-                m.ProbeOffset = Point.Of(offset);
             }
         }
 
