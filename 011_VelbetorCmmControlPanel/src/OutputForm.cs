@@ -14,7 +14,7 @@ namespace VelbetorCmmControlPanel
 	{
 		private readonly VelbetorCmmControlForm m_Panel;
 		private readonly IOSystemTypes[] m_Systems = { IOSystemTypes.Velbetor004DigitalIOType, IOSystemTypes.Velbetor004TTLIOType, IOSystemTypes.Velbetor004PICSIOType };
-		private readonly FlowLayoutPanel[] m_Boxes = new FlowLayoutPanel[3];
+		private readonly GroupBox[] m_Boxes = new GroupBox[3];
 		private bool m_bReading = false;
 
 		public OutputForm(VelbetorCmmControlForm panel)
@@ -26,8 +26,6 @@ namespace VelbetorCmmControlPanel
 			FormBorderStyle = FormBorderStyle.FixedDialog;
 			MaximizeBox = false;
 			MinimizeBox = false;
-			AutoSize = true;
-			AutoSizeMode = AutoSizeMode.GrowAndShrink;
 			string[] titles = {
 				panel.GetPrompt(VelbetorCmmControlForm.ID_DIGITAL_OUTPUTS_TEXT, "Digital Outputs"),
 				panel.GetPrompt(VelbetorCmmControlForm.ID_TTL_OUTPUTS_TEXT, "TTL Outputs"),
@@ -39,31 +37,32 @@ namespace VelbetorCmmControlPanel
 				panel.GetPrompt(VelbetorCmmControlForm.ID_PDAMP_TEXT, "PDamp"),
 				panel.GetPrompt(VelbetorCmmControlForm.ID_LED_OFF_TEXT, "LED Off") };
 			string[] names = { "Digital", "Ttl", "Pics" };
-			FlowLayoutPanel main = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, AutoSize = true, Location = new Point(8, 8) };
+			// Rows of 8 numbered outputs (4 named PICS lines), the groups one under the other.
+			int top = 8;
 			for(int s = 0; s < m_Systems.Length; s++)
 			{
-				GroupBox group = new GroupBox { Name = names[s] + "GroupBox", Text = titles[s], AutoSize = true, MinimumSize = new Size(360, 0) };
-				m_Boxes[s] = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoSize = true, MaximumSize = new Size(360, 0) };
+				int perRow = s == 2 ? 4 : 8, width = s == 2 ? 88 : 44;
+				m_Boxes[s] = new GroupBox { Name = names[s] + "GroupBox", Text = titles[s], Location = new Point(8, top) };
 				short count = ((ClassIO)panel.axController.IO).get_NumIOSystemDigitalOutputs(m_Systems[s]);
 				for(short i = 0; i < count; i++)
 				{
-					CheckBox box = new CheckBox { Name = names[s] + i, Text = s == 2 && i < pics.Length ? pics[i] : i.ToString(), AutoSize = true, Tag = i };
+					CheckBox box = new CheckBox { Name = names[s] + i, Text = s == 2 && i < pics.Length ? pics[i] : i.ToString(), Tag = i,
+						Location = new Point(10 + i % perRow * width, 20 + i / perRow * 22), Size = new Size(width - 2, 20) };
 					int system = s;
 					box.CheckedChanged += delegate { OnOutputChanged(system, box); };
 					m_Boxes[s].Controls.Add(box);
 				}
-				group.Controls.Add(m_Boxes[s]);
-				main.Controls.Add(group);
+				m_Boxes[s].Size = new Size(372, 28 + (count + perRow - 1) / perRow * 22);
+				Controls.Add(m_Boxes[s]);
+				top += m_Boxes[s].Height + 6;
 			}
-			FlowLayoutPanel buttons = new FlowLayoutPanel { AutoSize = true };
-			Button read = new Button { Name = "ReadButton", Text = panel.GetPrompt(VelbetorCmmControlForm.ID_READ_TEXT, "Read") };
+			Button read = new Button { Name = "ReadButton", Text = panel.GetPrompt(VelbetorCmmControlForm.ID_READ_TEXT, "Read"), Location = new Point(218, top + 4) };
 			read.Click += delegate { ReadOutputs(); };
-			Button ok = new Button { Name = "OkButton", Text = panel.GetPrompt(VelbetorCmmControlForm.ID_OK, "OK"), DialogResult = DialogResult.OK };
+			Button ok = new Button { Name = "OkButton", Text = panel.GetPrompt(VelbetorCmmControlForm.ID_OK, "OK"), DialogResult = DialogResult.OK, Location = new Point(305, top + 4) };
 			ok.Click += delegate { Close(); };
-			buttons.Controls.Add(read);
-			buttons.Controls.Add(ok);
-			main.Controls.Add(buttons);
-			Controls.Add(main);
+			Controls.Add(read);
+			Controls.Add(ok);
+			ClientSize = new Size(388, top + 36);
 			AcceptButton = ok;
 			ReadOutputs();
 		}
