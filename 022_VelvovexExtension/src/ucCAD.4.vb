@@ -279,7 +279,7 @@ Partial Friend Class ucCAD
 
     Friend Sub UpdateColours()
         Tracer.MyTrace.LogCallInfo(GlobalTypes.Instrumentation.TS_CAD, TraceEventType.Information)
-        Dim backColour = DirectCast(AppSettings.SetUp.DisplayColours.Background, Color)
+        Dim backColour = CType(AppSettings.SetUp.DisplayColours.Background, Color)
 
         _compareMarkup?.UpdateColours()
 
@@ -301,7 +301,7 @@ Partial Friend Class ucCAD
             If _CADSystem.WPTPointsFitDone Then
                 ' Re-applies the probe state from the current button so the display is refreshed
                 ' with the new fit.
-                SetProbeState(If(tbEnableProbe.Checked, CADSystem.ProbeStates.ShowActive, CADSystem.ProbeStates.Disabled))
+                SetProbeState(If(tbEnableProbe.Checked, CADSystem.ProbeStates.ShowActive, CADSystem.ProbeStates.ShowInactive))
 
                 If _CADSystem.UsesAlignment Then
                     tbBestFit.Image = CustomisableResources.BestFitDone32x32

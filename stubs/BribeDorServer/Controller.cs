@@ -1,8 +1,9 @@
 // Stands in for the controller's COM class ClassControllerClass (CLSID 1B6BCBC9-…): the program
 // creates it with new ClassControllerClass() through stubs/ole32; it owns the simulated machine
 // (Machine.cs) and hands out the axis, motion, probe, joystick, probe-head and user-display
-// objects, and the rotary table, scanner and IO (ControllerParts.cs). Subsystems no program here
-// drives yet (tool changer, coordinate systems) are null until a part that uses them adds their class.
+// objects, the scanner (Scanner.cs), the digital I/O (DigitalIO.cs) and the rotary table
+// (RotaryTable.cs, on the auxiliary axes of AuxAxis.cs). Subsystems no program here drives yet
+// (tool changer, coordinate systems) are null until a part that uses them adds their class.
 using System;
 using System.Linq;
 using System.Reflection;
@@ -107,8 +108,10 @@ namespace BribeDorServer
         public ClassJoystick Joystick => joystick;
         public ClassProbeHeadController ProbeHeadController => probeHead;
         public ClassRotaryTable RotaryTable => rotaryTable ?? (rotaryTable = new RotaryTable(Machine));
-        public ClassScanner Scanner => scanner ?? (scanner = new Scanner(Machine));
-        public ClassIO IO => io ?? (io = new IO());
+        BribeDorServer.Scanner scanner;
+        public ClassScanner Scanner => scanner ?? (scanner = new BribeDorServer.Scanner(Machine));
+        DigitalIO io;
+        public ClassIO IO => io ?? (io = new DigitalIO(Machine));
         public ClassUserDisplay UserDisplay => userDisplay;
         public ClassTools Tools => null;
         public ClassRacks Racks => null;

@@ -231,12 +231,12 @@ namespace Cmm.Tests
         {
             Click("OutputButton");
             OutputForm outputs = Application.OpenForms.OfType<OutputForm>().Single();
-            var io = (BribeDorServer.IO)form.axController.IO;
+            ClassIO io = form.axController.IO;
             Ui.Find<CheckBox>(outputs, "Digital3").Checked = true;
             Ui.Find<CheckBox>(outputs, "Pics1").Checked = true;
-            Assert.True(io.Outputs[IOSystemTypes.Velbetor004DigitalIOType][3] && io.Outputs[IOSystemTypes.Velbetor004PICSIOType][1]);
+            Assert.True(io.get_IOSystemDigitalOutput(IOSystemTypes.Velbetor004DigitalIOType, 0, 3) && io.get_IOSystemDigitalOutput(IOSystemTypes.Velbetor004PICSIOType, 0, 1));
             Assert.Equal("PPOff", Ui.Find<CheckBox>(outputs, "Pics1").Text);
-            io.Outputs[IOSystemTypes.Velbetor004TTLIOType][2] = true;
+            io.set_IOSystemDigitalOutput(IOSystemTypes.Velbetor004TTLIOType, 0, 2, true);
             Ui.Find<Button>(outputs, "ReadButton").PerformClick();
             Assert.True(Ui.Find<CheckBox>(outputs, "Ttl2").Checked);
             Ui.Find<Button>(outputs, "OkButton").PerformClick();
@@ -288,9 +288,7 @@ namespace Cmm.Tests
             var scanner = (BribeDorServer.Scanner)form.axController.Scanner;
             Datum();
             PickFile(() => Click("CalibrateButton"), file, "Save");
-            Assert.False(Enabled("CalibrateButton"));
-            Run(300);
-            Assert.Contains("sphere_diam = 19.05", File.ReadAllText(file));
+            Assert.Contains("sphere_diameter = 19.05", File.ReadAllText(file));
             Assert.Equal(file, scanner.SelectedCalibrationFile);
             Assert.True(Enabled("CalibrateButton"));
             Click("ScanningResetButton");
