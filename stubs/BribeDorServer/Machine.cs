@@ -74,6 +74,7 @@ namespace BribeDorServer
         public static readonly Vec PowerOnPosition = new Vec(250, 200, -100), Home = new Vec(0, 0, 0);
 
         public readonly List<AxisConfig> Axes = new List<AxisConfig>();
+        public readonly List<AuxAxis> AuxAxes = new List<AuxAxis>();
         public ControllerMachineTypes MachineType = ControllerMachineTypes.ControllerCNCMachineType;
         public Vec Position = PowerOnPosition;
         public readonly List<Segment> Segments = new List<Segment>();
@@ -93,7 +94,9 @@ namespace BribeDorServer
         public bool ProbeEnabled, BeepDisable;
         public double SpeedSearch = 5, SpeedBackoff = 5, SpeedScan = 5, AccelerationSearch = 50, AccelerationScan = 50;
         public double DistanceApproach = 5, DistanceSearch = 10, DistanceBackoff = 2, MakeContactTolerance = 0.1;
-        public Vec ProbeOffset;
+        /// <summary>The probe object's Offset point, live: programs write its x, y, z in place.</summary>
+        public readonly Point ProbeOffsetPoint = new Point();
+        public Vec ProbeOffset => Point.Of(ProbeOffsetPoint);
         public ClassProbeItem LastProbeItem;
 
         public readonly Queue<ClassMotionItem> MotionQueue = new Queue<ClassMotionItem>();
@@ -134,9 +137,10 @@ namespace BribeDorServer
             if (system.TryGetValue("machine_type", out string mt))
                 MachineType = (ControllerMachineTypes)int.Parse(mt);
             SpeedMax = Axes.Min(a => a.Speed);
+            if (AuxAxes.Count == 0) AuxAxes.AddRange(AuxAxis.Load(this, axis, system));
         }
 
-        static Dictionary<string, string> ReadCfg(string path)
+        internal static Dictionary<string, string> ReadCfg(string path)
         {
             var d = new Dictionary<string, string>();
             if (File.Exists(path))
@@ -149,28 +153,42 @@ namespace BribeDorServer
             return d;
         }
 
-        static double Num(Dictionary<string, string> d, string key, double def) =>
+        internal static double Num(Dictionary<string, string> d, string key, double def) =>
             d.TryGetValue(key, out string v) ? double.Parse(v, CultureInfo.InvariantCulture) : def;
 
         public int AllAxes => (1 << Axes.Count) - 1;
         public bool AxesHomed => Axes.All(a => a.Homed);
-        public bool Moving => Segments.Count > 0;
+        public bool Moving => Segments.Count > 0 || AuxAxes.Any(x => x.Moving);
         /// <summary>Where the queued motion ends: the start of the next queued path.</summary>
         public Vec QueueEnd => Segments.Count > 0 ? Segments[Segments.Count - 1].Path(1) : Position;
 
         /// <summary>Runs the machine up to now (called on every call from the program).</summary>
         public void Update()
         {
+            if (advancing) return;
             double now = clock.Elapsed.TotalSeconds;
             double dt = now - lastTime;
             lastTime = now;
             Advance(dt);
         }
 
+        // Set while the machine advances: the events it fires reach handlers that call back (AtTarget
+        // from UpdatePosition …); the machine does not advance again inside them (no recursion).
+        bool advancing;
+
         /// <summary>Moves along the queued paths for dt seconds.</summary>
         public void Advance(double dt)
         {
+            if (advancing) return;
+            advancing = true;
+            try { Step(dt); }
+            finally { advancing = false; }
+        }
+
+        void Step(double dt)
+        {
             Vec before = Position;
+            bool auxMoved = AuxAxes.Count(x => x.Advance(dt)) > 0;
             while (dt > 1e-12 && Segments.Count > 0 && !Feedhold)
             {
                 Segment s = Segments[0];
@@ -190,8 +208,16 @@ namespace BribeDorServer
                 if (t1 >= 1)
                     Finish(s);
             }
-            if ((Position - before).Length > 1e-9)
-                Events.Fire(sink => sink.UpdatePosition(new Point(Position)));
+            if ((Position - before).Length > 1e-9 || auxMoved)
+                Events.Fire(sink => sink.UpdatePosition(PositionPoint()));
+        }
+
+        /// <summary>The position of every axis, the auxiliary ones after X, Y, Z.</summary>
+        public Point PositionPoint()
+        {
+            var p = new Point(Position);
+            for (int k = 0; k < AuxAxes.Count; k++) p.set_Value((short)(Axes.Count + k), AuxAxes[k].Position);
+            return p;
         }
 
         public static bool InPart(Vec p) =>
@@ -343,6 +369,7 @@ namespace BribeDorServer
         public void Reset()
         {
             Segments.Clear();
+            AuxAxes.ForEach(x => x.Stop());
             segT = 0;
             InError = false;
             Feedhold = false;

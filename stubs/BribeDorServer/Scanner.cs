@@ -28,7 +28,13 @@ namespace BribeDorServer
 
         class Contact { public Vec Axis, Surface, Normal; }
 
-        public Scanner(Machine machine) { m = machine; }
+        public Scanner(Machine machine)
+        {
+            m = machine;
+            // The scanning probe the machine's system.cfg names (scan_probe_type), else none until the program sets it.
+            var system = Machine.ReadCfg(Path.Combine(Environment.GetEnvironmentVariable("windir") ?? ".", "system.cfg"));
+            if (system.TryGetValue("scan_probe_type", out string type)) ScanProbeType = (ScanProbeTypes)int.Parse(type);
+        }
 
         public ScanProbeTypes ScanProbeType { get; set; }
         public ScanDataCollectionTypes ScanDataCollectionType { get; set; }
@@ -333,7 +339,10 @@ namespace BribeDorServer
             {
                 return ControllerErrorCodes.ControllerScanCalibrationFileIoFailed;
             }
-            return SelectCalibration(CalibrationFilePath, CalibrationFileName);
+            ControllerErrorCodes r = SelectCalibration(CalibrationFilePath, CalibrationFileName);
+            // The calibration is done: its handle completes (011 waits on it).
+            if (r == ControllerErrorCodes.motionOk) m.Post(new MotionItem(MotionEventTypes.MotionCompleteType, Handle));
+            return r;
         }
 
         /// <summary>Selects a calibration file; no path and the name "Null" select none (tip taken as a point).</summary>
