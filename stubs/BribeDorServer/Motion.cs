@@ -137,7 +137,13 @@ namespace BribeDorServer
 
         // Probe calibration on a sphere is not simulated (no program here calls it yet).
         public ControllerErrorCodes TouchCalibrate(short Handle, string CalibrationFilePath, string CalibrationFileName, double ProbeTipDiam, double CalibrationSphereDiam, double ivApproach, double jvApproach, double kvApproach, double ivStem, double jvStem, double kvStem, double StemDiam) => throw new NotImplementedException();
-        public ControllerErrorCodes RotaryTableMove(short Handle, RotaryTableMoveTypes MoveType, ProbeModeTypes ProbeMode, double target, int NumTurns, bool MoveComplete) => throw new NotImplementedException();
+        /// <summary>Turns the rotary table to target (degrees) the move type's way, as a motion of handle.</summary>
+        public ControllerErrorCodes RotaryTableMove(short Handle, RotaryTableMoveTypes MoveType, ProbeModeTypes ProbeMode, double target, int NumTurns, bool MoveComplete)
+        {
+            AuxAxis table = RotaryTable.AxisOf(m);
+            return table == null ? ControllerErrorCodes.motionNonExistantAxisId
+                : table.MoveTarget(Handle, ProbeMode, MoveComplete, RotaryTable.Destination(table.PositionActual, MoveType, target, NumTurns));
+        }
 
         public double Speed { get => m.Speed; set => m.Speed = value; }
         public double Acceleration { get => m.Acceleration; set => m.Acceleration = value; }

@@ -397,8 +397,14 @@ namespace BribeDorServer
             return QueueScan(Handle, MoveComplete, points, points.Count < steps, Speed);
         }
 
-        // Turning the rotary table while scanning needs the rotary table (not in this stand-in yet).
-        public ControllerErrorCodes ScanOnCurveRotaryTable(short Handle, ScanDataIntervalTypes IntervalType, double Interval, double x, double y, double z, double r, double Speed, double iend, double jend, double kend, bool MoveComplete) => throw new NotImplementedException();
+        /// <summary>ScanOnCurve while the rotary table turns to r (degrees) over the same move.</summary>
+        public ControllerErrorCodes ScanOnCurveRotaryTable(short Handle, ScanDataIntervalTypes IntervalType, double Interval, double x, double y, double z, double r, double Speed, double iend, double jend, double kend, bool MoveComplete)
+        {
+            AuxAxis table = RotaryTable.AxisOf(m);
+            if (table == null) return ControllerErrorCodes.motionNonExistantAxisId;
+            ControllerErrorCodes e = ScanOnCurve(Handle, IntervalType, Interval, x, y, z, Speed, iend, jend, kend, MoveComplete);
+            return e != ControllerErrorCodes.motionOk ? e : table.MoveTarget(0, ProbeModeTypes.ProbeOffType, false, r);
+        }
 
         /// <summary>MakeContactVector along (iv, jv, kv); with TakePoint the contact is also a probe trigger, its vector (ip, jp, kp).</summary>
         public ControllerErrorCodes MakeContactVectorEx(short Handle, ScanContactTypes ContactType, double x, double y, double z, double iv, double jv, double kv, double ip, double jp, double kp, bool TakePoint, bool MoveComplete)
