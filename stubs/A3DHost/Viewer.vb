@@ -97,6 +97,7 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public ProbePosition As Coordinate3D
         Public SelectedFaces As Integer() = {}
         Public ClipNormal As Vector3D
+        Public ClipDistance As Double
         Public CameraMatrix As Double() = {1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1}
         Public ShapeSelectEnabled As Boolean
         Public PointSelectEnabled As Boolean
@@ -239,8 +240,9 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Sub SetColour(layer As Integer, shapeId As Integer, c As Color)
             ShapeColours($"{layer}/{shapeId}") = c
         End Sub
-        Public Sub AddShape(layer As Object, shapeId As Integer, c As Color)
-            ShapeColours($"{CInt(layer)}/{shapeId}") = c
+        ''' <summary>Shows a shape of the viewer's model (model 1); its type only says what it is.</summary>
+        Public Sub AddShape(shapeType As Object, shapeId As Integer, c As Color)
+            ShapeColours($"1/{shapeId}") = c
         End Sub
         Public Sub RemoveShape(layer As Object, shapeId As Integer)
             ShapeColours.Remove($"{CInt(layer)}/{shapeId}")
@@ -253,6 +255,7 @@ Namespace Global.VelvovexCADInterface.CADTypes
         End Sub
         Public Sub SetClippingPlane(normal As Vector3D, offset As Double)
             ClipNormal = normal
+            ClipDistance = offset
         End Sub
         ''' <summary>Saves the current view (camera matrix) into a camera view.</summary>
         Public Sub GetCameraView(view As CameraView)

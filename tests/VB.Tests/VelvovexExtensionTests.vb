@@ -261,4 +261,20 @@ Public Class VelvovexExtensionTests
         Assert.Equal(3.0, probe.StylusDiameter, 6)
     End Sub
 
+    <Fact>
+    Public Sub MoveVia_BoxWithMarginAroundModelAndProbeAtItsCorner()
+        LoadPart()
+        Dim viewer = _cad.CADViewer
+        _cad.CADControl.tbEnableMoveVia.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmMoveVia)().Single()
+        Assert.Contains(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
+        Dim x0 = viewer.ProbePosition.X
+        form.udMargin.Value = 10
+        Application.DoEvents()
+        Assert.Equal(x0 + 10, viewer.ProbePosition.X, 6)
+        Application.OpenForms.OfType(Of fmMoveVia)().Single().tbCancel.PerformClick()
+        Assert.False(_cad.CADControl.tbEnableMoveVia.Checked)
+        Assert.DoesNotContain(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
+    End Sub
+
 End Class
