@@ -295,10 +295,6 @@ Namespace Global.Velvovex.A3DUtilities
     End Class
     Partial Public Class Transform
     End Class
-    Partial Public Module UIFormatting
-        Public Property DisplayFormInch As Object
-        Public Property DisplayFormMetric As Object
-    End Module
     Partial Public Class Utils
     End Class
 End Namespace

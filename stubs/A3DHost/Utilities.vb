@@ -186,6 +186,13 @@ Namespace Global.Velvovex.A3DUtilities
             Angular
             DecimalPlaces
         End Enum
+        ''' <summary>The number formats linear values are shown in, metric and inch.</summary>
+        Public Function DisplayFormMetric() As String
+            Return "0.0000"
+        End Function
+        Public Function DisplayFormInch() As String
+            Return "0.00000"
+        End Function
         Public Function FormatLinearValue(value As Double, Optional showUnits As Boolean = False) As String
             Return value.ToString("0.0000") & If(showUnits, " mm", "")
         End Function

@@ -277,4 +277,34 @@ Public Class VelvovexExtensionTests
         Assert.DoesNotContain(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
     End Sub
 
+    <Fact>
+    Public Sub ClipPlane_PickedFaceAndOffsetClipTheViewer()
+        LoadPart()
+        Assert.Empty(Ui.Dialogs(Sub() _cad.CADControl.tbClipPlane.PerformClick()))
+        Dim form = Application.OpenForms.OfType(Of fmClipPlane)().Single()
+        Dim plane = form.Controls.OfType(Of ucModelPlane)().Single()
+        plane.tbSetPlane.PerformClick()
+        form.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
+        plane.udOffset.Value = 5
+        Assert.Equal(-1.0, _cad.CADViewer.ClipNormal.k, 6)
+        Assert.Equal(-15.0, _cad.CADViewer.ClipDistance, 6)
+        plane.bnClose.PerformClick()
+        Assert.Equal(0.0, _cad.CADViewer.ClipNormal.k, 6)
+    End Sub
+
+    <Fact>
+    Public Sub MeasurePlane_PickedFaceGivesPlaneAndPenetrationDepth()
+        LoadPart()
+        Assert.Empty(Ui.Dialogs(Sub() _cad.CADControl.tbMeasurePlane.PerformClick()))
+        Dim form = Application.OpenForms.OfType(Of fmMeasurePlane)().Single()
+        Dim plane = form.Controls.OfType(Of ucModelPlane)().Single()
+        plane.tbSetPlane.PerformClick()
+        form.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
+        plane.udOffset.Value = 3
+        Assert.Equal(3.0, _cad.CADControl.GetPenetrationDepth(), 6)
+        Assert.Single(_cad.Scene.Annotation.Visuals.OfType(Of RectangularPlaneVisual)())
+        form.Close()
+        Assert.Equal(0.0, _cad.CADControl.GetPenetrationDepth(), 6)
+    End Sub
+
 End Class
