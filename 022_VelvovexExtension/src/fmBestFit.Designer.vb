@@ -251,7 +251,8 @@ Partial Class fmBestFit
         ' 
         ' ilPointsFitQuality
         ' 
-        ilPointsFitQuality.ImageStream = CType(resources.GetObject("ilPointsFitQuality.ImageStream"), ImageListStreamer)
+        ' The image stream art is missing: blank images stand in for the three smileys.
+        ilPointsFitQuality.Images.AddRange({New Bitmap(48, 48), New Bitmap(48, 48), New Bitmap(48, 48)})
         ilPointsFitQuality.TransparentColor = Color.Transparent
         ilPointsFitQuality.Images.SetKeyName(0, "SmileyHappy48x48.png")
         ilPointsFitQuality.Images.SetKeyName(1, "SmileyFrown48x48.png")

@@ -185,7 +185,8 @@ Partial Class fmCADProbeManager
         '
         'ilProbeList
         '
-        Me.ilProbeList.ImageStream = CType(resources.GetObject("ilProbeList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        ' The image stream art is missing: blank images stand in for the two stylus balls.
+        Me.ilProbeList.Images.AddRange({New Bitmap(16, 16), New Bitmap(16, 16)})
         Me.ilProbeList.TransparentColor = System.Drawing.Color.Transparent
         Me.ilProbeList.Images.SetKeyName(0, "StylusBallGrey.png")
         Me.ilProbeList.Images.SetKeyName(1, "StylusBallGreen.png")

@@ -100,7 +100,14 @@ End Namespace
 
 Namespace Global.Velvovex.A3DCore
     Partial Public Class A3DCoreApp
-        Public Property Main As Object
+        Public Property Main As New HostMainWindow
+    End Class
+    ''' <summary>The host's main graphics window: the collection of drawn features and dimensions.</summary>
+    Public Class HostMainWindow
+        Private ReadOnly _drawings As New Velvovex.A3DCommonUI.DrawingCollection
+        Public Function GetDrawingCollection() As Velvovex.A3DCommonUI.DrawingCollection
+            Return _drawings
+        End Function
     End Class
     Partial Public Class A3DSpreadsheet
     End Class

@@ -97,9 +97,7 @@ Public Class VelvovexExtensionTests
         Assert.True(outcome.rms < 0.000001)
     End Sub
 
-    <Fact>
-    Public Sub BestFit_OfMeasuredFeaturesFindsPartOffset()
-        LoadPart()
+    Private Sub AddFitFeatures()
         ' A feature probed with a 1 mm stylus on the block's top (face 2), front (3) and left (6)
         ' faces, the part lying 0.3, -0.2, 0.1 away from where the model has it.
         Dim wp = _app.CurrentWP
@@ -114,6 +112,13 @@ Public Class VelvovexExtensionTests
             wp.Type.Features.Add(feature)
             fit.PointsFitFeatures.Add(New CADPointsFitFeature With {.Feature = feature, .FaceIds = f.Item1.ToList(), .Points = New List(Of Integer), .UseInFit = True, .Weight = 1})
         Next
+    End Sub
+
+    <Fact>
+    Public Sub BestFit_OfMeasuredFeaturesFindsPartOffset()
+        LoadPart()
+        AddFitFeatures()
+        Dim wp = _app.CurrentWP
         Assert.True(_cad.UpdateCADPointsFit(wp))
         Assert.Equal(-0.3, _cad.PointsFitResults.Transform(9), 4)
         Assert.Equal(0.2, _cad.PointsFitResults.Transform(10), 4)
@@ -305,6 +310,23 @@ Public Class VelvovexExtensionTests
         Assert.Single(_cad.Scene.Annotation.Visuals.OfType(Of RectangularPlaneVisual)())
         form.Close()
         Assert.Equal(0.0, _cad.CADControl.GetPenetrationDepth(), 6)
+    End Sub
+
+    <Fact>
+    Public Sub BestFitForm_RunsFitWithProgressAndShowsRms()
+        LoadPart()
+        AddFitFeatures()
+        Dim form As New fmBestFit(_cad, _cad.CADViewer)
+        form.Show()
+        form.tbDoPointsFit.PerformClick()
+        Dim sw = Stopwatch.StartNew()
+        While Not form.Controls.Find("llStatus", True).Any(Function(c) c.Text = "Completed") AndAlso sw.ElapsedMilliseconds < 10000
+            Application.DoEvents()
+        End While
+        Assert.Equal("Completed", Ui.Find(Of Control)(form, "llStatus").Text)
+        Assert.True(_cad.WorkpieceTypeProperties.PointsFit.RMSError < 0.001)
+        Assert.Equal(UIFormatting.FormatLinearValue(_cad.WorkpieceTypeProperties.PointsFit.RMSError), form.tlRMSError.Text)
+        form.Close()
     End Sub
 
 End Class
