@@ -329,4 +329,23 @@ Public Class VelvovexExtensionTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub ProbeManagerForm_AddsOfflineProbeToListAndToolbar()
+        _app.GlobalState.Offline = True
+        Assert.Empty(Ui.Dialogs(Sub() _cad.CADControl.tbProbeManager.PerformClick()))
+        Dim form = Application.OpenForms.OfType(Of fmCADProbeManager)().Single()
+        Dim before = form.lvProbes.Items.Count
+        Ui.Dialogs(Sub() form.tbAdd.PerformClick(), Sub(f)
+                                                        Dim p = DirectCast(f, fmOfflineProbe)
+                                                        p.txStylusDiameter.Text = "3"
+                                                        p.txStylusLength.Text = "30"
+                                                        p.tbOK.PerformClick()
+                                                        If p.Visible Then p.tbCancel.PerformClick()
+                                                    End Sub)
+        Assert.True(form.lvProbes.Items.Count > before)
+        Assert.Contains(form.lvProbes.Items.Cast(Of ListViewItem)(), Function(i) i.Text.StartsWith("D3L30"))
+        Assert.Contains(_cad.CADControl.tbProbeSelector.DropDownItems.Cast(Of ToolStripItem)(), Function(i) i.Text.StartsWith("D3L30"))
+        form.Close()
+    End Sub
+
 End Class
