@@ -348,4 +348,17 @@ Public Class VelvovexExtensionTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub ViewControls_DisplayModeAndCustomViewReachTheViewer()
+        LoadPart()
+        Dim viewer = _cad.CADViewer
+        _cad.CADControl.miWireframe.PerformClick()
+        Assert.Equal(VelvovexCADInterface.CADTypes.DisplayMode.Wireframe, viewer.DisplayMode)
+        viewer.CameraMatrix(12) = 5
+        _cad.SetCustomView(0)
+        viewer.CameraMatrix(12) = 0
+        _cad.ChangeToCustomView(0)
+        Assert.Equal(5.0, viewer.CameraMatrix(12))
+    End Sub
+
 End Class
