@@ -282,15 +282,20 @@ Public Class VelvovexExtensionTests
         Assert.DoesNotContain(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
     End Sub
 
+    ''' <summary>Opens a plane form from its button, picks the block's top face (z = 20) and sets the offset.</summary>
+    Private Shared Function PickTopPlane(button As ToolStripItem, offset As Decimal) As ucModelPlane
+        Assert.Empty(Ui.Dialogs(Sub() button.PerformClick()))
+        Dim plane = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) f.Controls.OfType(Of ucModelPlane)()).Single()
+        plane.tbSetPlane.PerformClick()
+        plane.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
+        plane.udOffset.Value = offset
+        Return plane
+    End Function
+
     <Fact>
     Public Sub ClipPlane_PickedFaceAndOffsetClipTheViewer()
         LoadPart()
-        Assert.Empty(Ui.Dialogs(Sub() _cad.CADControl.tbClipPlane.PerformClick()))
-        Dim form = Application.OpenForms.OfType(Of fmClipPlane)().Single()
-        Dim plane = form.Controls.OfType(Of ucModelPlane)().Single()
-        plane.tbSetPlane.PerformClick()
-        form.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
-        plane.udOffset.Value = 5
+        Dim plane = PickTopPlane(_cad.CADControl.tbClipPlane, 5)
         Assert.Equal(-1.0, _cad.CADViewer.ClipNormal.k, 6)
         Assert.Equal(-15.0, _cad.CADViewer.ClipDistance, 6)
         plane.bnClose.PerformClick()
@@ -300,15 +305,10 @@ Public Class VelvovexExtensionTests
     <Fact>
     Public Sub MeasurePlane_PickedFaceGivesPlaneAndPenetrationDepth()
         LoadPart()
-        Assert.Empty(Ui.Dialogs(Sub() _cad.CADControl.tbMeasurePlane.PerformClick()))
-        Dim form = Application.OpenForms.OfType(Of fmMeasurePlane)().Single()
-        Dim plane = form.Controls.OfType(Of ucModelPlane)().Single()
-        plane.tbSetPlane.PerformClick()
-        form.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
-        plane.udOffset.Value = 3
+        Dim plane = PickTopPlane(_cad.CADControl.tbMeasurePlane, 3)
         Assert.Equal(3.0, _cad.CADControl.GetPenetrationDepth(), 6)
         Assert.Single(_cad.Scene.Annotation.Visuals.OfType(Of RectangularPlaneVisual)())
-        form.Close()
+        plane.bnClose.PerformClick()
         Assert.Equal(0.0, _cad.CADControl.GetPenetrationDepth(), 6)
     End Sub
 
