@@ -97,9 +97,7 @@ Public Class VelvovexExtensionTests
         Assert.True(outcome.rms < 0.000001)
     End Sub
 
-    <Fact>
-    Public Sub BestFit_OfMeasuredFeaturesFindsPartOffset()
-        LoadPart()
+    Private Sub AddFitFeatures()
         ' A feature probed with a 1 mm stylus on the block's top (face 2), front (3) and left (6)
         ' faces, the part lying 0.3, -0.2, 0.1 away from where the model has it.
         Dim wp = _app.CurrentWP
@@ -114,6 +112,13 @@ Public Class VelvovexExtensionTests
             wp.Type.Features.Add(feature)
             fit.PointsFitFeatures.Add(New CADPointsFitFeature With {.Feature = feature, .FaceIds = f.Item1.ToList(), .Points = New List(Of Integer), .UseInFit = True, .Weight = 1})
         Next
+    End Sub
+
+    <Fact>
+    Public Sub BestFit_OfMeasuredFeaturesFindsPartOffset()
+        LoadPart()
+        AddFitFeatures()
+        Dim wp = _app.CurrentWP
         Assert.True(_cad.UpdateCADPointsFit(wp))
         Assert.Equal(-0.3, _cad.PointsFitResults.Transform(9), 4)
         Assert.Equal(0.2, _cad.PointsFitResults.Transform(10), 4)
@@ -259,6 +264,101 @@ Public Class VelvovexExtensionTests
         other.Import(file)
         Dim probe = other.CADProbes.List.Single(Function(p) p.Name = "Star 3mm")
         Assert.Equal(3.0, probe.StylusDiameter, 6)
+    End Sub
+
+    <Fact>
+    Public Sub MoveVia_BoxWithMarginAroundModelAndProbeAtItsCorner()
+        LoadPart()
+        Dim viewer = _cad.CADViewer
+        _cad.CADControl.tbEnableMoveVia.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmMoveVia)().Single()
+        Assert.Contains(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
+        Dim x0 = viewer.ProbePosition.X
+        form.udMargin.Value = 10
+        Application.DoEvents()
+        Assert.Equal(x0 + 10, viewer.ProbePosition.X, 6)
+        Application.OpenForms.OfType(Of fmMoveVia)().Single().tbCancel.PerformClick()
+        Assert.False(_cad.CADControl.tbEnableMoveVia.Checked)
+        Assert.DoesNotContain(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
+    End Sub
+
+    ''' <summary>Opens a plane form from its button, picks the block's top face (z = 20) and sets the offset.</summary>
+    Private Shared Function PickTopPlane(button As ToolStripItem, offset As Decimal) As ucModelPlane
+        Assert.Empty(Ui.Dialogs(Sub() button.PerformClick()))
+        Dim plane = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) f.Controls.OfType(Of ucModelPlane)()).Single()
+        plane.tbSetPlane.PerformClick()
+        plane.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
+        plane.udOffset.Value = offset
+        Return plane
+    End Function
+
+    <Fact>
+    Public Sub ClipPlane_PickedFaceAndOffsetClipTheViewer()
+        LoadPart()
+        Dim plane = PickTopPlane(_cad.CADControl.tbClipPlane, 5)
+        Assert.Equal(-1.0, _cad.CADViewer.ClipNormal.k, 6)
+        Assert.Equal(-15.0, _cad.CADViewer.ClipDistance, 6)
+        plane.bnClose.PerformClick()
+        Assert.Equal(0.0, _cad.CADViewer.ClipNormal.k, 6)
+    End Sub
+
+    <Fact>
+    Public Sub MeasurePlane_PickedFaceGivesPlaneAndPenetrationDepth()
+        LoadPart()
+        Dim plane = PickTopPlane(_cad.CADControl.tbMeasurePlane, 3)
+        Assert.Equal(3.0, _cad.CADControl.GetPenetrationDepth(), 6)
+        Assert.Single(_cad.Scene.Annotation.Visuals.OfType(Of RectangularPlaneVisual)())
+        plane.bnClose.PerformClick()
+        Assert.Equal(0.0, _cad.CADControl.GetPenetrationDepth(), 6)
+    End Sub
+
+    <Fact>
+    Public Sub BestFitForm_RunsFitWithProgressAndShowsRms()
+        LoadPart()
+        AddFitFeatures()
+        Dim form As New fmBestFit(_cad, _cad.CADViewer)
+        form.Show()
+        form.tbDoPointsFit.PerformClick()
+        Dim sw = Stopwatch.StartNew()
+        While Not form.Controls.Find("llStatus", True).Any(Function(c) c.Text = "Completed") AndAlso sw.ElapsedMilliseconds < 10000
+            Application.DoEvents()
+        End While
+        Assert.Equal("Completed", Ui.Find(Of Control)(form, "llStatus").Text)
+        Assert.True(_cad.WorkpieceTypeProperties.PointsFit.RMSError < 0.001)
+        Assert.Equal(UIFormatting.FormatLinearValue(_cad.WorkpieceTypeProperties.PointsFit.RMSError), form.tlRMSError.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProbeManagerForm_AddsOfflineProbeToListAndToolbar()
+        _app.GlobalState.Offline = True
+        Assert.Empty(Ui.Dialogs(Sub() _cad.CADControl.tbProbeManager.PerformClick()))
+        Dim form = Application.OpenForms.OfType(Of fmCADProbeManager)().Single()
+        Dim before = form.lvProbes.Items.Count
+        Ui.Dialogs(Sub() form.tbAdd.PerformClick(), Sub(f)
+                                                        Dim p = DirectCast(f, fmOfflineProbe)
+                                                        p.txStylusDiameter.Text = "3"
+                                                        p.txStylusLength.Text = "30"
+                                                        p.tbOK.PerformClick()
+                                                        If p.Visible Then p.tbCancel.PerformClick()
+                                                    End Sub)
+        Assert.True(form.lvProbes.Items.Count > before)
+        Assert.Contains(form.lvProbes.Items.Cast(Of ListViewItem)(), Function(i) i.Text.StartsWith("D3L30"))
+        Assert.Contains(_cad.CADControl.tbProbeSelector.DropDownItems.Cast(Of ToolStripItem)(), Function(i) i.Text.StartsWith("D3L30"))
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ViewControls_DisplayModeAndCustomViewReachTheViewer()
+        LoadPart()
+        Dim viewer = _cad.CADViewer
+        _cad.CADControl.miWireframe.PerformClick()
+        Assert.Equal(VelvovexCADInterface.CADTypes.DisplayMode.Wireframe, viewer.DisplayMode)
+        viewer.CameraMatrix(12) = 5
+        _cad.SetCustomView(0)
+        viewer.CameraMatrix(12) = 0
+        _cad.ChangeToCustomView(0)
+        Assert.Equal(5.0, viewer.CameraMatrix(12))
     End Sub
 
 End Class
