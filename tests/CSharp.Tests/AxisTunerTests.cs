@@ -234,6 +234,25 @@ namespace Cmm.Tests
         }
 
         [Fact]
+        public void OneWayComesFromPosition1AndIncrementalMovesByTheDistance()
+        {
+            Run(form =>
+            {
+                Ui.Find<CheckBox>(form, "AutoOneWayCheckBox").Checked = true;
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                double min = 120;
+                TickUntil(form, () => (min = Math.Min(min, double.Parse(Text(form, "PositionTextBox")))) > 0 && Idle(form));
+                Assert.InRange(min, 109, 112);
+                Assert.Equal("130.0000", Text(form, "PositionTextBox"));
+                Ui.Find<CheckBox>(form, "AutoOneWayCheckBox").Checked = false;
+                Ui.Find<CheckBox>(form, "AutoIncrementalCheckBox").Checked = true;
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                TickUntil(form, () => Idle(form));
+                Assert.Equal("150.0000", Text(form, "PositionTextBox"));
+            });
+        }
+
+        [Fact]
         public void GraphPlotsAgainstPositionAndZooms()
         {
             Run(form =>
