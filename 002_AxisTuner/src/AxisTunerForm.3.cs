@@ -317,6 +317,9 @@ namespace AxisTuner
             m_bAuto = false;
             m_MainState = MainState.Idle;
             Module1.Velbetor_Reset_Motion();
+            if (!m_bMotionInProgress)
+                m_nMotionAxis = -1;   // stopped between two moves of a cycle: no move end is left to clear it
+            UpdateUI();
         }
 
         private void OnDatum(object sender, EventArgs e)

@@ -234,7 +234,7 @@ namespace Cmm.Tests
         }
 
         [Fact]
-        public void OneWayComesFromPosition1AndIncrementalMovesByTheDistance()
+        public void OneWayIncrementalAndProbeCycleStoppedBetweenMoves()
         {
             Run(form =>
             {
@@ -249,6 +249,14 @@ namespace Cmm.Tests
                 Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
                 TickUntil(form, () => Idle(form));
                 Assert.Equal("150.0000", Text(form, "PositionTextBox"));
+                Ui.Find<CheckBox>(form, "AutoIncrementalCheckBox").Checked = false;
+                Ui.Find<CheckBox>(form, "ProbeEnableCheckBox").Checked = true;   // surface midway, at 120
+                Ui.Find<NumericUpDown>(form, "ProbeSpeedNumericUpDown").Value = 50;
+                Ui.Find<Button>(form, "AutoCycleButton").PerformClick();
+                TickUntil(form, () => !Field<bool>(form, "m_bMotionInProgress"));
+                Ui.Find<Button>(form, "AutoStopButton").PerformClick();   // between two moves
+                TickUntil(form, () => Idle(form));
+                Assert.Equal("120.0000", Text(form, "PositionTextBox"));
             });
         }
 
