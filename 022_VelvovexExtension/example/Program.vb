@@ -78,6 +78,15 @@ Public Module Program
         Next
         ' The host docks its dockable controls once its window is up.
         AddHandler main.Shown, Sub() dockables.ForEach(Sub(d) d.DockMe(New ContextMenuStrip With {.Name = "cmDROView"}))
+        ' A control's dock button asks the host to take it back into the main window or to float it.
+        AddHandler app.EventManager.DockControl,
+            Sub(state, d)
+                If Not state Then d.UnDockMe() : Return
+                d.DockMe(New ContextMenuStrip With {.Name = "cmDROView"})
+                d.Dock = DockStyle.Fill
+                main.Controls.Add(d)
+                d.SendToBack()
+            End Sub
         For Each addin In addins
             Dim bar = TryCast(addin.Toolbar, ToolStrip)
             If bar IsNot Nothing Then bar.Dock = DockStyle.Top : main.Controls.Add(bar)

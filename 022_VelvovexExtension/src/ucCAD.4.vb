@@ -136,7 +136,7 @@ Partial Friend Class ucCAD
     Public Overrides Sub UnDockMe()
         Tracer.MyTrace.LogCallInfo(GlobalTypes.Instrumentation.TS_CAD, TraceEventType.Information)
 
-        miDROView.DropDown = Nothing
+        miDROView.DropDown = New ToolStripDropDown ' detach the host's drop-down (Mono's setter rejects Nothing)
         ShowOrHideDROViewMenuItem(False)
 
         'OK, because the Host is disposed when docking state changes the usercontrol will be kept

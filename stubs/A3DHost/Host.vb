@@ -1149,9 +1149,11 @@ Namespace Global.Velvovex3D
         Public Function RaiseEvent_BaseSettingsChanged(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Function RaiseEvent_DockControl(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
+        ''' <summary>A dockable control asks the host to dock (True) or float (False) it.</summary>
+        Public Event DockControl(dockState As Boolean, theControl As ucDockableControl)
+        Public Sub RaiseEvent_DockControl(dockState As Boolean, theControl As ucDockableControl)
+            RaiseEvent DockControl(dockState, theControl)
+        End Sub
         Public Function RaiseEvent_HighlightFeature(ParamArray a() As Object) As Object
             Return Nothing
         End Function

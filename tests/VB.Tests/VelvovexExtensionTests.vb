@@ -361,4 +361,16 @@ Public Class VelvovexExtensionTests
         Assert.Equal(5.0, viewer.CameraMatrix(12))
     End Sub
 
+    <Fact>
+    Public Sub DockButton_DocksInHostWindowAndFloatsBack()
+        Dim uc = _cad.CADControl
+        Ui.Dialogs(Sub() uc.tbDock.PerformClick())
+        Assert.True(uc.IsDocked)
+        Assert.Same(_main, uc.Parent)
+        Ui.Dialogs(Sub() uc.tbDock.PerformClick())
+        Assert.False(uc.IsDocked)
+        Assert.IsType(Of fmCAD)(uc.Parent)
+        Assert.True(uc.Parent.Visible)
+    End Sub
+
 End Class
