@@ -10,48 +10,11 @@ using Xunit;
 namespace Cmm.Tests
 {
     /// <summary>012 MainForm on the controller stand-in (stubs/ole32 + stubs/BribeDorServer); it only polls.</summary>
-    public class BribeDorSampleAppCPlusPlusDotNetTests : IDisposable
+    public class BribeDorSampleAppCPlusPlusDotNetTests : BribeDorSampleScreen<MainForm>
     {
-        readonly MainForm form;
-        readonly Machine sim;
+        public BribeDorSampleAppCPlusPlusDotNetTests() : base(() => new MainForm(), "OnTick") { }
 
-        public BribeDorSampleAppCPlusPlusDotNetTests()
-        {
-            Environment.SetEnvironmentVariable("BRIBEDOR_SERVER", typeof(Registry).Assembly.Location);
-            form = Ui.Show(new MainForm());
-            sim = Registry.Controllers.Last().Machine;
-        }
-
-        public void Dispose() { if (!form.IsDisposed) form.Close(); form.Dispose(); }
-
-        T Get<T>(string name) where T : Control => Ui.Find<T>(form, name);
-        string Status => Get<TextBox>("StatusTextBox").Text;
-        void Click(string button) => Get<Button>(button).PerformClick();
-        void Set(string upDown, decimal value) => Get<NumericUpDown>(upDown).Value = value;
         ClassController Controller => (ClassController)typeof(MainForm).GetField("Controller", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form);
-
-        /// <summary>Runs the machine for some seconds, then lets the form's 10 ms poll run.</summary>
-        void Run(double seconds = 60)
-        {
-            sim.Advance(seconds);
-            MethodInfo tick = typeof(MainForm).GetMethod("OnTick", BindingFlags.NonPublic | BindingFlags.Instance);
-            for (int i = 0; i < 8; i++) tick.Invoke(form, new object[] { null, EventArgs.Empty });
-        }
-
-        void Datum()
-        {
-            Get<CheckBox>("EnableAxesCheckBox").Checked = true;
-            Click("DatumButton");
-            Run();
-        }
-
-        void MoveTo(decimal x, decimal y, decimal z, int probeMode = 0)
-        {
-            Get<ComboBox>("ProbeModeComboBox").SelectedIndex = probeMode;
-            Set("TargetXNumericUpDown", x); Set("TargetYNumericUpDown", y); Set("TargetZNumericUpDown", z);
-            Click("LinearButton");
-            Run();
-        }
 
         [Fact]
         public void EnableCheckBoxesSwitchAxesJoystickAndProbe()

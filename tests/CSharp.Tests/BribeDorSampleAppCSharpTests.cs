@@ -10,48 +10,9 @@ using Xunit;
 namespace Cmm.Tests
 {
     /// <summary>013 BribeDorForm on the controller stand-in (stubs/ole32 + stubs/BribeDorServer).</summary>
-    public class BribeDorSampleAppCSharpTests : IDisposable
+    public class BribeDorSampleAppCSharpTests : BribeDorSampleScreen<BribeDorForm>
     {
-        readonly BribeDorForm form;
-        readonly Machine sim;
-
-        public BribeDorSampleAppCSharpTests()
-        {
-            // ole32's CoCreateInstance loads the server from here: the copy this test has loaded.
-            Environment.SetEnvironmentVariable("BRIBEDOR_SERVER", typeof(Registry).Assembly.Location);
-            form = Ui.Show(new BribeDorForm());
-            sim = Registry.Controllers.Last().Machine;
-        }
-
-        public void Dispose() { if (!form.IsDisposed) form.Close(); form.Dispose(); }
-
-        T Get<T>(string name) where T : Control => Ui.Find<T>(form, name);
-        string Status => Get<TextBox>("StatusTextBox").Text;
-        void Click(string button) => Get<Button>(button).PerformClick();
-        void Set(string upDown, decimal value) => Get<NumericUpDown>(upDown).Value = value;
-
-        /// <summary>Runs the machine for some seconds, then lets the form's timer poll it.</summary>
-        void Run(double seconds = 60)
-        {
-            sim.Advance(seconds);
-            MethodInfo tick = typeof(BribeDorForm).GetMethod("MainTimerTick", BindingFlags.NonPublic | BindingFlags.Instance);
-            for (int i = 0; i < 8; i++) tick.Invoke(form, new object[] { null, EventArgs.Empty });
-        }
-
-        void Datum()
-        {
-            Get<CheckBox>("EnableAxesCheckBox").Checked = true;
-            Click("DatumButton");
-            Run();
-        }
-
-        void MoveTo(decimal x, decimal y, decimal z, int probeMode = 0)
-        {
-            Get<ComboBox>("ProbeModeComboBox").SelectedIndex = probeMode;
-            Set("TargetXNumericUpDown", x); Set("TargetYNumericUpDown", y); Set("TargetZNumericUpDown", z);
-            Click("LinearButton");
-            Run();
-        }
+        public BribeDorSampleAppCSharpTests() : base(() => new BribeDorForm(), "MainTimerTick") { }
 
         [Fact]
         public void EnableCheckBoxesSwitchAxesJoystickAndProbe()
