@@ -803,6 +803,8 @@ namespace BellaNix
 			Cntrl.MOTION_CONTROL mc = new Cntrl.MOTION_CONTROL();
 			String root = Environment.GetEnvironmentVariable("SystemRoot");
 
+			MotionComplete = 1;
+
 			WriteOut("Calling Cntrl.load_axis_config");
 			if(Cntrl.load_axis_config(root + "\\axis.cfg") == 0)
 			{

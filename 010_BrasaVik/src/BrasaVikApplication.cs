@@ -1054,20 +1054,18 @@ namespace BrasaVik
       if ((m_nWidth <= 512) && (m_nHeight <= 384))
         ResolutionComboBox.Items.Add("4");
 
-      // nVal must be one of the options just added. Index 1 exists only when the window is at most
-      // 1024 × 768, and index 2 only when it is at most 512 × 384. A value that is not listed
-      // makes SelectedIndex throw. Assigning SelectedIndex raises OnResolutionChanged, which sets
-      // m_nResolution.
+      // Selects nVal, or the largest option just added below it when the window no longer fits
+      // nVal. Assigning SelectedIndex raises OnResolutionChanged, which sets m_nResolution.
       switch (nVal)
       {
         case 1:
           ResolutionComboBox.SelectedIndex = 0;
           break;
         case 2:
-          ResolutionComboBox.SelectedIndex = 1;
+          ResolutionComboBox.SelectedIndex = Math.Min(1, ResolutionComboBox.Items.Count - 1);
           break;
         case 4:
-          ResolutionComboBox.SelectedIndex = 2;
+          ResolutionComboBox.SelectedIndex = ResolutionComboBox.Items.Count - 1;
           break;
       }
     }

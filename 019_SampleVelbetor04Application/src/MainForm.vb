@@ -149,11 +149,11 @@ Public Class MainForm
         Dim probeCntrl As PROBE_CONTROL = Nothing
         ProbeEnableCheckBox.Checked = False
 
-        ' Enum.GetNames returns the names in value order, and the selected index is later cast
+        ' The list holds 004's four modes in value order, and the selected index is later cast
         ' straight to PROBE_MODE_TYPES. An index maps to the right mode only while the enum values
         ' run 0, 1, 2 in step with this list. GetTheCurrentProbeParam and OnProbeModeChanged both
         ' take index 1 as point and 2 as protect.
-        ' The names of 004's four modes (GetNames would add the older aliases of the same values).
+        ' (Enum.GetNames would add the older aliases of the same values.)
         ProbeModeComboBox.Items.AddRange(New String() {"PROBE_OFF", "PROBE_POINT", "PROBE_PROTECT", "PROBE_JOYSTICK"})
         ' Setting the index raises SelectedIndexChanged, which disables both probe group boxes for
         ' index 0.

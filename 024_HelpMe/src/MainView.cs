@@ -257,6 +257,8 @@ namespace HelpMe
             ScanSystem();
             timer1.Enabled = false;
             _workingLabel.Visible = false;
+            // A close asked for during the search was held until the search stopped.
+            if (isExiting) Close();
         }
 
         private void _copyToClipboardButton_Click(object sender, EventArgs e)
@@ -298,6 +300,9 @@ namespace HelpMe
             // Read by OnSearchPathChanged on the next path change, so a scan in progress can be
             // told to stop.
             isExiting = true;
+            // A window closed inside the search's DoEvents leaves Application.Run waiting, so the
+            // close waits for the scan to end (the timer runs only while it does).
+            e.Cancel = timer1.Enabled;
         }
 
         private void timer1_Tick(object sender, EventArgs e)

@@ -67,6 +67,7 @@ namespace Cmm.Tests
                 Tick(f);
                 Assert.True((bool)typeof(MainForm).GetField("m_DeviceOpened", Flags).GetValue(f));
                 Assert.Contains("Axis Registration Complete", Log(f));
+                Assert.DoesNotContain("Motion Complete", Log(f));
                 Assert.Equal(Mm(120, 80, -40), Shown(f));
                 Assert.Equal(4, Ui.Find<ComboBox>(f, "ProbeModeComboBox").Items.Count);
                 f.Close();

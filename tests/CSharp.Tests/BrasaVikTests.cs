@@ -170,6 +170,21 @@ namespace Cmm.Tests
         }
 
         [Fact]
+        public void CustomWidthBeyondASubsamplingOffersTheLargestThatFits()
+        {
+            using (var form = Open())
+            {
+                Ui.Find<ComboBox>(form, "CameraResComboBox").SelectedItem = "512 x 384 x 4";
+                Ui.Find<CheckBox>(form, "UseCustomCheckBox").Checked = true;
+                Ui.Find<NumericUpDown>(form, "WidthNumericUpDown").Value = 700;
+                Assert.Equal("2", Ui.Find<ComboBox>(form, "ResolutionComboBox").SelectedItem);
+                Ui.Find<NumericUpDown>(form, "WidthNumericUpDown").Value = 1100;
+                Assert.Equal("1", Ui.Find<ComboBox>(form, "ResolutionComboBox").SelectedItem);
+                form.Close();
+            }
+        }
+
+        [Fact]
         public void WindowBeyondTheCameraIsFlaggedAndRefused()
         {
             using (var form = Open())

@@ -1,7 +1,10 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Reflection;
+using System.Threading;
 using System.Windows.Forms;
+using Timer = System.Windows.Forms.Timer;
 using HelpMe;
 using Xunit;
 
@@ -65,19 +68,35 @@ namespace Cmm.Tests
         }
 
         [Fact]
-        public void ClosingTheWindowStopsTheFileSearch()
+        public void ClosingTheWindowDuringTheSearchEndsTheProgram()
         {
-            string top = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
-            Directory.CreateDirectory(Path.Combine(top, "Velbetor", "bin"));
-            File.WriteAllText(Path.Combine(top, "Velbetor", "bin", "cntrl32.dll"), "");
-            bool exiting = false;
-            using (var form = Ui.Show(new MainView()))
+            // Under Mono the search's "C:\" is a folder of that name in the current folder.
+            string top = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), cwd = Environment.CurrentDirectory;
+            Directory.CreateDirectory(Path.Combine(top, "C:\\", "Velbetor", "bin"));
+            var searched = new List<string>();
+            MainView form = null;
+            SearchPathUpdated closeOnFirstPath = (string path, ref bool exiting) => { if (searched.Count == 0) form.Close(); searched.Add(path); };
+            var program = new Thread(() =>
             {
-                Assert.Single(FileSearcher.FindFiles(top, ref exiting));
-                form.Close();
-                Assert.Empty(FileSearcher.FindFiles(top, ref exiting));
-                Assert.True(exiting);
+                form = new MainView();
+                form.Shown += (s, e) => Ui.Find<Button>(form, "_rescanButton").PerformClick();
+                Application.Run(form);
+            });
+            FileSearcher.SearchPathChanged += closeOnFirstPath;
+            Environment.CurrentDirectory = top;
+            try
+            {
+                program.Start();
+                Assert.True(program.Join(30000), "the program still runs after its window closed");
             }
+            finally
+            {
+                FileSearcher.SearchPathChanged -= closeOnFirstPath;
+                Environment.CurrentDirectory = cwd;
+            }
+            // The search stopped at the top folder; it never reached C:\Velbetor.
+            Assert.Equal(new[] { "C:\\" }, searched);
+            Assert.True(form.IsDisposed);
         }
     }
 }

@@ -45,6 +45,9 @@ namespace Cmm.Tests
                 Scroll(Ui.Find<HScrollBar>(form, "_directionHScrollbar"), 7);
                 Assert.Equal(Ui.Find<CheckBox>(form, "_enableCheckBox").Checked ? 1 : 0, Reg(20));
                 Assert.Equal(new[] { 200, 12, 7 }, new[] { Reg(21), Reg(23), Reg(25) });
+                // The ring control shows its whole Power bar.
+                Control power = Ui.Find<VScrollBar>(form, "_powerVScrollBar"), ringGroup = power.Parent;
+                Assert.True(ringGroup.ClientRectangle.Contains(power.Bounds) && ringGroup.Parent.ClientRectangle.Contains(ringGroup.Bounds));
                 form.Close();
             }
         }
