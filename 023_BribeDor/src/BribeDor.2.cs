@@ -86,7 +86,7 @@ namespace BribeDor
         Velbetor004TTLIOType = 7,
         UserDefinedDigitalIOType = 0,
         // The names the sample programs use for these values.
-        Misc = UserDefinedDigitalIOType,
+        Misc = Velbetor004DigitalIOType,
         ControllerIOSystemType = Velbetor004DigitalIOType,
     }
 

@@ -266,10 +266,9 @@ Partial Friend Class formSimpleActiveX
     For i = 0 To Controller1.IO.get_NumIOSystemDigitalInputs(IOSystemTypes.ControllerIOSystemType) - 1
       checkDigInput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalInput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
     Next i
-    ' Bank 0 of the Misc I/O system that the output boxes write, and checkDigOutput must cover
-    ' every reported output.
-    For i = 0 To Controller1.IO.get_NumIOSystemDigitalOutputs(IOSystemTypes.Misc) - 1
-      checkDigOutput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalOutput(IOSystemTypes.Misc, 0, i), 1, 0), CheckState)
+    ' Same as the inputs: bank 0, and checkDigOutput must cover every reported output.
+    For i = 0 To Controller1.IO.get_NumIOSystemDigitalOutputs(IOSystemTypes.ControllerIOSystemType) - 1
+      checkDigOutput(i).CheckState = CType(IIf(Controller1.IO.get_IOSystemDigitalOutput(IOSystemTypes.ControllerIOSystemType, 0, i), 1, 0), CheckState)
     Next i
     checkMoveActive.CheckState = CType(IIf(Controller1.Motion.Active, 1, 0), CheckState)
     checkReadyForMove.CheckState = CType(IIf(Controller1.Motion.Ready, 1, 0), CheckState)

@@ -1,6 +1,6 @@
 // Stands in for the controller's digital I/O object (Controller.IO, ClassIOClass): the controller's
-// own digital I/O system, whose inputs carry the simulated machine's signals (Machine.cs), and a
-// user-defined system, TTL and the probe interface's PICS lines of outputs; outputs are kept as set. An input found changed when the
+// own digital I/O system, whose inputs carry the simulated machine's signals (Machine.cs), and
+// TTL and the probe interface's PICS lines of outputs; outputs are kept as set. An input found changed when the
 // program reads the inputs is reported as an IO item through the controller's and its own IOEvent.
 using System;
 using System.Collections.Generic;
@@ -16,7 +16,6 @@ namespace BribeDorServer
         readonly Dictionary<IOSystemTypes, bool[]> outputs = new Dictionary<IOSystemTypes, bool[]>
         {
             [IOSystemTypes.Velbetor004DigitalIOType] = new bool[8],
-            [IOSystemTypes.UserDefinedDigitalIOType] = new bool[8],
             [IOSystemTypes.Velbetor004TTLIOType] = new bool[8],
             [IOSystemTypes.Velbetor004PICSIOType] = new bool[4],
         };
