@@ -32,10 +32,11 @@ namespace BribeDorServer
             return m.Queue(s, 0, false, m.SpeedJog, false);
         }
 
+        /// <summary>Stops the motion that moves this axis (and what is queued after it).</summary>
         public ControllerErrorCodes MoveStop()
         {
             m.Update();
-            m.Flush(-1);
+            m.Flush(-1, i);
             return ControllerErrorCodes.motionOk;
         }
 

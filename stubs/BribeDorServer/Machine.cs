@@ -293,12 +293,17 @@ namespace BribeDorServer
                 Post(new MotionItem(MotionEventTypes.MotionCompleteType, s.Handle));
         }
 
-        /// <summary>Drops every queued path; handles other than keep get a motion failure.</summary>
-        public void Flush(short keep)
+        /// <summary>
+        /// Drops every queued path (given an axis, those from the first that moves it on); handles
+        /// other than keep get a motion failure.
+        /// </summary>
+        public void Flush(short keep, int axis = -1)
         {
-            var handles = Segments.Where(q => q.Report && q.Handle != keep).Select(q => q.Handle).Distinct().ToList();
-            Segments.Clear();
-            segT = 0;
+            int first = axis < 0 ? 0 : Segments.FindIndex(q => (AxesOf(q) & 1 << axis) != 0);
+            if (first < 0) return;
+            var handles = Segments.Skip(first).Where(q => q.Report && q.Handle != keep).Select(q => q.Handle).Distinct().ToList();
+            Segments.RemoveRange(first, Segments.Count - first);
+            if (first == 0) segT = 0;
             foreach (short h in handles)
                 Post(new MotionItem(MotionEventTypes.MotionFailureType, h));
         }
@@ -351,10 +356,7 @@ namespace BribeDorServer
         public ControllerErrorCodes Queue(Segment s, short handle, bool report, double speed, bool needHomed = true)
         {
             Update();
-            Vec a = s.Path(0), b = s.Path(1);
-            int mask = 0;
-            for (int i = 0; i < Axes.Count; i++)
-                if (Math.Abs(a[i] - b[i]) > 1e-9 || s.DatumAxes != 0 && (s.DatumAxes & 1 << i) != 0) mask |= 1 << i;
+            int mask = AxesOf(s);
             for (int k = 0; k <= 16; k++)
             {
                 ControllerErrorCodes r = Check(mask, s.Path(k / 16.0), needHomed);
@@ -364,6 +366,16 @@ namespace BribeDorServer
             s.Handle = handle; s.Report = report; s.Speed = Math.Min(speed, SpeedMax);
             Segments.Add(s);
             return ControllerErrorCodes.motionOk;
+        }
+
+        /// <summary>The axes a path moves somewhere along it, and those it homes.</summary>
+        public int AxesOf(Segment s)
+        {
+            int mask = s.DatumAxes;
+            for (int k = 1; k <= 16; k++)
+                for (int i = 0; i < Axes.Count; i++)
+                    if (Math.Abs(s.Path(k / 16.0)[i] - s.Path(0)[i]) > 1e-9) mask |= 1 << i;
+            return mask;
         }
 
         public void Reset()

@@ -174,13 +174,16 @@ namespace Cmm.Tests
         }
 
         [Fact]
-        public void JogIsRefusedWhileMotionIsActive()
+        public void JogRefusedWhileMotionIsActiveLeavesTheMoveRunning()
         {
             Datum();
             Move(1, 100);
             Mouse("Axis2JogPosButton", true);
             Assert.DoesNotContain(sim.Segments, s => s.JogAxis >= 0);
             Mouse("Axis2JogPosButton", false);
+            Run();
+            Assert.Equal("100.000", Text("AxisPos1"));
+            Assert.True(Enabled("Axis1MoveButton") && Enabled("Axis2MoveButton"));
         }
 
         [Fact]
