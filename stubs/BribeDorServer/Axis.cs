@@ -76,7 +76,7 @@ namespace BribeDorServer
         }
 
         public bool AtTarget { get { m.Update(); return Math.Abs(m.QueueEnd[i] - m.Position[i]) < 1e-6; } }
-        public double PositionActual { get { m.Update(); return m.Position[i]; } }
+        public double PositionActual { get { m.Update(); return m.Shown(m.Position)[i]; } }
         public double PositionOffset { get => Config.PositionOffset; set => Config.PositionOffset = value; }
         public AxisControlTypes ControlType => AxisControlTypes.ServoAxisType;
         public ClassAxisConnection Connection => null;

@@ -134,7 +134,7 @@ namespace BribeDorServer
         public bool AxesInMotion { get { Machine.Update(); return Machine.Moving; } }
         public short NumAxes => (short)(Machine.Axes.Count + Machine.AuxAxes.Count);
         public ClassPoint PositionModel => PositionActual;
-        public ClassPoint PositionActual { get { Machine.Update(); return new Point(Machine.Position); } }
+        public ClassPoint PositionActual { get { Machine.Update(); return new Point(Machine.Shown(Machine.Position)); } }
         public ControllerMachineTypes MachineType => Machine.MachineType;
         public ControllerPowerStatusTypes PowerStatus => Machine.PowerStatus;
 

@@ -215,8 +215,15 @@ namespace BribeDorServer
         /// <summary>The position of every axis, the auxiliary ones after X, Y, Z.</summary>
         public Point PositionPoint()
         {
-            var p = new Point(Position);
+            var p = new Point(Shown(Position));
             for (int k = 0; k < AuxAxes.Count; k++) p.set_Value((short)(Axes.Count + k), AuxAxes[k].Position);
+            return p;
+        }
+
+        /// <summary>A machine position as the controller reports it: each axis shifted by its PositionOffset.</summary>
+        public Vec Shown(Vec p)
+        {
+            for (int i = 0; i < Axes.Count; i++) p[i] += Axes[i].PositionOffset;
             return p;
         }
 
@@ -263,7 +270,7 @@ namespace BribeDorServer
             segT = 0;
             if (s.Probing)
             {
-                Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, s.Handle, new Point(tip), new Point(normal)));
+                Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, s.Handle, new Point(Shown(tip)), new Point(normal)));
                 var back = Segment.Line(Position, Position + normal * DistanceBackoff);
                 back.Speed = SpeedBackoff; back.Backoff = true; back.Handle = s.Handle; back.Report = s.Report;
                 Segments.Add(back);
@@ -286,7 +293,7 @@ namespace BribeDorServer
             if (s.Search)
             {
                 Flush(s.Handle);
-                Post(new ProbeItem(ProbeEventTypes.ProbeNotTriggeredType, s.Handle, new Point(Position + ProbeOffset), new Point(new Vec())));
+                Post(new ProbeItem(ProbeEventTypes.ProbeNotTriggeredType, s.Handle, new Point(Shown(Position + ProbeOffset)), new Point(new Vec())));
                 Fail(s.Handle, ControllerErrorCodes.motionProbeNotTriggered, ControllerErrorTypes.motionAxisWarning);
             }
             else if (s.Report && !Segments.Any(q => q.Handle == s.Handle))

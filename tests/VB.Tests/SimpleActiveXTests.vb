@@ -140,7 +140,8 @@ Public Class SimpleActiveXTests
         Run()
         Assert.Equal("120.500", [Get](Of Label)("_labelComboAxisData_0").Text)
         Click("_cmdAxisPositionOffset_0")
-        Assert.Equal(120.5, sim.Axes(0).PositionOffset)
+        Run(0)
+        Assert.Equal("241.000", [Get](Of Label)("_labelComboAxisData_0").Text)
     End Sub
 
     <Fact>
