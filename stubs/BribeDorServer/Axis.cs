@@ -21,15 +21,16 @@ namespace BribeDorServer
             return Segment.Line(a, b);
         }
 
-        public ControllerErrorCodes MoveJogPos(ProbeModeTypes ProbeMode) => Jog(Config.Max, ProbeMode);
-        public ControllerErrorCodes MoveJogNeg(ProbeModeTypes ProbeMode) => Jog(Config.Min, ProbeMode);
+        public ControllerErrorCodes MoveJogPos(ProbeModeTypes ProbeMode) => Jog(Config.Max, ProbeMode, m.SpeedJog);
+        public ControllerErrorCodes MoveJogNeg(ProbeModeTypes ProbeMode) => Jog(Config.Min, ProbeMode, m.SpeedJog);
 
-        ControllerErrorCodes Jog(double limit, ProbeModeTypes mode)
+        /// <summary>Moves the axis toward limit at speed (the pendant's at the joystick's speed).</summary>
+        internal ControllerErrorCodes Jog(double limit, ProbeModeTypes mode, double speed)
         {
             Segment s = To(limit);
             s.JogAxis = i;
             s.Probing = mode != ProbeModeTypes.ProbeOffType;
-            return m.Queue(s, 0, false, m.SpeedJog, false);
+            return m.Queue(s, 0, false, speed, false);
         }
 
         /// <summary>Stops the motion that moves this axis (and what is queued after it).</summary>

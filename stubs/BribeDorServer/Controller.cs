@@ -65,6 +65,7 @@ namespace BribeDorServer
             Machine.Initialised = false;
             Machine.PowerStatus = ControllerPowerStatusTypes.ControllerSupplyOffType;
             panel?.Close();
+            joystick.Enable = false;
             return ControllerErrorCodes.motionOk;
         }
 

@@ -1,5 +1,6 @@
-// Stands in for the controller's joystick object (Controller.Joystick): no joystick is attached
-// here, so it only keeps its switch, speed and per-axis locks, and its event queue stays empty.
+// Stands in for the controller's joystick object (Controller.Joystick): its switch, speed and
+// per-axis locks, and the event queue that the operator's pendant (Pendant.cs, shown while the
+// joystick is enabled) fills.
 using System.Linq;
 using BribeDor;
 
@@ -16,7 +17,18 @@ namespace BribeDorServer
             axes = Enumerable.Range(0, 4).Select(c => new JoystickAxis()).ToArray();
         }
 
-        public bool Enable { get; set; }
+        bool enable;
+        Pendant pendant;
+        public bool Enable
+        {
+            get => enable;
+            set
+            {
+                enable = value;
+                if (value && (pendant == null || pendant.IsDisposed)) pendant = new Pendant(m, this);
+                if (value) pendant.Show(); else pendant?.Hide();
+            }
+        }
         public double Speed { get; set; } = 10;
         public ClassJoystickItem QueueItem => m.JoystickQueue.Count > 0 ? m.JoystickQueue.Dequeue() : new JoystickItem();
         public ClassJoystickAxis get_JoyAxisArray(short Index) => axes[Index];

@@ -51,10 +51,6 @@ Public Class SimpleActiveXTests
         Raise([Get](Of CheckBox)(box), "OnClick", EventArgs.Empty)
     End Sub
 
-    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-    End Sub
-
     ''' <summary>Types text into a box and leaves it: its Validating check runs. Returns the messages shown.</summary>
     Private Function Enter(box As String, text As String) As List(Of String)
         Dim t As TextBox = [Get](Of TextBox)(box)

@@ -93,13 +93,25 @@ Public Class SimpleScannerTests
 
     Private Shared ReadOnly BoreXY As New Vec(225, 225, -220), BoreYZ As New Vec(280, 175, -260)
 
+    ''' <summary>Holds a button of the operator's pendant (the stand-in's window) while the machine runs, then lets go.</summary>
+    Private Sub Hold(button As String)
+        Dim pendant As Form = Application.OpenForms.Cast(Of Form)().Last(Function(o) o.Name = "Pendant" AndAlso o.Visible)
+        Dim b As Button = Find(Of Button)(pendant, button)
+        Dim press As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+        Raise(b, "OnMouseDown", press)
+        sim.Advance(200)
+        Raise(b, "OnMouseUp", press)
+        Tick(3)
+    End Sub
+
+    ''' <summary>Teaches the bore's circle as an operator does: into the bore, then X+, Y+ and X- on the pendant until the probe touches.</summary>
     Private Sub TeachCircleXY()
         Datum()
-        MoveTo(New Vec(225, 225, -150))
+        MoveTo(New Vec(225, 225, -150), BoreXY)
         f.TeachCircleXY.PerformClick()
         Tick(2)
-        For Each a As Double In {0, 100, 220}
-            Touch(BoreXY, Dir2(a))
+        For Each button As String In {"JogXPos", "JogYPos", "JogXNeg"}
+            Hold(button)
         Next
         Tick(2)
     End Sub
@@ -165,8 +177,9 @@ Public Class SimpleScannerTests
     End Sub
 
     <Fact>
-    Public Sub TeachAndScanCircleXYInTheBore()
+    Public Sub TeachWithThePendantAndScanCircleXYInTheBore()
         TeachCircleXY()
+        Assert.Contains("Probe point #1, xyz(240.0000,225.0000,-220.0000)", Status)
         Assert.Matches("Measured circle, radius (15|14\.9999)", Status)
         Assert.Contains("centre (225.0000,225.0000,-220.0000)", Status)
         f.ScanCircleXY.PerformClick()

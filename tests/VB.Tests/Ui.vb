@@ -9,6 +9,11 @@ Public Module Ui
         Return DirectCast(root.Controls.Find(name, True).Single(), T)
     End Function
 
+    ''' <summary>Raises a control's event as a user's action does (method: its On... method, e.g. OnMouseDown).</summary>
+    Public Sub Raise(c As Control, method As String, e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
     ''' <summary>The text a dialog shows: a message box's message, else its caption and controls.</summary>
     Public Function TextOf(f As Form) As String
         Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
