@@ -215,8 +215,15 @@ namespace BribeDorServer
         /// <summary>The position of every axis, the auxiliary ones after X, Y, Z.</summary>
         public Point PositionPoint()
         {
-            var p = new Point(Position);
+            var p = new Point(Shown(Position));
             for (int k = 0; k < AuxAxes.Count; k++) p.set_Value((short)(Axes.Count + k), AuxAxes[k].Position);
+            return p;
+        }
+
+        /// <summary>A machine position as the controller reports it: each axis shifted by its PositionOffset.</summary>
+        public Vec Shown(Vec p)
+        {
+            for (int i = 0; i < Axes.Count; i++) p[i] += Axes[i].PositionOffset;
             return p;
         }
 
@@ -263,7 +270,7 @@ namespace BribeDorServer
             segT = 0;
             if (s.Probing)
             {
-                Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, s.Handle, new Point(tip), new Point(normal)));
+                Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, s.Handle, new Point(Shown(tip)), new Point(normal)));
                 var back = Segment.Line(Position, Position + normal * DistanceBackoff);
                 back.Speed = SpeedBackoff; back.Backoff = true; back.Handle = s.Handle; back.Report = s.Report;
                 Segments.Add(back);
@@ -286,19 +293,24 @@ namespace BribeDorServer
             if (s.Search)
             {
                 Flush(s.Handle);
-                Post(new ProbeItem(ProbeEventTypes.ProbeNotTriggeredType, s.Handle, new Point(Position + ProbeOffset), new Point(new Vec())));
+                Post(new ProbeItem(ProbeEventTypes.ProbeNotTriggeredType, s.Handle, new Point(Shown(Position + ProbeOffset)), new Point(new Vec())));
                 Fail(s.Handle, ControllerErrorCodes.motionProbeNotTriggered, ControllerErrorTypes.motionAxisWarning);
             }
             else if (s.Report && !Segments.Any(q => q.Handle == s.Handle))
                 Post(new MotionItem(MotionEventTypes.MotionCompleteType, s.Handle));
         }
 
-        /// <summary>Drops every queued path; handles other than keep get a motion failure.</summary>
-        public void Flush(short keep)
+        /// <summary>
+        /// Drops every queued path (given an axis, those from the first that moves it on); handles
+        /// other than keep get a motion failure.
+        /// </summary>
+        public void Flush(short keep, int axis = -1)
         {
-            var handles = Segments.Where(q => q.Report && q.Handle != keep).Select(q => q.Handle).Distinct().ToList();
-            Segments.Clear();
-            segT = 0;
+            int first = axis < 0 ? 0 : Segments.FindIndex(q => (AxesOf(q) & 1 << axis) != 0);
+            if (first < 0) return;
+            var handles = Segments.Skip(first).Where(q => q.Report && q.Handle != keep).Select(q => q.Handle).Distinct().ToList();
+            Segments.RemoveRange(first, Segments.Count - first);
+            if (first == 0) segT = 0;
             foreach (short h in handles)
                 Post(new MotionItem(MotionEventTypes.MotionFailureType, h));
         }
@@ -351,10 +363,7 @@ namespace BribeDorServer
         public ControllerErrorCodes Queue(Segment s, short handle, bool report, double speed, bool needHomed = true)
         {
             Update();
-            Vec a = s.Path(0), b = s.Path(1);
-            int mask = 0;
-            for (int i = 0; i < Axes.Count; i++)
-                if (Math.Abs(a[i] - b[i]) > 1e-9 || s.DatumAxes != 0 && (s.DatumAxes & 1 << i) != 0) mask |= 1 << i;
+            int mask = AxesOf(s);
             for (int k = 0; k <= 16; k++)
             {
                 ControllerErrorCodes r = Check(mask, s.Path(k / 16.0), needHomed);
@@ -364,6 +373,16 @@ namespace BribeDorServer
             s.Handle = handle; s.Report = report; s.Speed = Math.Min(speed, SpeedMax);
             Segments.Add(s);
             return ControllerErrorCodes.motionOk;
+        }
+
+        /// <summary>The axes a path moves somewhere along it, and those it homes.</summary>
+        public int AxesOf(Segment s)
+        {
+            int mask = s.DatumAxes;
+            for (int k = 1; k <= 16; k++)
+                for (int i = 0; i < Axes.Count; i++)
+                    if (Math.Abs(s.Path(k / 16.0)[i] - s.Path(0)[i]) > 1e-9) mask |= 1 << i;
+            return mask;
         }
 
         public void Reset()

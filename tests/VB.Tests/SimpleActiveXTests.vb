@@ -51,10 +51,6 @@ Public Class SimpleActiveXTests
         Raise([Get](Of CheckBox)(box), "OnClick", EventArgs.Empty)
     End Sub
 
-    Private Shared Sub Raise(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-    End Sub
-
     ''' <summary>Types text into a box and leaves it: its Validating check runs. Returns the messages shown.</summary>
     Private Function Enter(box As String, text As String) As List(Of String)
         Dim t As TextBox = [Get](Of TextBox)(box)
@@ -140,7 +136,8 @@ Public Class SimpleActiveXTests
         Run()
         Assert.Equal("120.500", [Get](Of Label)("_labelComboAxisData_0").Text)
         Click("_cmdAxisPositionOffset_0")
-        Assert.Equal(120.5, sim.Axes(0).PositionOffset)
+        Run(0)
+        Assert.Equal("241.000", [Get](Of Label)("_labelComboAxisData_0").Text)
     End Sub
 
     <Fact>
