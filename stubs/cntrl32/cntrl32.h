@@ -196,23 +196,34 @@ typedef struct {
     uint16_t disable, led_mode, damp_mode, pad2;
 } PROBE_CONTROL;
 
+typedef struct {
+    uint32_t count, pad1;
+    double timestamp, event_data[16];
+} EVENT_ITEM_DATA;
+
 /* ---- Values of Cntrl.cs enums used here ---- */
-enum { motionOk = 0, motionErrorOpeningDeviceDriver = -1, motionConfigFileNotOpened = -8,
+enum { motionOk = 0, motionErrorOpeningDeviceDriver = -1, motionUpdateRateOutOfRange = -6,
+       motionConfigFileNotOpened = -8, motionIllegalPitchConfig = -9,
+       motionIllegalMaxVelyConfig = -12, motionIllegalConfigParameter = -13,
        motionAxisChannelNotConfigured = -14, motionNonExistantAxisId = -15,
+       motionNotAbleToAllocDosMemory = -23, motionQueueEmpty = -40,
        motionServoErrorStall = -26, motionSoftwareOvertravelPosLimit = -30,
        motionSoftwareOvertravelNegLimit = -31, motionNoDatumCycle = -36, motionQueueFull = -39,
        motionInvalidParameter = -41, motionCircleGeometryError = -43,
        motionAxisInErrorCondition = -44, motionInvalidMode = -45, motionInvalidType = -46,
        motionInvalid180Arc = -49, motionProbeNotReset = -51, motionProbeProtection = -52,
-       motionIllegalProbeMode = -53, motionIllegalMotionId = -55, motionNoFreeMotions = -56,
+       motionIllegalProbeMode = -53, motionInvalidActionId = -54, motionIllegalMotionId = -55,
+       motionNoFreeMotions = -56, motionNotEnoughFreeQueueItems = -57,
        motionProbeNotTriggered = -58, motionReportAxisFailure = -59,
        motionNoJoystickDeviceDetected = -61,
-       motionInvalidIoSystem = -63, motionProbeNotInstalled = -108,
-       motionNoConfigurationLoadedError = -118 };
+       motionInvalidIoSystem = -63, motionEmergencyStopActionId1 = -76,
+       motionApplicationWatchdogTripped = -86, motionNoFreeAxes = -88,
+       motionConnectedAxisError = -89, motionCamMotionError = -90, motionInvalidAxisId = -106,
+       motionProbeNotInstalled = -108, motionNoConfigurationLoadedError = -118 };
 enum { motionNoError = 0, motionAxisEmergency = 1, motionAxisWarning = 2 };   /* error_type */
 enum { ERROR_EVENT = 1, RESULT_EVENT = 2 };                                    /* EVENT_TYPE */
 enum { MOVE_COMPLETED_EVENT = 1, PROBE_OCCURRED_EVENT = 2, NO_PROBE_OCCURRED_EVENT = 3,
-       EVENT_NO_PROBE = 7, EVENT_PROBE_PROTECTION = 8 };                       /* EVENT_RESULT */
+       CAM_MOTION_EVENT = 6, EVENT_NO_PROBE = 7, EVENT_PROBE_PROTECTION = 8 };  /* EVENT_RESULT */
 enum { ARBITRARY_MOVE_TYPE = 0, LINEAR_MOVE_TYPE = 1, CIRCULAR_MOVE_2D_TYPE = 2,
        CIRCULAR_MOVE_3D_TYPE = 3, HELICAL_MOVE_3D_TYPE = 4 };                  /* MOVE_PARAM_TYPES */
 enum { CIRCLE_SHORTEST_PATH = 1, CIRCLE_LONGEST_PATH = 2, CIRCLE_CW = 3, CIRCLE_CCW = 4 };
@@ -224,6 +235,20 @@ enum { PROBE_PROTECT_RETRACT_WHILE_PROBE = 1 };                                /
 enum { PROBE_NO_EVENT = 0, PROBE_NOT_TRIGGERED = 1, PROBE_COMPLETED = 2,
        PROBE_PROTECTION_INVOKED = 3 };                                         /* probe_result */
 enum { JOYSTICK_ITEM_AXIS_MOVEMENT = 1 };
+enum { NAME_PARAM = 0, TYPE_PARAM = 1, CHANNEL_PARAM = 2, PITCH_PARAM = 3, DATUM_POSN_PARAM = 5,
+       MAX_VELY_PARAM = 7, SIMULATION_PARAM = 27, POS_LIMIT_PARAM = 28, NEG_LIMIT_PARAM = 29,
+       DATUM_MODE_PARAM = 30, MAX_AXIS_CONFIG_PARAMETERS = 81 };        /* AXIS_CONFIG_PARAMETER_IDS */
+enum { UPDATE_RATE_PARAM = 0, APPLICATION_WATCHDOG_TIMER_PARAM = 13,
+       MAX_SYSTEM_CONFIG_PARAMETERS = 30 };                             /* SYSTEM_CONFIG_PARAMETER_IDS */
+enum { CONFIG_INTEGER_TYPE = 1, CONFIG_REAL_TYPE = 2 };  /* get_axis/system_config_type (stand-in's) */
+enum { VIRTUAL_AXIS_FLAG = 8 };                                                  /* AXIS_TYPE_FLAGS */
+enum { LOG_DISCARD_NEW_WHEN_FULL = 0, LOG_DISCARD_OLD_WHEN_FULL = 1 };      /* SERVO_LOG_FIFO_MODES */
+enum { LOG_AXIS_LAG = 4, LOG_AXIS_ACTUAL_VELOCITY = 5, LOG_AXIS_MODEL_VELOCITY = 6,
+       LOG_AXIS_ANALOG_OUTPUT = 7, LOG_MODEL_POSITION = 8, LOG_MODEL_VELOCITY = 9,
+       LOG_MODEL_ACCELERATION = 10, LOG_AUX_AXIS_ACTUAL_VELOCITY = 12, LOG_AXIS_IDEAL_VELOCITY = 13,
+       LOG_PERFORMANCE_PARAMETER = 14 };                                     /* SERVO_LOG_FIFO_TYPES */
+enum { MULTI_CONNECT_LINEAR_TYPE = 0 };                                  /* MULTI_AXIS_CONNECT_TYPES */
+enum { CONNECT_PRESET_DESTINATION = 1, CONNECT_USING_OFFSET = 2, CONNECT_USING_LIMITS = 4 };
 
 /* ---- The simulated machine (machine.c) ---- */
 #define MAX_AXES 16       /* axis id = channel + 1 */
@@ -232,12 +257,21 @@ enum { JOYSTICK_ITEM_AXIS_MOVEMENT = 1 };
 #define MAX_EVENTS 64
 #define MAX_BLOCKS 15
 #define NUM_IO_BITS 16
+#define NUM_ANALOG 4          /* analog outputs of I/O system 3: the drive outputs of channels 0-3 */
+#define NUM_ACTIONS 10
+#define FIFO_RECORDS 1024
+#define MAX_EVENT_ITEMS 8
+#define EVENT_RECORDS 256     /* per event item */
+#define EVENT_POOL 4096       /* data items the event items share */
+#define MAX_CONNECTIONS 8
+#define CONTROL_MEMORY 65536
 
 typedef struct {
     /* from axis.cfg: "<name>.<key> = value" */
-    int configured, datum_mode;
+    int configured;
     char name;
     double scale, min, max, speed, datum_posn, power_on_posn;
+    double param[MAX_AXIS_CONFIG_PARAMETERS];   /* the other AXIS_CONFIG_PARAMETER_IDS */
     /* live state */
     int registered, referenced, referencing;
     int16_t error;
@@ -255,7 +289,11 @@ typedef struct {              /* one queued move, its geometry fixed when it sta
     double centre[3], e1[3], e2[3], r0, r1, sweep;
     double length, s, speed;
     int running;
+    int captures, taken;                 /* camera captures along the move (motion capture) */
+    int cam;                             /* a focus sweep (CAM_*), its best-focus position: */
+    double focus_posn;
 } Move;
+enum { CAM_RESULT = 1, CAM_SWEEP = 2, CAM_FAILED = 3 };  /* event at its end: CAM_MOTION_EVENT, none, error */
 
 typedef struct {
     int used, queue_len, head, count, nreport;
@@ -267,7 +305,19 @@ typedef struct {
     MOTION_PROBE_STATUS probe;
     EVENT_ITEM events[MAX_EVENTS];
     int ev_head, ev_count;
+    int path_len, held;                  /* blended path: its length, the moves held until close_path */
+    unsigned capture;                    /* captures per move (enable_motion_capture) */
 } Motion;
+
+typedef struct {
+    int used, enabled, count;
+    EVENT_ITEM_DATA rec[EVENT_RECORDS];
+} EventItem;
+
+typedef struct {              /* destination axes following source axes (axis index, -1: none) */
+    int used, option, src[7], dst[3];
+    double data[21], offset[3];
+} Connection;
 
 typedef struct {
     int axis_cfg_loaded, system_cfg_loaded, open;
@@ -283,9 +333,26 @@ typedef struct {
     int joy_head, joy_count;
     uint16_t outputs[NUM_IO_BITS];
     double time_scale, last_time;
+    double sys[MAX_SYSTEM_CONFIG_PARAMETERS];   /* from system.cfg (SYSTEM_CONFIG_PARAMETER_IDS) */
 } Machine;
 
+typedef struct {              /* the controller's other services, started afresh by open_control */
+    double now;                          /* simulated time (s) */
+    uint16_t analog[NUM_ANALOG];
+    int watchdog, watchdog_tripped;
+    double watchdog_kick;
+    int log_type[16], log_param[16];     /* servo log FIFO: what each of a record's 16 values is */
+    int fifo_on, fifo_mode, fifo_head, fifo_count;
+    double fifo_period, fifo_next, fifo[FIFO_RECORDS][16];
+    EventItem items[MAX_EVENT_ITEMS];
+    Connection conn[MAX_CONNECTIONS];
+    int action_disable[NUM_ACTIONS], action_state[NUM_ACTIONS];
+    int joystick_map, signal_generator, cam_open;
+    unsigned control_mem;                /* bytes of control memory handed out */
+} Controller;
+
 extern Machine M;
+extern Controller C;
 
 short fail(int code);                               /* sets motion_result, returns 0 */
 int load_config(const char *path, int axis_file);   /* 0 or an error code */
@@ -296,4 +363,11 @@ int plan_move(Move *m);                             /* 0 or an error code */
 void flush_motion(Motion *mo);
 int probe_touching(void);                           /* tip on the part's surface */
 void axis_status(int i, REAL_AXIS_STATUS *s);
+int input_bit(int n);                               /* digital input n of I/O system 1 */
+double analog_output(int n);
+int connection_of(int axis);                        /* the connection driving this axis, or -1 */
+int connect_calc(int type, int option, const double *src, double *dst, const double *data);
+void capture(void);                                 /* a data record on every enabled event item */
+int event_pool_used(void);                          /* data items the event items hold */
+void machine_stop(int code);                        /* every axis in error, every motion stopped */
 #endif

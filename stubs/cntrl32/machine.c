@@ -5,7 +5,12 @@
  * motion's queue: datum cycles, linear moves, 2-D circles (with further linear axes: helices)
  * and 3-D circles. The probe tip is the X/Y/Z position; the part is a block from system.cfg.
  * Touching it ends a point-probe move (probe seen), stops a protect move, or, with the probe
- * disabled, stalls the axes (axis error). Soft limits (min/max) stop an axis with an error. */
+ * disabled, stalls the axes (axis error). Soft limits (min/max) stop an axis with an error.
+ * Each 1 ms tick also runs the controller's other services (Controller C): axis connections
+ * (destinations follow their sources), the servo log FIFO, the application watchdog and the
+ * actions (action n watches digital input n-1 and, unless disabled, stops the controller when it
+ * comes on). Event items take a data record (the registered axes' positions) at each capture:
+ * a probe trigger, or a camera capture along a move of a motion with motion capture on. */
 #include "cntrl32.h"
 #include <math.h>
 #include <stdio.h>
@@ -14,6 +19,7 @@
 #include <time.h>
 
 Machine M;
+Controller C;
 
 short fail(int code) { M.last_error = (int16_t)code; return 0; }
 
@@ -25,13 +31,26 @@ static void set_axis_key(Axis *a, const char *key, double v)
     else if (!strcmp(key, "min")) a->min = v;
     else if (!strcmp(key, "max")) a->max = v;
     else if (!strcmp(key, "speed")) a->speed = v;
-    else if (!strcmp(key, "datum_mode")) a->datum_mode = (int)v;
+    else if (!strcmp(key, "datum_mode")) a->param[DATUM_MODE_PARAM] = v;
+    else if (!strcmp(key, "type")) a->param[TYPE_PARAM] = v;
     else if (!strcmp(key, "datum_posn")) a->datum_posn = v;
     else if (!strcmp(key, "position")) a->power_on_posn = v;
 }
 
+static const char *sys_keys[MAX_SYSTEM_CONFIG_PARAMETERS] = {
+    "update_rate", "auto_update", "probe_validate_timer", "watchdog_timer", "drive_disable_timer",
+    "digital_io_board_type", "digital_io_base_address", "probe_overshoot_distance",
+    "probe_clearance_distance", "probe_joystick_protect_distance", "probe_joystick_protect_feed",
+    "estop_input", "simulation_library", "application_watchdog_timer", "posn_calc_tolerance",
+    "supply_on_input", "estop_chain_ok_input", "no_machine_fault_input", "machine_on_input",
+    "supply_on_any_input", "estop_chain_ok_enable_input", "scanning_min_deflection",
+    "scanning_min_reverse_dist", "scanning_load", "scanning_touch_detect_time",
+    "scanning_max_surface_points", "scanning_surface_point_distance",
+    "probe_reseat_overtravel_distance", "probe_reseat_tries", "probe_reseat_time" };
+
 /* axis.cfg: "X.channel = 0", "X.speed = 50" ...; system.cfg: "key = value", where
- * part_min / part_max give the corners of the simulated part as "x y z". */
+ * part_min / part_max give the corners of the simulated part as "x y z", and the keys above
+ * the system parameters (update_rate in servo ticks a second, application_watchdog_timer in ms). */
 int load_config(const char *path, int axis_file)
 {
     char name[1024], line[256], key[64];
@@ -40,6 +59,7 @@ int load_config(const char *path, int axis_file)
     FILE *f = fopen(name, "r");
     if (!f) return motionConfigFileNotOpened;
     if (axis_file) memset(M.axis, 0, sizeof M.axis);
+    else memset(M.sys, 0, sizeof M.sys);
     char axis_name[MAX_AXES] = {0};
     int pending[MAX_AXES] = {0};
     double values[MAX_AXES][12]; char keys[MAX_AXES][12][16]; int nkeys[MAX_AXES] = {0};
@@ -53,6 +73,7 @@ int load_config(const char *path, int axis_file)
             int n = sscanf(eq + 1, "%lf %lf %lf", &v[0], &v[1], &v[2]);
             if (n == 3 && !strcmp(key, "part_min")) memcpy(M.part_min, v, sizeof v), M.has_part |= 1;
             if (n == 3 && !strcmp(key, "part_max")) memcpy(M.part_max, v, sizeof v), M.has_part |= 2;
+            for (int k = 0; k < MAX_SYSTEM_CONFIG_PARAMETERS; k++) if (n > 0 && !strcmp(key, sys_keys[k])) M.sys[k] = v[0];
             continue;
         }
         char *dot = strchr(key, '.');
@@ -78,6 +99,9 @@ int load_config(const char *path, int axis_file)
         Axis *a = &M.axis[chn];
         a->configured = 1;
         a->name = axis_name[i];
+        a->param[NAME_PARAM] = a->name;
+        a->param[CHANNEL_PARAM] = chn;
+        a->param[SIMULATION_PARAM] = 1;
         for (int k = 0; k < nkeys[i]; k++) set_axis_key(a, keys[i][k], values[i][k]);
     }
     M.axis_cfg_loaded = 1;
@@ -99,6 +123,9 @@ void machine_power_on(void)
     memset(M.outputs, 0, sizeof M.outputs);
     M.joystick_configured = M.joystick_active = 0;
     M.joy_count = 0;
+    memset(&C, 0, sizeof C);
+    C.control_mem = 8;                  /* its first bytes are the controller's own: 0 is no address */
+    for (int k = 0; k < NUM_ACTIONS; k++) C.action_disable[k] = 1, C.action_state[k] = input_bit(k);
     const char *scale = getenv("CNTRL32_TIME_SCALE");
     M.time_scale = scale && atof(scale) > 0 ? atof(scale) : 1;
     struct timespec ts;
@@ -182,6 +209,18 @@ void flush_motion(Motion *mo)
         }
     }
     mo->count = 0;
+    mo->held = 0;
+}
+
+void machine_stop(int code)
+{
+    for (int i = 0; i < MAX_AXES; i++) if (M.axis[i].registered) set_axis_error(i, code);
+    for (int k = 0; k < MAX_MOTIONS; k++) {
+        Motion *mo = &M.motion[k];
+        if (!mo->used) continue;
+        error_event(mo, code, mo->count ? mo->queue[mo->head].param.handle : mo->last_handle);
+        flush_motion(mo);
+    }
 }
 
 /* ---- move geometry ---- */
@@ -349,6 +388,7 @@ static void contact(Motion *mo, Move *m, double u)
         Axis *a = xyz_axis(k) >= 0 ? &M.axis[xyz_axis(k)] : 0;
         if (a) a->probe_posn = a->scale > 0 ? round(q[k] / a->scale) * a->scale : q[k];
     }
+    if (!M.probe_control.disable) capture();             /* the probe triggers */
     if (M.probe_control.disable) {                       /* no probe: the machine runs into the part */
         for (int b = 0; b < m->nblk; b++) set_axis_error(m->axis[b], motionServoErrorStall);
         error_event(mo, motionServoErrorStall, h);
@@ -383,6 +423,9 @@ static void finish(Motion *mo, Move *m)
         if (m->param.mode == DATUM_CYCLE) a->referenced = 1, a->referencing = 0;
     }
     pop_move(mo, m);
+    if (m->cam) M.axis[m->axis[0]].probe_posn = m->focus_posn;   /* the position captured */
+    if (m->cam == CAM_FAILED) { error_event(mo, motionCamMotionError, h); flush_motion(mo); return; }
+    if (m->cam) { if (m->cam == CAM_RESULT) motion_event(mo, RESULT_EVENT, CAM_MOTION_EVENT, 0, h); return; }
     if (!point) { motion_event(mo, RESULT_EVENT, MOVE_COMPLETED_EVENT, 0, h); return; }
     mo->probe_result = PROBE_NOT_TRIGGERED;                 /* a point move that met nothing */
     if (m->param.probe.point.attrib & PROBE_POINT_INHIBIT_NO_PROBE_ERROR) {
@@ -396,7 +439,7 @@ static void finish(Motion *mo, Move *m)
 
 static void step_motion(Motion *mo, double dt)
 {
-    if (!mo->count) return;
+    if (mo->count <= mo->held) return;                   /* none, or only moves of an open path */
     Move *m = &mo->queue[mo->head];
     if (mo->control.hold || mo->control.model.feedhold) {
         for (int b = 0; b < m->nblk; b++) M.axis[m->axis[b]].vely = 0;
@@ -448,7 +491,123 @@ static void step_motion(Motion *mo, double dt)
     }
     set_axes(m, p, dt);
     m->s = s1;
+    while (m->taken < m->captures && m->s >= m->length * (m->taken + 1) / m->captures) m->taken++, capture();
     if (s1 >= m->length) finish(mo, m);
+}
+
+/* ---- the controller's other services ---- */
+
+int input_bit(int n)
+{
+    if (n < 3) return M.axis[n].configured && M.axis[n].posn <= M.axis[n].datum_posn + 1e-6;
+    return n == 3 ? probe_touching() : 0;
+}
+
+/* What analog output n puts out: its set value, or with the signal generator on a 1 Hz square
+ * wave between that value and 0. */
+double analog_output(int n)
+{
+    if (n < 0 || n >= NUM_ANALOG) return 0;
+    return C.signal_generator && fmod(C.now, 1.0) >= 0.5 ? 0 : C.analog[n];
+}
+
+int connection_of(int axis)
+{
+    for (int c = 0; c < MAX_CONNECTIONS; c++)
+        for (int j = 0; C.conn[c].used && j < 3; j++) if (C.conn[c].dst[j] == axis) return c;
+    return -1;
+}
+
+/* Linear connection: destination j = sum over the 5 sources k of data[3k + j] * source k, then
+ * (CONNECT_USING_OFFSET) plus the next 3 values, then (CONNECT_USING_LIMITS) kept within plus or
+ * minus the next 3 (0: no limit). */
+int connect_calc(int type, int option, const double *src, double *dst, const double *data)
+{
+    if (type != MULTI_CONNECT_LINEAR_TYPE) return motionInvalidType;
+    const double *more = data + 15;
+    for (int j = 0; j < 3; j++) {
+        dst[j] = 0;
+        for (int k = 0; k < 5; k++) dst[j] += data[3 * k + j] * src[k];
+    }
+    if (option & CONNECT_USING_OFFSET) for (int j = 0; j < 3; j++) dst[j] += *more++;
+    if (option & CONNECT_USING_LIMITS)
+        for (int j = 0; j < 3; j++, more++) if (*more > 0) dst[j] = fmax(-*more, fmin(*more, dst[j]));
+    return motionOk;
+}
+
+int event_pool_used(void)
+{
+    int used = 0;
+    for (int k = 0; k < MAX_EVENT_ITEMS; k++)
+        for (int r = 0; r < C.items[k].count; r++) used += C.items[k].rec[r].count;
+    return used;
+}
+
+void capture(void)
+{
+    EVENT_ITEM_DATA r;
+    memset(&r, 0, sizeof r);
+    r.timestamp = C.now;
+    for (int i = 0; i < MAX_AXES && r.count < 16; i++)
+        if (M.axis[i].registered) r.event_data[r.count++] = M.axis[i].posn;
+    int used = event_pool_used();
+    for (int k = 0; k < MAX_EVENT_ITEMS; k++) {
+        EventItem *e = &C.items[k];
+        if (!e->used || !e->enabled || e->count >= EVENT_RECORDS || used + (int)r.count > EVENT_POOL) continue;
+        e->rec[e->count++] = r;
+        used += r.count;
+    }
+}
+
+static double log_value(int k)
+{
+    int t = C.log_type[k], p = C.log_param[k];
+    Axis *a = &M.axis[p >= 1 && p <= MAX_AXES ? p - 1 : 0];
+    Motion *mo = &M.motion[p >= 1 && p <= MAX_MOTIONS ? p - 1 : 0];
+    Move *m = mo->count > mo->held && mo->queue[mo->head].running ? &mo->queue[mo->head] : 0;
+    switch (t) {
+    case 0: return 0;                                    /* slot not configured */
+    case LOG_AXIS_LAG: case LOG_MODEL_ACCELERATION: return 0;   /* no lag, constant speeds */
+    case LOG_AXIS_ACTUAL_VELOCITY: case LOG_AXIS_MODEL_VELOCITY: case LOG_AUX_AXIS_ACTUAL_VELOCITY:
+    case LOG_AXIS_IDEAL_VELOCITY: return a->vely;
+    case LOG_AXIS_ANALOG_OUTPUT: return analog_output(p - 1);
+    case LOG_MODEL_POSITION: return m ? m->s : 0;
+    case LOG_MODEL_VELOCITY: return m ? m->speed * mo->control.model.override / 100.0 : 0;
+    case LOG_PERFORMANCE_PARAMETER: return C.now;
+    default: return a->posn;                             /* actual, model, ideal, aux position */
+    }
+}
+
+/* One servo tick of dt seconds after the motions have moved. */
+static void tick(double dt)
+{
+    C.now += dt;
+    for (int c = 0; c < MAX_CONNECTIONS; c++) {
+        Connection *n = &C.conn[c];
+        double src[7] = {0}, dst[3];
+        if (!n->used) continue;
+        for (int k = 0; k < 7; k++) if (n->src[k] >= 0) src[k] = M.axis[n->src[k]].posn;
+        connect_calc(MULTI_CONNECT_LINEAR_TYPE, n->option, src, dst, n->data);
+        for (int j = 0; j < 3; j++) {
+            Axis *a = n->dst[j] >= 0 ? &M.axis[n->dst[j]] : 0;
+            if (a) a->vely = (dst[j] + n->offset[j] - a->posn) / dt, a->posn = a->target = dst[j] + n->offset[j];
+        }
+    }
+    for (; C.fifo_on && C.now >= C.fifo_next - 1e-9; C.fifo_next += C.fifo_period) {
+        if (C.fifo_count == FIFO_RECORDS && C.fifo_mode == LOG_DISCARD_NEW_WHEN_FULL) continue;
+        if (C.fifo_count == FIFO_RECORDS) C.fifo_head = (C.fifo_head + 1) % FIFO_RECORDS, C.fifo_count--;
+        double *r = C.fifo[(C.fifo_head + C.fifo_count++) % FIFO_RECORDS];
+        for (int k = 0; k < 16; k++) r[k] = log_value(k);
+    }
+    if (C.watchdog && !C.watchdog_tripped && C.now - C.watchdog_kick > M.sys[APPLICATION_WATCHDOG_TIMER_PARAM] / 1000) {
+        C.watchdog_tripped = 1;
+        machine_stop(motionApplicationWatchdogTripped);
+    }
+    for (int k = 0; k < NUM_ACTIONS; k++) {
+        int on = input_bit(k);
+        if (on && !C.action_state[k] && !C.action_disable[k]) machine_stop(motionEmergencyStopActionId1 - k);
+        C.action_state[k] = on;
+    }
 }
 
 /* Advances simulated time to now, in steps of at most 1 ms. */
@@ -459,7 +618,9 @@ void machine_update(void)
     double now = ts.tv_sec + ts.tv_nsec * 1e-9, dt = fmin((now - M.last_time) * M.time_scale, 60);
     M.last_time = now;
     if (!M.open) return;
-    for (; dt > 0; dt -= 0.001)
+    for (; dt > 0; dt -= 0.001) {
         for (int i = 0; i < MAX_MOTIONS; i++)
             if (M.motion[i].used) step_motion(&M.motion[i], fmin(dt, 0.001));
+        tick(fmin(dt, 0.001));
+    }
 }
