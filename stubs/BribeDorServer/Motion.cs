@@ -135,8 +135,10 @@ namespace BribeDorServer
 
         public string ErrorText(ControllerErrorCodes ErrNum) => Controller.Text(ErrNum);
 
-        // Probe calibration on a sphere is not simulated (no program here calls it yet).
-        public ControllerErrorCodes TouchCalibrate(short Handle, string CalibrationFilePath, string CalibrationFileName, double ProbeTipDiam, double CalibrationSphereDiam, double ivApproach, double jvApproach, double kvApproach, double ivStem, double jvStem, double kvStem, double StemDiam) => throw new NotImplementedException();
+        /// <summary>Probes the calibration sphere the probe stands over and writes the calibration file (TouchCalibration.cs).</summary>
+        public ControllerErrorCodes TouchCalibrate(short Handle, string CalibrationFilePath, string CalibrationFileName, double ProbeTipDiam, double CalibrationSphereDiam, double ivApproach, double jvApproach, double kvApproach, double ivStem, double jvStem, double kvStem, double StemDiam) =>
+            TouchCalibration.Run(m, Handle, Scanner.FilePath(CalibrationFilePath, CalibrationFileName), ProbeTipDiam, CalibrationSphereDiam,
+                new Vec(ivApproach, jvApproach, kvApproach), new Vec(ivStem, jvStem, kvStem), StemDiam);
         /// <summary>Turns the rotary table to target (degrees) the move type's way, as a motion of handle.</summary>
         public ControllerErrorCodes RotaryTableMove(short Handle, RotaryTableMoveTypes MoveType, ProbeModeTypes ProbeMode, double target, int NumTurns, bool MoveComplete)
         {

@@ -367,7 +367,7 @@ namespace BribeDorServer
             return ControllerErrorCodes.motionOk;
         }
 
-        static string FilePath(string dir, string name) =>
+        internal static string FilePath(string dir, string name) =>
             Path.Combine((dir ?? "").Replace('\\', Path.DirectorySeparatorChar), name ?? "");
 
         /// <summary>
