@@ -252,7 +252,8 @@ namespace Velbetor
             CIRCULAR_SIN = 0x0004,
             CIRCULAR_COS = 0x0002,
             LINEAR = 0x0001,
-            RELATIVE_CENTRAL_ACS = 0x0008, ABSOLUTE = 0x0001,
+            RELATIVE_CENTRAL_ACS = 0x0008,
+            ABSOLUTE = 0x0001,
         };
 
 
@@ -380,7 +381,10 @@ namespace Velbetor
             ORDINATE = 2,
             ABSCISSA = 1,
             NON_COORDINATE = 0,
-            AXIS_Z = 4, AXIS_Y = 2, AXIS_X = 1, NONE = 0,
+            AXIS_Z = 4,
+            AXIS_Y = 2,
+            AXIS_X = 1,
+            NONE = 0,
         };
 
         public enum DIGITAL_IO_BOARD_TYPES
@@ -542,8 +546,11 @@ namespace Velbetor
             NO_PROBE_OCCURRED_EVENT = 3,
             PROBE_OCCURRED_EVENT = 2,
             MOVE_COMPLETED_EVENT = 1,
-            EVENT_COMPLETE = 1, EVENT_PROBE_SEEN = 2, EVENT_NO_PROBE_ERROR = 3,
-            EVENT_NO_PROBE = 7, EVENT_PROBE_PROTECTION = 8,
+            EVENT_COMPLETE = 1,
+            EVENT_PROBE_SEEN = 2,
+            EVENT_NO_PROBE_ERROR = 3,
+            EVENT_NO_PROBE = 7,
+            EVENT_PROBE_PROTECTION = 8,
         };
 
 
@@ -610,7 +617,8 @@ namespace Velbetor
         {
             RESULT_EVENT = 2,
             ERROR_EVENT = 1,
-            EVENT_MOVE_RESULT = 2, EVENT_ERROR = 1,
+            EVENT_MOVE_RESULT = 2,
+            EVENT_ERROR = 1,
         };
         /// <summary>
         /// Powers of two, for REAL_AXIS_CONFIG.feedback_monitor_flags.
@@ -788,7 +796,10 @@ namespace Velbetor
             JOYSTICK_ITEM_SPEED_OVERRIDE = 2,
             JOYSTICK_ITEM_AXIS_MOVEMENT = 1,
             JOYSTICK_ITEM_UNUSED = 0,
-            JOY_DIGITAL_SPEED = 2, JOYSTICK_SPEED = 2, JOY_ANALOGUE = 1, JOYSTICK_POS = 1,
+            JOY_DIGITAL_SPEED = 2,
+            JOYSTICK_SPEED = 2,
+            JOY_ANALOGUE = 1,
+            JOYSTICK_POS = 1,
         };
 
 
@@ -1191,7 +1202,9 @@ namespace Velbetor
             SEARCH_REFERENCE_NEGATIVE = 3,
             SEARCH_REFERENCE_POSITIVE = 2,
             MOVE_TO_TARGET = 1,
-            DATUM = 6, RAPID = 1, LINEAR = 1,
+            DATUM = 6,
+            RAPID = 1,
+            LINEAR = 1,
         };
 
         /// <summary>
@@ -1228,7 +1241,10 @@ namespace Velbetor
             CIRCULAR_MOVE_2D_TYPE = 2,
             LINEAR_MOVE_TYPE = 1,
             ARBITRARY_MOVE_TYPE = 0,
-            CIRCLE_3D_PARAMS = 3, CIRCLE_PARAMS = 2, POINT_PARAMS = 1, NONE = 0,
+            CIRCLE_3D_PARAMS = 3,
+            CIRCLE_PARAMS = 2,
+            POINT_PARAMS = 1,
+            NONE = 0,
         };
 
         /// <summary>
@@ -1329,7 +1345,11 @@ namespace Velbetor
             PROBE_PROTECT = 0x0002,
             PROBE_POINT = 0x0001,
             PROBE_OFF = 0x0000,
-            PROBE_MODE_CLEAR = 3, PROBE_MODE_PROTECT = 2, PROBE_MODE_POINT = 1, PROBE_MODE_NONE = 0, DISABLED = 0,
+            PROBE_MODE_CLEAR = 3,
+            PROBE_MODE_PROTECT = 2,
+            PROBE_MODE_POINT = 1,
+            PROBE_MODE_NONE = 0,
+            DISABLED = 0,
         };
 
 
