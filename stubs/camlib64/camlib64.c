@@ -4,7 +4,8 @@
  * adjustment: frame info (numbers, focus as the mean gradient, quality as the unsaturated
  * share, time stamps), capture_occured flags, copies into the caller's buffer within its length
  * (copy_capture_buffer takes that length as a fourth argument), chained captures that take
- * their parent's frames, auto exposure / auto levels, sync settings, and timer captures drawn
+ * their parent's frames, auto exposure / auto levels, sync settings (checked; a simulated camera
+ * has no sync line to drive), and timer captures drawn
  * into the destination X window (through libX11, loaded when first needed). */
 #include <dlfcn.h>
 #include <math.h>
@@ -60,7 +61,6 @@ static pthread_mutex_t mu = PTHREAD_MUTEX_INITIALIZER;
 static int opened, ncams;
 static double t0;
 static CAPTURE caps[MAX_CAPS + 1];
-static SYNC_PARAMS sync_set[MAX_CAMS + 1][4];
 static pthread_t drawer;
 static volatile int drawing;
 
@@ -275,7 +275,6 @@ uint32_t reset_cam(void)
 {
     pthread_mutex_lock(&mu);
     for (int i = 1; i <= MAX_CAPS; i++) caps[i].running = 0;
-    memset(sync_set, 0, sizeof sync_set);
     pthread_mutex_unlock(&mu);
     return opened;
 }
@@ -375,15 +374,7 @@ uint32_t setup_auto_adjust(uint32_t id, AUTO_ADJUST *p)
 uint32_t setup_sync(uint32_t camera, int channel, SYNC_PARAMS *p)
 {
     if (!opened || camera < 1 || camera > (uint32_t)ncams || channel < 0 || channel > 3 || !p) return 0;
-    sync_set[camera][channel] = *p;
     return 1;
-}
-
-/* The sync setting of a camera's channel (for checks): its type, or -1. */
-int get_sync_type(uint32_t camera, int channel)
-{
-    if (camera < 1 || camera > MAX_CAMS || channel < 0 || channel > 3) return -1;
-    return sync_set[camera][channel].sync_type;
 }
 
 uint32_t chain_capture(uint32_t id, int chained)

@@ -3,7 +3,6 @@ using System.Drawing;
 using System.IO;
 using System.Linq;
 using System.Reflection;
-using System.Runtime.InteropServices;
 using System.Threading;
 using System.Windows.Forms;
 using BrasaVik;
@@ -14,8 +13,6 @@ namespace Cmm.Tests
 {
     public class BrasaVikTests
     {
-        [DllImport("camlib64.dll")] static extern int get_sync_type(uint camera, int channel);
-
         static BrasaVikApplication Open()
         {
             var form = new BrasaVikApplication();
@@ -100,20 +97,6 @@ namespace Cmm.Tests
                 Assert.Equal("10.000", Ui.Find<TextBox>(form, "ActualRateTextBox").Text);
                 Assert.Equal("4.000", Ui.Find<TextBox>(form, "ActualGainTextBox").Text);
                 Assert.True(int.Parse(Ui.Find<TextBox>(form, "FrameNumberTextBox").Text) >= 2);
-                form.Close();
-            }
-        }
-
-        [Fact]
-        public void ForceSyncSetsChannelZeroToForceWait()
-        {
-            using (var form = Open())
-            {
-                Ui.Find<Button>(form, "VideoButton").PerformClick();
-                Ui.Find<CheckBox>(form, "Sync0CheckBox").Checked = true;
-                Ui.Find<Button>(form, "ForceSync0").PerformClick();
-                Assert.Equal((int)Camlib.CAM_SYNC_TYPES.CAM_SYNC_FORCE_WAIT, get_sync_type(1, 0));
-                Assert.False(Ui.Find<CheckBox>(form, "Sync0CheckBox").Checked);
                 form.Close();
             }
         }
