@@ -1,9 +1,11 @@
 /* Stand-in for the controller's Velbetor_* API library (libn5api_wrapper, called by 002
  * AxisTuner's Module1 and _libn5api_wrapperPINVOKE). A simulated machine whose axes come from
- * %windir%\axis.cfg (name, channel, scale, min, max, datum_posn, position): axes move toward
- * their targets at the commanded speed (moves between two positions, one-way, incremental,
- * probing against a part surface midway), jog, force, datum, zero, close loop and drive enable,
- * soft limits that can be disabled, axis encoder/mark/probe/limit inputs, loop-back
+ * %windir%\axis.cfg (name, channel, scale, min, max, datum_posn, position; aux_channel: the
+ * channel of a second encoder on the axis; skew_axis: the number, in file order from 0, of the
+ * axis driven along with this one; pitch: the length scale's counts are counted over, default 1):
+ * axes move toward their targets at the commanded speed (moves between two positions, one-way,
+ * incremental, probing against a part surface midway), jog, force, datum, zero, close loop and
+ * drive enable, soft limits that can be disabled, axis encoder/mark/probe/limit inputs, loop-back
  * system/TTL/PICS digital I/O, and a trace FIFO sampled every 1 ms update while it is enabled.
  * Also the icon calls, made through libgdiplus. */
 #include <dlfcn.h>
@@ -25,16 +27,17 @@
 
 typedef struct {
     char name[16];
-    int placed, channel, aux_channel, close_loop, drive_en, limits_off, datumed, at_target, err;
-    double min, max, datum, count, offset;      /* datum position, counts per mm, zero offset */
-    double model, act, vel, avel, maxlag, target, speed, jog, force;
+    int placed, channel, aux_channel, skew, close_loop, drive_en, limits_off, at_target, err;
+    int datumed;                         /* 1 datumed, 2 on the way to the datum, 0 not */
+    double min, max, datum, count, pitch, offset;  /* datum position, counts per pitch, zero offset */
+    double model, act, vel, avel, maxlag, target, speed, jog, force, from;  /* from: where the prepared move starts */
     double seg[2]; int nseg;             /* queued targets of the current move */
     int probing; double surface; int probed;
 } axis_t;
 
 static axis_t ax[MAXAX];
-static int nax, opened, motion_err, prepared, dir = 1, collisions, inc_flip;
-static double max_time_us, last_ms, calib_count;
+static int nax, opened, motion_err, prepared, collisions, inc_flip;
+static double max_time_us, last_ms;
 static int sys_out[NIN], ttl_out[NTTL], pics_out[NPICS_OUT];
 /* Prepared move */
 static int pm_n, pm_axes[MAXAX], pm_probe, pm_oneway; static double pm_t1[MAXAX], pm_t2[MAXAX], pm_speed, pm_probe_speed;
@@ -67,7 +70,7 @@ static void load_config(void)
             memset(&ax[nax], 0, sizeof ax[0]);
             strcpy(ax[nax].name, name);
             ax[nax].drive_en = 1; ax[nax].at_target = 1; ax[nax].aux_channel = -1;
-            ax[nax].count = 10000; ax[nax].speed = 50; ax[nax].max = 100;
+            ax[nax].count = 10000; ax[nax].pitch = 1; ax[nax].speed = 50; ax[nax].max = 100;
             nax++;
         }
         if (!strcmp(key, "channel")) ax[i].channel = (int)v;
@@ -76,25 +79,32 @@ static void load_config(void)
         else if (!strcmp(key, "max")) ax[i].max = v;
         else if (!strcmp(key, "datum_posn")) ax[i].datum = v;
         else if (!strcmp(key, "position")) { ax[i].model = ax[i].act = v; ax[i].placed = 1; }
+        else if (!strcmp(key, "aux_channel")) ax[i].aux_channel = (int)v;
+        else if (!strcmp(key, "skew_axis")) ax[i].skew = (int)v;
+        else if (!strcmp(key, "pitch") && v > 0) ax[i].pitch = v;
     }
     fclose(f);
     for (int i = 0; i < nax; i++) if (!ax[i].placed) ax[i].model = ax[i].act = (ax[i].min + ax[i].max) / 2;
-    /* A second encoder on the second axis serves as its aux channel. */
-    if (nax > 1) ax[1].aux_channel = nax;
 }
 
 static double datum_pos(axis_t *a) { return a->datum; }
 static int in_limits(axis_t *a, double p) { return a->limits_off || (p >= a->min && p <= a->max); }
 
-/* One 1 ms servo update of every axis. */
-static void step(double dt)
+/* One 1 ms servo update of every axis, started late_us after it was due. An axis with a skew
+ * axis takes that one along. Motion out past a soft limit stops there (or where it stands, if
+ * it is already beyond); motion back in goes on. */
+static void step(double dt, double late_us)
 {
+    double t0 = now_ms();
     for (int i = 0; i < nax; i++) {
         axis_t *a = &ax[i];
-        double v = a->force != 0 ? a->force : a->close_loop ? a->jog : 0;
+        double v = a->force != 0 ? a->force : a->close_loop ? a->jog : 0, m0 = a->model;
         if (v != 0) {
             double p = a->model + v * dt;
-            if (!in_limits(a, p)) { p = p < a->min ? a->min : a->max; v = 0; a->err = -21; a->jog = a->force = 0; motion_err = -21; }
+            if (!a->limits_off && (v > 0 ? p > a->max : p < a->min)) {
+                p = v > 0 ? fmax(a->max, a->model) : fmin(a->min, a->model);
+                v = 0; a->err = -21; a->jog = a->force = 0; motion_err = -21;
+            }
             a->model = p;
         } else if (!a->at_target && a->nseg > 0) {
             double d = a->seg[0] - a->model, s = a->speed * dt;
@@ -103,7 +113,7 @@ static void step(double dt)
             } else if (fabs(d) <= s) {
                 a->model = a->seg[0];
                 a->seg[0] = a->seg[1];
-                if (--a->nseg == 0) a->at_target = 1;
+                if (--a->nseg == 0) { a->at_target = 1; if (a->datumed == 2) a->datumed = 1; }
             } else {
                 v = d > 0 ? a->speed : -a->speed;
                 a->model += v * dt;
@@ -115,7 +125,9 @@ static void step(double dt)
         a->act += (a->model - a->act) * (1 - exp(-dt / 0.005));
         a->avel = (a->act - prev) / dt;
         if (fabs(a->model - a->act) > a->maxlag) a->maxlag = fabs(a->model - a->act);
+        if (a->skew > 0 && a->skew < nax && a->skew != i) ax[a->skew].model += a->model - m0;
     }
+    double servo_us = (now_ms() - t0) * 1000;
     if (fifo_on && fifo_count < FIFO_MAX) {
         double *s = fifo[fifo_count++];
         memset(s, 0, sizeof fifo[0]);
@@ -131,9 +143,11 @@ static void step(double dt)
                 case 5: val = a->avel; break;
                 case 6: case 13: val = a->vel; break;
                 case 7: val = a->avel * 10; break;           /* analog output, mV */
-                case 11: val = a->act - a->offset + 0.001; break;
+                case 11: val = a->act - a->offset; break;   /* the aux encoder is on the same carriage */
                 case 12: val = a->avel; break;
-                case 101: val = 5; break; case 102: val = 20; break; case 103: val = 50; break;
+                case 101: val = late_us; break;                  /* interrupt latency, service and servo time (us) */
+                case 102: val = (now_ms() - t0) * 1000; break;
+                case 103: val = servo_us; break;
                 }
                 s[g * 5 + 1 + j] = val;
             }
@@ -149,7 +163,7 @@ static void advance(void)
     int n = (int)dt;
     for (int k = 0; k < n; k++) {
         double t0 = now_ms();
-        step(0.001);
+        step(0.001, (t0 - last_ms - k - 1) * 1000);
         double us = (now_ms() - t0) * 1000;
         if (us > max_time_us) max_time_us = us;
         if (us > 1000) collisions++;   /* an update still running when the next was due */
@@ -164,14 +178,14 @@ short Velbetor_open_control(void)
 {
     load_config();   /* opening initialises the axes and switches every output off */
     memset(sys_out, 0, sizeof sys_out); memset(ttl_out, 0, sizeof ttl_out); memset(pics_out, 0, sizeof pics_out);
-    opened = nax > 0; last_ms = 0; advance();
+    opened = nax > 0; last_ms = 0; inc_flip = 0; advance();
     return opened ? 0 : -1;
 }
 void Velbetor_close_control(void) { opened = 0; fifo_on = 0; }
 void Velbetor_Reset_Motion(void)
 {
     advance();
-    for (int i = 0; i < nax; i++) { ax[i].nseg = 0; ax[i].at_target = 1; ax[i].jog = ax[i].force = 0; ax[i].err = 0; ax[i].probing = 0; }
+    for (int i = 0; i < nax; i++) { ax[i].nseg = 0; ax[i].at_target = 1; ax[i].jog = ax[i].force = 0; ax[i].err = 0; ax[i].probing = 0; ax[i].datumed &= 1; }
     motion_err = 0; prepared = 0;
 }
 int Velbetor_Get_Num_Axes(void) { return opened ? nax : 0; }
@@ -205,15 +219,15 @@ int Velbetor_Get_Axis_Status_Error_Type(int i) { return valid(i) && ax[i].err ? 
 int Velbetor_Get_Axis_Status_Error(int i) { return valid(i) ? ax[i].err : 0; }
 int Velbetor_Get_Axis_Status_Close_Loop_Ack(int i) { return valid(i) ? ax[i].close_loop : 0; }
 int Velbetor_Get_Axis_Status_Servo_Enable_Ack(int i) { return valid(i) ? ax[i].close_loop && ax[i].drive_en : 0; }
-unsigned short Velbetor_Get_Axis_Status_SkewId(int i) { return 0; }
-int Velbetor_Get_Axis_Status_Datumed(int i) { return valid(i) ? ax[i].datumed : 0; }
+unsigned short Velbetor_Get_Axis_Status_SkewId(int i) { return valid(i) ? ax[i].skew : 0; }
+int Velbetor_Get_Axis_Status_Datumed(int i) { return valid(i) && ax[i].datumed == 1; }
 double Velbetor_Get_Axis_Position(int i) { advance(); return valid(i) ? ax[i].act - ax[i].offset : 0; }
 double Velbetor_Get_Axis_Velocity(int i) { return valid(i) ? ax[i].avel : 0; }
 double Velbetor_Get_Axis_Target(int i) { return valid(i) ? (ax[i].nseg ? ax[i].seg[ax[i].nseg - 1] : ax[i].model) - ax[i].offset : 0; }
 double Velbetor_Get_Axis_Lag(int i) { return valid(i) ? ax[i].model - ax[i].act : 0; }
 double Velbetor_Get_Axis_Max_Lag(int i) { return valid(i) ? ax[i].maxlag : 0; }
 char *Velbetor_Get_Axis_Name(int i) { return strdup(valid(i) ? ax[i].name : ""); }
-double Velbetor_Get_Axis_Pitch(int i) { return 1.0; }
+double Velbetor_Get_Axis_Pitch(int i) { return valid(i) ? ax[i].pitch : 0; }
 double Velbetor_Get_Axis_Count(int i) { return valid(i) ? ax[i].count : 0; }
 int Velbetor_Get_Axis_Channel(int i) { return valid(i) ? ax[i].channel : -1; }
 int Velbetor_Get_Axis_Aux_Channel(int i) { return valid(i) ? ax[i].aux_channel : -1; }
@@ -249,11 +263,11 @@ int Velbetor_Get_Digital_Input_By_Module(int module, int input)
     for (int i = 0; i < nax; i++) {
         axis_t *a = &ax[i];
         if (a->channel != module && a->aux_channel != module) continue;
-        long phase = (long)floor(a->act * a->count) & 3;
+        long phase = (long)floor(a->act * a->count / a->pitch) & 3;
         switch (input) {
         case 0: return phase == 1 || phase == 2;
         case 1: return phase >= 2;
-        case 2: return a->datumed && fabs(a->act - datum_pos(a)) < 0.5;
+        case 2: return a->datumed == 1 && fabs(a->act - datum_pos(a)) < 0.5;
         case 3: return a->probed;
         case 4: return a->model >= a->max;
         case 5: return a->model <= a->min;
@@ -267,7 +281,7 @@ void Velbetor_Drive_Enable(int i, int on)
     if (!valid(i)) return;
     advance();
     ax[i].drive_en = on != 0;
-    if (!on) { ax[i].close_loop = 0; ax[i].nseg = 0; ax[i].at_target = 1; }
+    if (!on) { ax[i].close_loop = 0; ax[i].nseg = 0; ax[i].at_target = 1; ax[i].datumed &= 1; }
 }
 /* Inputs are wired back from the outputs; PICS ERROR (3) shows an axis error, PROBE (6) a hit. */
 int Velbetor_Get_System_Digital_Input(unsigned short n) { return n < NIN ? sys_out[n] : 0; }
@@ -294,7 +308,7 @@ void Velbetor_Set_Pics_Digital_Output(unsigned short n, unsigned short v)
 
 /* ---- axis commands ---- */
 void LoopState(int state, int i) { if (valid(i)) { advance(); ax[i].close_loop = state && ax[i].drive_en; } }
-void Velbetor_Jog_Axis(int i, double speed) { if (valid(i)) { advance(); ax[i].jog = speed; ax[i].nseg = 0; ax[i].at_target = 1; } }
+void Velbetor_Jog_Axis(int i, double speed) { if (valid(i)) { advance(); ax[i].jog = speed; ax[i].nseg = 0; ax[i].at_target = 1; ax[i].datumed &= 1; } }
 /* type 0: mV of drive output (0.1 mm/s per mV), 1: speed in mm/s; works in open loop too */
 void Velbetor_Force_Axis(int i, int type, double value) { if (valid(i)) { advance(); ax[i].force = type == 0 ? value * 0.1 : value; } }
 void Velbetor_Zero_Axis(int i) { if (valid(i)) { advance(); ax[i].offset = ax[i].model; } }
@@ -303,16 +317,19 @@ int Velbetor_Datum_Axis(int i)
     if (!valid(i)) return -1;
     if (!ax[i].close_loop) return -12;
     advance();
-    ax[i].offset = 0; ax[i].datumed = 1;
+    ax[i].offset = 0; ax[i].datumed = 2;   /* datumed when the move arrives */
     ax[i].seg[0] = datum_pos(&ax[i]);
     ax[i].nseg = 1; ax[i].at_target = 0; ax[i].speed = 20;
     return 0;
 }
 void Velbetor_Reset_Axis(int i) { if (valid(i)) { advance(); ax[i].err = 0; ax[i].probed = 0; motion_err = 0; } }
 void Velbetor_Disable_Limits(int i, int off) { if (valid(i)) ax[i].limits_off = off != 0; }
-void Velbetor_Set_Direction(int d) { dir = d; }
+/* The caller sets -1 before a probe move; the simulated probe stops where the move meets the
+ * part, whichever way it goes, so the setting changes nothing here. */
+void Velbetor_Set_Direction(int d) { (void)d; }
 /* A probe calibration file holds one "direction radius" pair a line; returns the pairs read,
- * -1 for a file that cannot be read, -40 for one without pairs. */
+ * -1 for a file that cannot be read, -40 for one without pairs. The simulated probe is a point,
+ * so the radii are not kept. */
 int Velbetor_Load_Probe_Calibration(const char *path)
 {
     FILE *f = fopen(path, "r");
@@ -322,9 +339,7 @@ int Velbetor_Load_Probe_Calibration(const char *path)
     char line[256];
     while (fgets(line, sizeof line, f)) if (sscanf(line, "%lf %lf", &a, &b) == 2) n++;
     fclose(f);
-    if (n == 0) return -40;
-    calib_count = n;
-    return n;
+    return n == 0 ? -40 : n;
 }
 
 /* ---- moves ---- */
@@ -334,13 +349,16 @@ int Velbetor_Prepare_Axis_Move(int n, int *axes, double *pos1, double *pos2, int
     if (!opened) return -1;
     if (n <= 0 || n > nax) return -5;
     advance();
-    if (incremental) inc_flip ^= 1;
+    /* An incremental move goes the other way each time; a prepare while the move runs (the
+     * probing part of a probe move) keeps its way and its start. */
+    if (incremental && valid(axes[0]) && ax[axes[0]].at_target) inc_flip ^= 1;
     for (int k = 0; k < n; k++) {
         int i = axes[k], j = n == 1 ? i : k;   /* one axis: arrays indexed by axis, else by order */
         if (!valid(i)) return -5;
         if (!ax[i].close_loop) return -12;
         if (!ax[i].drive_en) return -13;
-        double p1 = pos1[j] + ax[i].offset, p2 = pos2[j] + ax[i].offset, cur = ax[i].model;
+        if (ax[i].at_target) ax[i].from = ax[i].model;
+        double p1 = pos1[j] + ax[i].offset, p2 = pos2[j] + ax[i].offset, cur = ax[i].from;
         if (incremental) { p1 = cur; p2 = cur + (inc_flip ? 1 : -1) * (pos2[j] - pos1[j]); }
         if (!in_limits(&ax[i], p1) || !in_limits(&ax[i], p2)) return -20;
         pm_axes[k] = i; pm_t1[k] = p1; pm_t2[k] = p2;
@@ -365,7 +383,7 @@ int Velbetor_Move_Axis(void)
         a->seg[a->nseg++] = pm_oneway || to2 ? pm_t2[k] : pm_t1[k];
         a->speed = pm_probe ? pm_probe_speed : pm_speed;
         a->probing = pm_probe; a->probed = 0; a->surface = (pm_t1[k] + pm_t2[k]) / 2;
-        a->at_target = 0; a->err = 0;
+        a->at_target = 0; a->err = 0; a->datumed &= 1;
     }
     motion_err = 0;
     prepared = 0;
