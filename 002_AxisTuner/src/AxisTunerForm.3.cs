@@ -212,9 +212,61 @@ namespace AxisTuner
             m_DisplayStates[nAxis].skew_id = m_nAxisSkewId;
             AtTargetCheckBox.Checked = Module1.Velbetor_Get_Axis_Status_At_Target(nAxis) == 1;
             SkewTextBox.Text = m_nAxisSkewId.ToString();
-            RefMarkTextBox.Text = Module1.Velbetor_Get_Axis_Status_Datumed(nAxis) != 0 ? "Found" : "None";
+            RefMarkTextBox.Text = RefMark(nAxis);
             UpdateAxisValues(nAxis);
             UpdateAuxAxisIo();
+            UpdateAuxAndSkew(nAxis);
+        }
+
+        private static string RefMark(int nAxis)
+        {
+            return Module1.Velbetor_Get_Axis_Status_Datumed(nAxis) != 0 ? "Found" : "None";
+        }
+
+        /// <summary>
+        /// The aux channel's encoder reads the axis's own carriage. The skew axis (id 0: none) is
+        /// driven along with the axis: Scale is its speed over the axis's, kept while the axis
+        /// stands, and Offset how far it stands from the axis.
+        /// </summary>
+        private void UpdateAuxAndSkew(int nAxis)
+        {
+            bool bAux = m_nSelectedAxisAuxChannel != -1, bSkew = m_nAxisSkewId != 0 && m_nAxisSkewId < m_nNumAxes;
+            AuxPositionTextBox.Text = bAux ? PositionTextBox.Text : "";
+            AuxSpeedTextBox.Text = bAux ? SpeedTextBox.Text : "";
+            int nSkew = m_nAxisSkewId;
+            if (bSkew)
+            {
+                UpdateAxisValues(nSkew);
+                double dSpeed = m_DisplayStates[nAxis].m_fCurrentVelocity;
+                if (Math.Abs(dSpeed) > 0.001)
+                    m_dScaleStatusValue = m_DisplayStates[nSkew].m_fCurrentVelocity / dSpeed;
+                m_dOffsetStatusValue = m_DisplayStates[nSkew].m_fCurrentPosition - m_DisplayStates[nAxis].m_fCurrentPosition;
+            }
+            SkewPositionTextBox.Text = bSkew ? m_DisplayStates[nSkew].m_fCurrentPosition.ToString(m_PosnMask) : "";
+            SkewSpeedTextBox.Text = bSkew ? m_DisplayStates[nSkew].m_fCurrentVelocity.ToString(m_VelcMask) : "";
+            SkewRefMarkTextBox.Text = bSkew ? RefMark(nSkew) : "";
+            ShowBar(ScaleValuePictureBox, ScaleStatusPictureBox, ScaleTextBox, bSkew, m_dScaleStatusValue, m_dScaleNeedleMin, m_dScaleNeedleMax, ref m_nCurrentScaleBarWidth);
+            ShowBar(OffsetValuePictureBox, OffsetStatusPictureBox, OffsetTextBox, bSkew, m_dOffsetStatusValue, m_dOffsetNeedleMin, m_dOffsetNeedleMax, ref m_nCurrentOffsetBarWidth);
+        }
+
+        /* A value as text and as a bar from the needle's minimum to its maximum; the status is green
+           inside that range, red outside. */
+        private static void ShowBar(PictureBox bar, PictureBox status, TextBox box, bool bShow, double dValue, double dMin, double dMax, ref int nWidth)
+        {
+            box.Text = bShow ? dValue.ToString("0.0000") : "";
+            status.BackColor = !bShow ? SystemColors.Control : dValue < dMin || dValue > dMax ? Color.Red : Color.Green;
+            int nNew = bShow ? (int)(bar.Width * Math.Max(0, Math.Min(1, (dValue - dMin) / (dMax - dMin)))) : 0;
+            if (nNew == nWidth && bar.Image != null)
+                return;
+            nWidth = nNew;
+            if (bar.Image == null)
+                bar.Image = new Bitmap(bar.Width, bar.Height);
+            using (Graphics g = Graphics.FromImage(bar.Image))
+            {
+                g.Clear(SystemColors.Window);
+                g.FillRectangle(Brushes.SteelBlue, 0, 0, nWidth, bar.Height);
+            }
+            bar.Invalidate();
         }
 
         /* Reads an axis's position and speed; for the selected axis also shows them. */

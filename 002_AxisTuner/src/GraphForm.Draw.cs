@@ -35,8 +35,8 @@ namespace AxisTuner
         }
 
         /// <summary>
-        /// Value ticks from -YMax to +YMax and ticks along the bottom (seconds, or the position in
-        /// position mode), spaced by AdjustValAndPos.
+        /// Value ticks from 0 to YMax, mirrored below the centre line, and ticks along the bottom
+        /// (seconds, or the position in position mode), spaced by AdjustValAndPos.
         /// </summary>
         private void DrwScale()
         {
@@ -54,13 +54,15 @@ namespace AxisTuner
             using (Pen pen = new Pen(Color.DimGray))
             using (Font font = new Font(FontFamily.GenericSansSerif, 7f))
             {
-                int n = Ticks(vals, coords, -m_dYMax, m_dYMax, bottom, (int)m_dyBorder);
-                for (int i = 0; i <= n; i++)
-                {
-                    g.DrawLine(pen, m_lxoffset - 3, coords[i], right, coords[i]);
-                    string text = vals[i].ToString("G4");
-                    g.DrawString(text, font, Brushes.White, m_lxoffset - (float)ScaledOffsetFromData(), coords[i] - m_nVerticalTextVerticalOffset);
-                }
+                int n = Ticks(vals, coords, 0, m_dYMax, m_lyoffset, (int)m_dyBorder);
+                for (int sign = 1; sign >= -1; sign -= 2)
+                    for (int i = sign > 0 ? 0 : 1; i <= n; i++)
+                    {
+                        int y = m_lyoffset + sign * (coords[i] - m_lyoffset);
+                        g.DrawLine(pen, m_lxoffset - 3, y, right, y);
+                        string text = (sign * vals[i]).ToString("G4");
+                        g.DrawString(text, font, Brushes.White, m_lxoffset - (float)ScaledOffsetFromData(), y - m_nVerticalTextVerticalOffset);
+                    }
                 n = Ticks(vals, coords, x0, x1, m_lxoffset, right);
                 for (int i = 0; i <= n; i++)
                 {
