@@ -1,4 +1,5 @@
 using System;
+using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Threading;
@@ -33,11 +34,42 @@ namespace Cmm.Tests
             Assert.True(done());
         }
 
-        // Starts the tuner (X at 120 selected, positions 110 and 130, speed 100), runs the test, closes
-        // it (Close disposes the form).
+        // The machine's axis.cfg: X (datum at 118, + limit at 160), a gantry Y with a second
+        // encoder (aux channel 4) and the skew axis Y2 (axis 3), 0.04 beside it; Z counted over a
+        // 10 mm pitch.
+        static readonly string Machine = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "axistuner-machine-" + System.Diagnostics.Process.GetCurrentProcess().Id)).FullName;
+        const string AxisCfg = @"X.channel = 0
+X.min = -500
+X.max = 160
+X.datum_posn = 118
+X.position = 120
+Y.channel = 1
+Y.min = -400
+Y.max = 400
+Y.position = 80
+Y.aux_channel = 4
+Y.skew_axis = 3
+Z.channel = 2
+Z.min = -300
+Z.max = 300
+Z.position = -40
+Z.pitch = 10
+Y2.channel = 3
+Y2.min = -400
+Y2.max = 400
+Y2.position = 80.04
+";
+
+        // Starts the tuner on that machine (X at 120 selected, positions 110 and 130, speed 100),
+        // runs the test, closes it (Close disposes the form).
         static void Run(Action<AxisTunerForm> test, bool closeLoop = true)
         {
-            var form = Ui.Show(new AxisTunerForm());
+            File.WriteAllText(Path.Combine(Machine, "axis.cfg"), AxisCfg);
+            string windir = Environment.GetEnvironmentVariable("windir");
+            Environment.SetEnvironmentVariable("windir", Machine);
+            AxisTunerForm form;
+            try { form = Ui.Show(new AxisTunerForm()); }
+            finally { Environment.SetEnvironmentVariable("windir", windir); }
             try
             {
                 if (closeLoop) Ui.Find<Button>(form, "AxisLoopButton0").PerformClick();
@@ -56,13 +88,34 @@ namespace Cmm.Tests
             {
                 Call(form, "OnFormTimerTick");
                 Assert.Equal("Machine on", Ui.Find<Label>(form, "MachineStatusLabel").Text);
-                Assert.Equal(new[] { "X", "Y", "Z" }, Ui.Find<ComboBox>(form, "AxisComboBox").Items.Cast<string>());
+                Assert.Equal(new[] { "X", "Y", "Z", "Y2" }, Ui.Find<ComboBox>(form, "AxisComboBox").Items.Cast<string>());
                 Assert.Equal("0", Ui.Find<TextBox>(form, "CollisionsTextBox").Text);
                 Assert.Equal("120.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
                 Assert.False(Ui.Find<Label>(form, "AuxIOLabel").Enabled);
-                Ui.Find<ComboBox>(form, "AxisComboBox").SelectedIndex = 1;   // Y has an aux channel
+                Assert.Equal("", Text(form, "SkewPositionTextBox"));
+                Ui.Find<ComboBox>(form, "AxisComboBox").SelectedIndex = 1;   // Y: aux channel and skew axis
                 Assert.True(Ui.Find<Label>(form, "AuxIOLabel").Enabled);
+                Assert.Equal(new[] { "80.0000", "3", "80.0400", "None", "1.0000", "0.0400" },
+                    new[] { "AuxPositionTextBox", "SkewTextBox", "SkewPositionTextBox", "SkewRefMarkTextBox", "ScaleTextBox", "OffsetTextBox" }.Select(n => Text(form, n)));
+                Assert.Equal(System.Drawing.Color.Green, Ui.Find<PictureBox>(form, "OffsetStatusPictureBox").BackColor);
+                Ui.Find<ComboBox>(form, "AxisComboBox").SelectedIndex = 2;   // Z: 1000 counts a mm
+                Assert.Equal("-40.000", Text(form, "PositionTextBox"));
             }, false);
+        }
+
+        // Rows of text in the graph's left margin above its bottom border: the value labels.
+        static int ValueLabels(GraphForm graph)
+        {
+            var image = (System.Drawing.Bitmap)Ui.Find<PictureBox>(graph, "PictureBox").Image;
+            int labels = 0, margin = Field<int>(graph, "m_lxoffset") - 4;
+            bool before = false;
+            for (int y = 0; y < image.Height - 20; y++)
+            {
+                bool text = Enumerable.Range(0, margin).Any(x => image.GetPixel(x, y).R > 128);
+                if (text && !before) labels++;
+                before = text;
+            }
+            return labels;
         }
 
         [Fact]
@@ -70,13 +123,20 @@ namespace Cmm.Tests
         {
             Run(form =>
             {
+                Ui.Find<NumericUpDown>(form, "AutoSpeedNumericUpDown").Value = 60;
                 Ui.Find<Button>(form, "GraphButton").PerformClick();
                 Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
                 Assert.False(Ui.Find<Button>(form, "AutoSingleButton").Enabled);
                 var graph = Field<GraphForm>(form, "m_GraphForm");
-                TickUntil(form, () => Field<int>(form, "m_nFifoEmptyReads") == -1 && Ui.Find<Button>(form, "AutoSingleButton").Enabled);
+                TickUntil(form, () => Idle(form));
                 Assert.Equal("130.0000", Ui.Find<TextBox>(form, "PositionTextBox").Text);
-                Assert.Equal(100, graph.GetYAxisMax(), 3);
+                Assert.Equal(60, graph.GetYAxisMax(), 3);
+                Assert.Equal(13, ValueLabels(graph));   // 0, +-10 ... +-60
+                Ui.Find<ComboBox>(graph, "Option0ComboBox").SelectedIndex = 12;   // Int latency time
+                Ui.Find<ComboBox>(graph, "Option1ComboBox").SelectedIndex = 0;
+                Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                TickUntil(form, () => Idle(form));
+                Assert.True(graph.GetYAxisMax() > 1000);   // the updates due since the last call run late
             });
         }
 
@@ -115,25 +175,34 @@ namespace Cmm.Tests
             });
         }
 
+        // Holds a jog or force button for 100 ms; returns the position shown 100 ms after.
+        static double Hold(AxisTunerForm form, string down, string up)
+        {
+            var click = new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0);
+            Call(form, down, click);
+            Thread.Sleep(100);
+            Call(form, up, click);
+            Thread.Sleep(100);
+            Call(form, "OnFormTimerTick");
+            return double.Parse(Text(form, "PositionTextBox"));
+        }
+
         [Fact]
         public void JogZeroResetAndDatum()
         {
             Run(form =>
             {
                 Ui.Find<NumericUpDown>(form, "ManualSpeedNumericUpDown").Value = 50;
-                Call(form, "OnManualPlusMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Thread.Sleep(100);
-                Call(form, "OnManulaPlusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Thread.Sleep(100);
-                Call(form, "OnFormTimerTick");
-                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 124, 130);
+                Assert.InRange(Hold(form, "OnManualPlusMouseDown", "OnManulaPlusMouseUp"), 124, 130);
                 Ui.Find<Button>(form, "ManualZeroButton").PerformClick();
                 Call(form, "OnFormTimerTick");
                 Assert.Equal("0.0000", Text(form, "PositionTextBox"));
                 Ui.Find<Button>(form, "ManualDatumButton").PerformClick();
                 Call(form, "OnFormTimerTick");
-                Assert.Equal("Found", Text(form, "RefMarkTextBox"));
-                Assert.Equal("0.0000", Text(form, "TargetTextBox"));
+                Assert.Equal("None", Text(form, "RefMarkTextBox"));
+                Assert.Equal("118.0000", Text(form, "TargetTextBox"));
+                TickUntil(form, () => Text(form, "RefMarkTextBox") == "Found");
+                Assert.True(Ui.Find<CheckBox>(form, "AtTargetCheckBox").Checked);
             });
         }
 
@@ -144,25 +213,25 @@ namespace Cmm.Tests
             {
                 Ui.Find<ComboBox>(form, "ForceTypeComboBox").SelectedIndex = 1;
                 Ui.Find<NumericUpDown>(form, "ForceBoxNumericUpDown").Value = 50;
-                Call(form, "OnForceMinusMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Thread.Sleep(100);
-                Call(form, "OnForceMinusMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Call(form, "OnFormTimerTick");
-                Assert.InRange(double.Parse(Text(form, "PositionTextBox")), 110, 116);
+                Assert.InRange(Hold(form, "OnForceMinusMouseDown", "OnForceMinusMouseUp"), 110, 116);
             }, false);
         }
 
         [Fact]
-        public void LimitsRefuseTargetUntilDisabled()
+        public void LimitsRefuseTargetUntilDisabledAndLetAnAxisBeyondComeBack()
         {
             Run(form =>
             {
-                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 600;
+                Ui.Find<NumericUpDown>(form, "AutoPosition2NumericUpDown").Value = 170;
                 var seen = Ui.Dialogs(() => Ui.Find<Button>(form, "AutoSingleButton").PerformClick());
                 Assert.Equal(new[] { "prepare move error: Target outside the axis limits" }, seen);
                 Ui.Find<CheckBox>(form, "DisbaleLimitsCheckBox").Checked = true;
                 Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
-                Assert.True(Ui.Find<Button>(form, "AutoStopButton").Enabled);
+                TickUntil(form, () => Idle(form));
+                Assert.Equal("170.0000", Text(form, "PositionTextBox"));
+                Ui.Find<CheckBox>(form, "DisbaleLimitsCheckBox").Checked = false;
+                Ui.Find<NumericUpDown>(form, "ManualSpeedNumericUpDown").Value = 50;
+                Assert.InRange(Hold(form, "OnManualMinusMouseDown", "OnMaualMinusMouseUp"), 162, 169);
             });
         }
 
@@ -257,6 +326,23 @@ namespace Cmm.Tests
                 Ui.Find<Button>(form, "AutoStopButton").PerformClick();   // between two moves
                 TickUntil(form, () => Idle(form));
                 Assert.Equal("120.0000", Text(form, "PositionTextBox"));
+            });
+        }
+
+        [Fact]
+        public void IncrementalProbeMovesGoBackAndForth()
+        {
+            Run(form =>
+            {
+                Ui.Find<CheckBox>(form, "ProbeEnableCheckBox").Checked = true;   // surface midway
+                Ui.Find<NumericUpDown>(form, "ProbeSpeedNumericUpDown").Value = 50;
+                Ui.Find<CheckBox>(form, "AutoIncrementalCheckBox").Checked = true;
+                foreach (string end in new[] { "130.0000", "120.0000" })
+                {
+                    Ui.Find<Button>(form, "AutoSingleButton").PerformClick();
+                    TickUntil(form, () => Idle(form));
+                    Assert.Equal(end, Text(form, "PositionTextBox"));
+                }
             });
         }
 
