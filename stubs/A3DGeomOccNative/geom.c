@@ -253,9 +253,9 @@ int BestFit_Calculate(Model *m, BestFitParams *bp) {
   if (bp->numFeatures <= 0 || np <= 0 || m->nfaces == 0) return CAD_NoPointsToFit;
   double T[12] = {1, 0, 0, 0, 1, 0, 0, 0, 1, 0, 0, 0};
   /* each point may only match the faces of its feature */
-  int *pf = malloc(np * sizeof(int)), *pfn = malloc(np * sizeof(int));
+  int *pf = malloc(np * sizeof(int)), *pfn = malloc(np * sizeof(int)), *pfi = malloc(np * sizeof(int));
   for (int f = 0, ip = 0, iface = 0; f < bp->numFeatures; f++) {
-    for (int k = 0; k < bp->featurePointsMap[f]; k++, ip++) { pf[ip] = iface; pfn[ip] = bp->featureFaceMap[f]; }
+    for (int k = 0; k < bp->featurePointsMap[f]; k++, ip++) { pf[ip] = iface; pfn[ip] = bp->featureFaceMap[f]; pfi[ip] = f; }
     iface += bp->featureFaceMap[f];
   }
   double rms = 0, prev = 1e300; int result = CAD_OK;
@@ -266,7 +266,7 @@ int BestFit_Calculate(Model *m, BestFitParams *bp) {
       nearest(m, p, EN_FACE, pfn[i], bp->faceIds + pf[i], &cp, &n, &k, &e, &d);
       double r = bp->stylusRads ? bp->stylusRads[i] : 0;
       double res = dot(sub(p, cp), n) - r;     /* stylus centre should sit r above the surface */
-      double w = bp->weights ? bp->weights[0] : 1; if (w <= 0) w = 1;
+      double w = bp->weights ? bp->weights[pfi[i]] : 1; if (w <= 0) w = 1;   /* one weight a feature */
       V3 c = cross(p, n); double J[6] = {c.x, c.y, c.z, n.x, n.y, n.z};
       for (int a = 0; a < 6; a++) { b[a] -= w * J[a] * res; for (int q = 0; q < 6; q++) A[a][q] += w * J[a] * J[q]; }
       sum += res * res;
@@ -294,7 +294,7 @@ int BestFit_Calculate(Model *m, BestFitParams *bp) {
     m->rm[i] = cp; m->rn[i] = n; m->re[i] = dot(sub(p, cp), n) - r; sum += m->re[i] * m->re[i];
   }
   memcpy(m->T, T, sizeof T); m->fitPoints = np; m->rms = sqrt(sum / np); m->unc = np > 6 ? m->rms * sqrt((double)np / (np - 6)) : m->rms;
-  free(pf); free(pfn);
+  free(pf); free(pfn); free(pfi);
   return result;
 }
 typedef struct { int numPoints; double transform[12]; double rms, uncertainty; } BestFitOutcome;
@@ -340,15 +340,29 @@ unsigned char Model_SaveAsStep(Model *m, const char *filename) {
   fclose(fp); return 1;
 }
 
-/* IGES: a fixed-format file; points (116) for vertices and origins, lines (110) for polygon
- * and wire edges, each directory entry and parameter record on 80-column lines. */
-static void igesLine(FILE *fp, const char *text, char sec, int n) { fprintf(fp, "%-72.72s%c%7d\n", text, sec, n); }
+/* IGES: a fixed-format file of 80-column lines; a record longer than its columns (72 in the
+ * global section, 64 in the parameter section, whose last 8 point back to the directory entry)
+ * goes on over more lines, cut after a delimiter. Points (116) for vertices and origins, lines
+ * (110) for polygon and wire edges, and spheres (158), cylinders (154) and cone frustums (156,
+ * from the larger face) with their size, as the STEP output has them. */
+static void igesLine(FILE *fp, const char *text, char sec, int n) { if (fp) fprintf(fp, "%-72.72s%c%7d\n", text, sec, n); }
+/* Writes a record from line n on (none without a file); returns its number of lines. */
+static int igesRecord(FILE *fp, const char *text, char sec, int n, int de) {
+  int w = de ? 64 : 72, lines = 0; char buf[80];
+  while (*text) {
+    int k = (int)strlen(text);
+    if (k > w) { k = w; while (k > 1 && text[k - 1] != ',' && text[k - 1] != ';') k--; if (k == 1) k = w; }
+    if (de) snprintf(buf, sizeof buf, "%-64.*s%8d", k, text, de); else snprintf(buf, sizeof buf, "%.*s", k, text);
+    igesLine(fp, buf, sec, n + lines++); text += k;
+  }
+  return lines;
+}
 unsigned char Model_SaveAsIges(Model *m, const char *filename) {
   FILE *fp = fopen(filename, "w"); if (!fp) return 0;
-  char buf[160]; int s = 0, d = 0, p = 0;
+  char buf[160], *g = malloc(strlen(filename) + 100); int s = 0, d = 0, p = 0;
   igesLine(fp, "CAD output", 'S', ++s);
-  snprintf(buf, sizeof buf, "1H,,1H;,,%d%s,,32,38,6,308,15,,1.0,2,2HMM,1,1.0,,1,0.01,1.0,,,11,0,;", (int)strlen(filename), filename);
-  igesLine(fp, buf, 'G', 1);
+  sprintf(g, "1H,,1H;,,%dH%s,,32,38,6,308,15,,1.0,2,2HMM,1,1.0,,1,0.01,1.0,,,11,0,;", (int)strlen(filename), filename);
+  int gl = igesRecord(fp, g, 'G', 1, 0);
   /* parameter records first, to know their numbers */
   typedef struct { int type; char text[140]; } Ent;
   int cap = 64, ne = 0; Ent *ents = malloc(cap * sizeof(Ent));
@@ -356,17 +370,26 @@ unsigned char Model_SaveAsIges(Model *m, const char *filename) {
     const Face *f = &m->faces[i];
     int edges = f->kind == F_POLY ? f->n : f->kind == F_WIRE ? f->n - 1 + f->closed : 0;
     if (ne + edges + 1 >= cap) { cap = (ne + edges + 1) * 2; ents = realloc(ents, cap * sizeof(Ent)); }
+    if (f->kind == F_SPHERE) { ents[ne].type = 158; snprintf(ents[ne].text, 140, "158,%.4f,%.4f,%.4f,%.4f;", f->r1, f->o.x, f->o.y, f->o.z); ne++; continue; }
+    if (f->kind == F_CYL || f->kind == F_CONE) {
+      int flip = f->r2 > f->r1; V3 c = flip ? add(f->o, mul(f->d, f->h)) : f->o, a = mul(f->d, flip ? -1 : 1);
+      char r[64]; snprintf(r, sizeof r, f->kind == F_CYL ? "%.4f" : "%.4f,%.4f", fmax(f->r1, f->r2), fmin(f->r1, f->r2));
+      ents[ne].type = f->kind == F_CYL ? 154 : 156;
+      snprintf(ents[ne].text, 140, "%d,%.4f,%s,%.4f,%.4f,%.4f,%.4f,%.4f,%.4f;", ents[ne].type, f->h, r, c.x, c.y, c.z, a.x, a.y, a.z); ne++; continue;
+    }
     if (edges <= 0) { ents[ne].type = 116; snprintf(ents[ne].text, 140, "116,%.4f,%.4f,%.4f,0;", f->o.x, f->o.y, f->o.z); ne++; continue; }
     for (int k = 0; k < edges; k++) {
       V3 a = f->pts[k], b = f->pts[(k + 1) % f->n];
       ents[ne].type = 110; snprintf(ents[ne].text, 140, "110,%.4f,%.4f,%.4f,%.4f,%.4f,%.4f;", a.x, a.y, a.z, b.x, b.y, b.z); ne++;
     }
   }
-  for (int i = 0; i < ne; i++) {
-    snprintf(buf, sizeof buf, "%8d%8d%8d%8d%8d%8d%8d%8d%8d", ents[i].type, i + 1, 0, 1, 0, 0, 0, 0, 0); igesLine(fp, buf, 'D', ++d);
-    snprintf(buf, sizeof buf, "%8d%8d%8d%8d%8d%8s%8s%8s%8d", ents[i].type, 0, 0, 1, 0, "", "", "", 0); igesLine(fp, buf, 'D', ++d);
+  for (int i = 0, pl = 1; i < ne; i++) {
+    int lines = igesRecord(NULL, ents[i].text, 'P', 0, 2 * i + 1);
+    snprintf(buf, sizeof buf, "%8d%8d%8d%8d%8d%8d%8d%8d%8d", ents[i].type, pl, 0, 1, 0, 0, 0, 0, 0); igesLine(fp, buf, 'D', ++d);
+    snprintf(buf, sizeof buf, "%8d%8d%8d%8d%8d%8s%8s%8s%8d", ents[i].type, 0, 0, lines, 0, "", "", "", 0); igesLine(fp, buf, 'D', ++d);
+    pl += lines;
   }
-  for (int i = 0; i < ne; i++) { snprintf(buf, sizeof buf, "%-64.64s%8d", ents[i].text, 2 * i + 1); igesLine(fp, buf, 'P', ++p); }
-  snprintf(buf, sizeof buf, "S%7dG%7dD%7dP%7d", s, 1, d, p); igesLine(fp, buf, 'T', 1);
-  free(ents); fclose(fp); return 1;
+  for (int i = 0; i < ne; i++) p += igesRecord(fp, ents[i].text, 'P', p + 1, 2 * i + 1);
+  snprintf(buf, sizeof buf, "S%7dG%7dD%7dP%7d", s, gl, d, p); igesLine(fp, buf, 'T', 1);
+  free(ents); free(g); fclose(fp); return 1;
 }

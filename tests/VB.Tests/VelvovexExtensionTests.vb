@@ -97,6 +97,21 @@ Public Class VelvovexExtensionTests
         Assert.True(outcome.rms < 0.000001)
     End Sub
 
+    <Fact>
+    Public Sub BestFit_WeighsEachFeaturesPointsByItsOwnWeight()
+        Dim model = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.GeometryEngine_CreateModel())
+        VelvovexCAD.Model_AddBox(model, New CoOrdinate(0, 0, 0), New CoOrdinate(100, 60, 20))
+        ' Two features on the top face (face 2), one 0.3 above it (weight 3), one 0.1 above it (weight 1), at the
+        ' same places; a third on the front (3) and left (6) faces holds the part in X and Y.
+        Dim top = {New CoOrdinate(20, 20, 0), New CoOrdinate(80, 20, 0), New CoOrdinate(50, 50, 0)}
+        Dim pts = top.Select(Function(p) p + New CoOrdinate(0, 0, 20.3)).Concat(top.Select(Function(p) p + New CoOrdinate(0, 0, 20.1))).
+                  Concat({New CoOrdinate(20, 0, 10), New CoOrdinate(70, 0, 5), New CoOrdinate(0, 30, 10), New CoOrdinate(0, 50, 15)}).ToArray()
+        VelvovexCAD.BestFit_Calculate(model, 0, {1, 1, 2}, {2, 2, 3, 6}, {3, 3, 4}, pts, Nothing, New Double(9) {}, {3.0, 1.0, 1.0}, 30, Nothing)
+        Dim outcome As New VelvovexCAD.BestFitOutcome
+        VelvovexCAD.BestFit_GetOutcome(model, outcome)
+        Assert.Equal(-0.25, outcome.transform(11), 6)    ' down by the weighted mean, (3 x 0.3 + 0.1) / 4
+    End Sub
+
     Private Sub AddFitFeatures()
         ' A feature probed with a 1 mm stylus on the block's top (face 2), front (3) and left (6)
         ' faces, the part lying 0.3, -0.2, 0.1 away from where the model has it.
@@ -172,7 +187,10 @@ Public Class VelvovexExtensionTests
         Assert.True(_cad.CADOutput.SaveAsIGES(igesFile))
         Assert.StartsWith("ISO-10303-21;", File.ReadAllText(stepFile))
         Assert.Contains("SPHERICAL_SURFACE", File.ReadAllText(stepFile))
-        Assert.EndsWith("T      1", File.ReadAllLines(igesFile).Last())
+        Dim iges = File.ReadAllLines(igesFile)
+        Assert.EndsWith(";", String.Concat(iges.Where(Function(l) l(72) = "G"c).Select(Function(l) l.Substring(0, 72))).TrimEnd())    ' the global record whole
+        Assert.Contains(iges, Function(l) l.StartsWith("158,5.0000,0.0000,0.0000,0.0000;"))    ' the sphere with its radius
+        Assert.EndsWith("T      1", iges.Last())
     End Sub
 
     <Fact>
