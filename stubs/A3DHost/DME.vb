@@ -28,8 +28,9 @@ Namespace Global.Velvovex.DME
         Public Sub AppEvent_InsertMoveVia(position As CoOrdinate, head As ProbeHeadAB, wp As Workpiece)
             Record("InsertMoveVia", {position})
         End Sub
-        Public Sub AppEvent_ProbeEvent(wp As Workpiece, probeEvents As Object, dataPoints As Object)
-            Record("ProbeEvent", {probeEvents})
+        ''' <summary>Probe triggers the extension raises: recorded with the stylus centre of each data point.</summary>
+        Public Sub AppEvent_ProbeEvent(wp As Workpiece, probeEvents As Object, dataPoints As List(Of DataPoint))
+            Record("ProbeEvent", dataPoints.Select(Function(p) CObj(p.Coordinate)))
         End Sub
     End Class
 

@@ -352,19 +352,26 @@ Namespace Global.Velvovex.DME
             Public Shared Property Y As Object
             Public Shared Property Z As Object
         End Class
+        ''' <summary>A probe trigger: where the probe was (scales), its approach, stylus and, for a circle touch, the circle.</summary>
         Partial Public Class ProbeEventProperties
-            Public Sub New()
+            Public Enum ProbeEventType
+                Touch
+                TouchCircle
+            End Enum
+            Public Sub New(type As ProbeEventType, position As CoOrdinate, probeName As String, offset As CoOrdinate, stylusRadius As Double, approach As Vector, index As Integer, handle As Integer)
+                ProbeEvent = type : ProbePointScales = position : ApproachVector = approach
             End Sub
-            Public Sub New(a0 As Object, ParamArray a() As Object)
+            Public Sub New(type As ProbeEventType, position As CoOrdinate, probeName As String, offset As CoOrdinate, stylus As Vector, stylusRadius As Double, approach As Vector, planeNormal As Vector, centre As CoOrdinate, handle As Integer)
+                Me.New(type, position, probeName, offset, stylusRadius, approach, 0, handle)
+                StylusVector = stylus : CirclePlaneNormal = planeNormal : CircleCentre = centre
             End Sub
-            Public Property ApproachVector As Object
-            Public Property CircleCentre As Object
-            Public Property CirclePlaneNormal As Object
-            Public Property HeadAB As Object
-            Public Property ProbeEvent As Object
-            Public Shared Property ProbeEventType As Object
-            Public Property ProbePointScales As Object
-            Public Property StylusVector As Object
+            Public ApproachVector As Vector
+            Public CircleCentre As CoOrdinate
+            Public CirclePlaneNormal As Vector
+            Public HeadAB As New ProbeHeadAB(True)
+            Public ProbeEvent As ProbeEventType
+            Public ProbePointScales As CoOrdinate
+            Public StylusVector As Vector
         End Class
     End Class
     Partial Public Class DataPoint
@@ -539,17 +546,20 @@ Namespace Global.Velvovex.GlobalTypes
     Partial Public Class CoordAndVec
     End Class
     Partial Public Class DMEInterface
-        Public Shared Property DMEPacketType As Object
+        Public Enum DMEPacketType
+            UpdatePacket
+        End Enum
         Partial Public Class DMEPacket_Base
-            Public Property PacketType As Object
+            Public PacketType As DMEPacketType
         End Class
+        ''' <summary>The viewer's probe on the model (CAD coordinates): position, approach, mouse buttons (1 = left), surface curvature.</summary>
         Partial Public Class DMEPacket_Update
             Inherits DMEPacket_Base
-            Public Property ApproachVector As Object
-            Public Property Buttons As Object
-            Public Property MaxCurvDir As Object
-            Public Property MaxCurvature As Object
-            Public Property Position As Object
+            Public ApproachVector As Double()
+            Public Buttons As Integer
+            Public MaxCurvDir As Double()
+            Public MaxCurvature As Double
+            Public Position As Double()
         End Class
     End Class
     Partial Public Class DMEMoveParameters
@@ -584,15 +594,17 @@ Namespace Global.Velvovex.GlobalTypes
         Public Property Coordinate As Object
         Public Property StylusRadius As Object
     End Class
+    ''' <summary>A touch on a curved surface (on a circle about centre): stylus centre, approach and the probe's stylus radius.</summary>
     Partial Public Class DataPointProbeCircle
         Inherits DataPoint
-        Public Sub New()
-        End Sub
-        Public Sub New(a0 As Object, ParamArray a() As Object)
+        Public Sub New(position As CoOrdinate, approach As Vector, centre As CoOrdinate, planeNormal As Vector, probe As DataPointProbeCommonData)
+            Coordinate = position : ApproachVector = approach : StylusRadius = probe.StylusRadius
         End Sub
     End Class
     Partial Public Class DataPointProbeCommonData
-        Public Sub New()
+        Public StylusRadius As Double
+        Public Sub New(probe As CMMProbe)
+            StylusRadius = probe.StylusRadius
         End Sub
         Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
@@ -604,11 +616,11 @@ Namespace Global.Velvovex.GlobalTypes
         Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
     End Class
+    ''' <summary>A touch taken on the CAD model: stylus centre, approach and the probe's stylus radius.</summary>
     Partial Public Class DataPointTouchCAD
         Inherits DataPoint
-        Public Sub New()
-        End Sub
-        Public Sub New(a0 As Object, ParamArray a() As Object)
+        Public Sub New(position As CoOrdinate, approach As Vector, probe As DataPointProbeCommonData)
+            Coordinate = position : ApproachVector = approach : StylusRadius = probe.StylusRadius
         End Sub
     End Class
     Partial Public Class DataPointsFitInfo
@@ -1000,8 +1012,12 @@ Namespace Global.Velvovex.GlobalTypes
     Public Enum SoundID
         ItemSelected
     End Enum
+    ''' <summary>The host's sounds; there is no sound device here, so a sound is only traced.</summary>
     Partial Public Class Sounds
-        Public Shared Property Instance As Object
+        Public Shared ReadOnly Property Instance As New Sounds
+        Public Sub PlaySound(id As SoundID)
+            Trace.WriteLine(id.ToString(), "Sounds")
+        End Sub
     End Class
     Partial Public Class SphereVisual
         Inherits Visual
@@ -1305,16 +1321,7 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Function EnableAppEvents(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Function EnableDMEInterface(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function EnablePointSelect(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function EnableShapeHide(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
-        Public Function EnableShapeSelect(ParamArray a() As Object) As Object
             Return Nothing
         End Function
         Public Function EnableZoomBox(ParamArray a() As Object) As Object
@@ -1324,9 +1331,6 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Sub RaiseEvent_FileLoadStateEvent(ByVal loadState As CADTypes.FileLoadState, ByVal percentDone As Integer, ByRef cancel As Boolean)
             RaiseEvent FileLoadStateEvent(loadState, percentDone, cancel)
         End Sub
-        Public Function GetCameraViewMatrix(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Event MouseButtonEvent(ByVal xPos As Integer, ByVal yPos As Integer, ByVal mb As CADTypes.MouseButtonValue, ByVal pressed As Boolean,                                             ByVal modifiers As CADTypes.KeyState, ByVal clickObject As CADTypes.ClickObject, ByRef Handled As Integer)
         Public Sub RaiseEvent_MouseButtonEvent(ByVal xPos As Integer, ByVal yPos As Integer, ByVal mb As CADTypes.MouseButtonValue, ByVal pressed As Boolean,                                             ByVal modifiers As CADTypes.KeyState, ByVal clickObject As CADTypes.ClickObject, ByRef Handled As Integer)
             RaiseEvent MouseButtonEvent(xPos, yPos, mb, pressed, modifiers, clickObject, Handled)
@@ -1348,9 +1352,6 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Function SetCameraProperties(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Function SetStylusProperties(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Function SetStylusTipColour(ParamArray a() As Object) As Object
             Return Nothing
         End Function
@@ -1361,10 +1362,10 @@ Namespace Global.VelvovexCADInterface.CADTypes
     End Class
     Partial Public Class CameraView
     End Class
-    Partial Public Class ClickObject
-        Public Shared Property CADShape As Object
-        Public Shared Property CADUnset As Object
-    End Class
+    Public Enum ClickObject
+        CADUnset
+        CADShape
+    End Enum
     Partial Public Structure Coordinate2D
     End Structure
     Partial Public Structure Coordinate3D
@@ -1427,11 +1428,11 @@ Namespace Global.VelvovexCADInterface.CADTypes
     End Enum
     Partial Public Class KeyState
     End Class
-    Partial Public Class MouseButtonValue
-        Public Shared Property Left As Object
-        Public Shared Property Middle As Object
-        Public Shared Property Right As Object
-    End Class
+    Public Enum MouseButtonValue
+        Left
+        Middle
+        Right
+    End Enum
     Public Enum MouseMode
         NoAction
         None

@@ -225,7 +225,8 @@ Namespace Global.Velvovex.A3DUtilities
 
     ''' <summary>Sets control texts and tooltips from the language file.</summary>
     Partial Public Module ControlText
-        Public Sub SetText(target As Object, text As String)
+        Public Sub SetText(target As Object, text As String, Optional colon As Boolean = False)
+            text &= If(colon, ":", "")
             If TypeOf target Is Control Then
                 DirectCast(target, Control).Text = text
             ElseIf TypeOf target Is ToolStripItem Then

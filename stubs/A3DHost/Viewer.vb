@@ -89,18 +89,22 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public LoadedFile As String
         Public DisplayMode As DisplayMode
         Public VisualisationMode As VisualisationMode
-        Public MouseMode As MouseMode = MouseMode.Rotate
+        Public MouseMode As MouseMode = MouseMode.None
         Public BackgroundColour As Color = Color.White
         Public Transparency As Double
         Public DisplayOptions As DisplayOptions
         Public DisplayColours As DisplayColours
         Public ProbePosition As Coordinate3D
+        Public StylusDiameter As Double
         Public SelectedFaces As Integer() = {}
         Public ClipNormal As Vector3D
         Public ClipDistance As Double
         Public CameraMatrix As Double() = {1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1}
         Public ShapeSelectEnabled As Boolean
         Public PointSelectEnabled As Boolean
+        Public ProbeState As DMEInterfaceState = DMEInterfaceState.Off
+        ''' <summary>The scene view whose interaction handler gets the mouse buttons.</summary>
+        Friend View As IView
         Public ReadOnly ShapeColours As New Dictionary(Of String, Color)
         Public Scale As Double = 1
 
@@ -150,8 +154,10 @@ Namespace Global.VelvovexCADInterface.CADTypes
             End Try
         End Sub
 
+        ''' <summary>Clears the view; the imported model stays shown while the kernel's model 1 holds it (ImportFile and closing the file reset it).</summary>
         Public Sub Clear()
-            Model_Reset(Model)
+            Dim face As Integer
+            If Model_FindClosestFace(Model, New CoOrdinate(0, 0, 0), Double.MaxValue, face) = 0 Then Exit Sub
             Shapes.Clear()
             LoadedFile = Nothing
         End Sub
@@ -172,6 +178,45 @@ Namespace Global.VelvovexCADInterface.CADTypes
             Next
             Return New CoOrdinate(True)
         End Function
+
+        <StructLayout(LayoutKind.Sequential)> Private Structure ClosestPointQuery
+            Public WhatToFind As Integer
+            Public TestPoint, ApproachVector As CoOrdinate
+            Public SearchRadius As Double
+            Public RequiredFields, NumFaceIds As Integer
+            Public FaceIds As IntPtr
+            Public ClosestPoint, SurfaceNormal As CoOrdinate
+            Public ClosestFace As Integer
+            Public MaxCurv As Double
+            Public MaxCurvDir As CoOrdinate
+        End Structure
+        <DllImport(Kernel, CallingConvention:=CallingConvention.Cdecl)> Private Shared Function Model_FindClosestPoint(model As IntPtr, ByRef q As ClosestPointQuery) As Integer
+        End Function
+
+        ''' <summary>
+        ''' A mouse button on the control at pixel (x, y), as the host's viewer handles it: the
+        ''' plug-in's mouse event and the view's interaction handler get it; a left press on the
+        ''' model picks the face under it through the kernel and raises the point, shape and
+        ''' probe events that are enabled.
+        ''' </summary>
+        Friend Sub MouseButton(x As Integer, y As Integer, buttons As MouseButtons, pressed As Boolean)
+            Dim button = If(buttons = MouseButtons.Right, MouseButtonValue.Right, If(buttons = MouseButtons.Middle, MouseButtonValue.Middle, MouseButtonValue.Left))
+            Dim p = MapXYTo3D(New Coordinate2D(x, y))
+            Dim q As New ClosestPointQuery With {.WhatToFind = 1, .TestPoint = CastRay(New CoOrdinate(p.X, p.Y, 0), New Vector(0, 0, -1)), .SearchRadius = 0.01}
+            Dim onModel = q.TestPoint.Valid AndAlso Model_FindClosestPoint(Model, q) <> 0
+            Dim handled As Integer
+            RaiseEvent MouseButtonEvent(x, y, button, pressed, Nothing, If(onModel, ClickObject.CADShape, ClickObject.CADUnset), handled)
+            View?.TheInteractionHandler?.OnEvent(New MouseButtonEvent With {.ButtonPressed = pressed, .X = x, .Y = y})
+            If Not onModel OrElse Not pressed OrElse button <> MouseButtonValue.Left Then Exit Sub
+            Dim c = q.ClosestPoint, n = q.SurfaceNormal, r = StylusDiameter / 2
+            If PointSelectEnabled Then RaiseEvent PickedPointEvent(CSng(c.X), CSng(c.Y), CSng(c.Z), CSng(n.X), CSng(n.Y), CSng(n.Z), CSng(q.MaxCurv), True, q.ClosestFace)
+            If ShapeSelectEnabled Then RaiseEvent PickedShapeEvent(True, New CADShapeDetails With {.Type = If(q.MaxCurv = 0, CADShapeDetails.ShapeType.Plane, CADShapeDetails.ShapeType.Unknown),
+                .FaceId = q.ClosestFace, .Origin = {c.X, c.Y, c.Z}, .PickedPoint = {c.X, c.Y, c.Z}, .Normal = {n.X, n.Y, n.Z}, .MaxCurv = q.MaxCurv})
+            If ProbeState <> DMEInterfaceState.On_Active Then Exit Sub
+            ProbePosition = New Coordinate3D(c.X + n.X * r, c.Y + n.Y * r, c.Z + n.Z * r)    ' the stylus ball touching the surface
+            RaiseEvent DMEInterfaceEvent(New DMEInterface.DMEPacket_Update With {.PacketType = DMEInterface.DMEPacketType.UpdatePacket, .Position = {ProbePosition.X, ProbePosition.Y, ProbePosition.Z},
+                .ApproachVector = {-n.X, -n.Y, -n.Z}, .Buttons = 1, .MaxCurvature = q.MaxCurv, .MaxCurvDir = {q.MaxCurvDir.X, q.MaxCurvDir.Y, q.MaxCurvDir.Z}})
+        End Sub
 
         ''' <summary>The axis-aligned extent of the loaded primitives (zero when empty).</summary>
         Public Sub GetModelVolume(ByRef xMin As Double, ByRef yMin As Double, ByRef zMin As Double, ByRef xMax As Double, ByRef yMax As Double, ByRef zMax As Double)
@@ -199,13 +244,21 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Function GetModelScale() As Double
             Return Scale
         End Function
-        ''' <summary>Screen position of a model point in the plain top view (X right, Y up), pixels = mm * scale.</summary>
+        ''' <summary>The top view the control draws: pixels per mm, then the pixel where model X = Y = 0 falls (the model fitted to 80 % of the control).</summary>
+        Friend Function TopView() As Double()
+            Dim xMin, yMin, zMin, xMax, yMax, zMax As Double
+            GetModelVolume(xMin, yMin, zMin, xMax, yMax, zMax)
+            Dim s = 0.8 * Math.Min(Surface.Width / Math.Max(xMax - xMin, 1), Surface.Height / Math.Max(yMax - yMin, 1))
+            Return {s, (Surface.Width - (xMax - xMin) * s) / 2 - xMin * s, (Surface.Height + (yMax - yMin) * s) / 2 + yMin * s}
+        End Function
+        ''' <summary>Pixel position on the control of a model point in the plain top view (X right, Y up).</summary>
         Public Function Map3DToXY(c As Coordinate3D) As Coordinate2D
-            Return New Coordinate2D(c.X * Scale, -c.Y * Scale)
+            Dim v = TopView()
+            Return New Coordinate2D(v(1) + c.X * v(0), v(2) - c.Y * v(0))
         End Function
         Public Function MapXYTo3D(p As Object) As Coordinate3D
-            Dim x As Double = CDbl(p.X), y As Double = CDbl(p.Y)
-            Return New Coordinate3D(x / Scale, -y / Scale, 0)
+            Dim v = TopView()
+            Return New Coordinate3D((CDbl(p.X) - v(1)) / v(0), (v(2) - CDbl(p.Y)) / v(0), 0)
         End Function
         Public Sub GetRotationCubeOriginAndSizeInPixels(ByRef originX As Integer, ByRef originY As Integer, ByRef size As Integer)
             originX = 0 : originY = 0 : size = 0
@@ -247,8 +300,22 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public Sub RemoveShape(layer As Object, shapeId As Integer)
             ShapeColours.Remove($"{CInt(layer)}/{shapeId}")
         End Sub
+        Public Sub EnableShapeSelect(state As Boolean)
+            ShapeSelectEnabled = state
+        End Sub
+        Public Sub EnablePointSelect(state As Boolean)
+            PointSelectEnabled = state
+        End Sub
+        ''' <summary>Shows the probe active, inactive or not at all (inputSource False), or says what moves it (True).</summary>
+        Public Sub EnableDMEInterface(state As DMEInterfaceState, inputSource As Boolean)
+            If Not inputSource Then ProbeState = state
+        End Sub
         Public Sub SelectFaces(selected As Boolean, faces As Integer())
             SelectedFaces = If(selected AndAlso faces IsNot Nothing, faces, New Integer() {})
+        End Sub
+        ''' <summary>The probe the viewer draws: its stylus size and directions.</summary>
+        Public Sub SetStylusProperties(diameter As Double, length As Double, tipSize As Double, direction As Vector3D, secondary As Vector3D)
+            StylusDiameter = diameter
         End Sub
         Public Sub MoveProbe(c As Coordinate3D)
             ProbePosition = c
@@ -262,6 +329,14 @@ Namespace Global.VelvovexCADInterface.CADTypes
             If view Is Nothing Then Exit Sub
             view.ViewMatrix = CType(CameraMatrix.Clone(), Double())
             view.Valid = True
+        End Sub
+        ''' <summary>The camera's rotation, by rows.</summary>
+        Public Sub GetCameraViewMatrix(rotation As Double(,))
+            For r As Integer = 0 To 2
+                For c As Integer = 0 To 2
+                    rotation(r, c) = CameraMatrix(r * 4 + c)
+                Next
+            Next
         End Sub
         Public Sub SetCameraView(view As CameraView)
             If view IsNot Nothing AndAlso view.Valid AndAlso view.ViewMatrix IsNot Nothing Then CameraMatrix = CType(view.ViewMatrix.Clone(), Double())
@@ -317,11 +392,8 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             If _viewer Is Nothing OrElse _viewer.Shapes.Count = 0 Then Exit Sub
-            Dim xMin, yMin, zMin, xMax, yMax, zMax As Double
-            _viewer.GetModelVolume(xMin, yMin, zMin, xMax, yMax, zMax)
-            Dim s = 0.8 * Math.Min(Width / Math.Max(xMax - xMin, 1), Height / Math.Max(yMax - yMin, 1))
-            Dim ox = (Width - (xMax - xMin) * s) / 2 - xMin * s, oy = (Height + (yMax - yMin) * s) / 2 + yMin * s
-            Dim P = Function(x As Double, y As Double) New PointF(CSng(ox + x * s), CSng(oy - y * s))
+            Dim v = _viewer.TopView(), s = v(0)
+            Dim P = Function(x As Double, y As Double) New PointF(CSng(v(1) + x * s), CSng(v(2) - y * s))
             For Each sh In _viewer.Shapes
                 Select Case CInt(sh(0))
                     Case 0
@@ -335,6 +407,14 @@ Namespace Global.VelvovexCADInterface.CADTypes
                         If pts.Length > 1 Then e.Graphics.DrawPolygon(Pens.SteelBlue, pts)
                 End Select
             Next
+        End Sub
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            _viewer.MouseButton(e.X, e.Y, e.Button, True)
+        End Sub
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            _viewer.MouseButton(e.X, e.Y, e.Button, False)
         End Sub
     End Class
 

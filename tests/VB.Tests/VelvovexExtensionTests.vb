@@ -32,23 +32,53 @@ Public Class VelvovexExtensionTests
         Return Path.Combine(d.FullName, "022_VelvovexExtension", "example", "part.cad")
     End Function
 
-    ''' <summary>Loads the test part as the host does when an inspection names it; waits for the import.</summary>
-    Private Sub LoadPart()
+    ''' <summary>
+    ''' Loads the test part (or a file) as the host does when an inspection names it; waits until
+    ''' the import has ended and its progress window is gone. Returns the messages shown.
+    ''' </summary>
+    Private Function LoadPart(Optional file As String = Nothing) As List(Of String)
         Dim data = DirectCast(_cad.GetInspectionProperties(), CADData)
-        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = PartFile()
-        Ui.Dialogs(Sub()
-                       _cad.SetInspectionProperties(_app.Insp, data)
-                       Dim sw = Stopwatch.StartNew()
-                       While Not _cad.ModelLoaded OrElse _cad.CADViewer.LoadedFile Is Nothing
-                           Application.DoEvents()
-                           If sw.ElapsedMilliseconds > 10000 Then Exit While
-                       End While
-                   End Sub)
+        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = If(file, PartFile())
+        Dim before = _cad.Model
+        Return Ui.Dialogs(Sub()
+                              _cad.SetInspectionProperties(_app.Insp, data)
+                              Dim sw = Stopwatch.StartNew()
+                              While (Application.OpenForms.OfType(Of fmCADImport)().Any() OrElse (_cad.Model Is before AndAlso _cad.CurrentFilename <> "")) AndAlso sw.ElapsedMilliseconds < 10000
+                                  Application.DoEvents()
+                              End While
+                          End Sub, Sub(f) If Not TypeOf f Is fmCADImport Then f.Close())
+    End Function
+
+    ''' <summary>The host window shown as a user sees it, the host licensed for CAD programming first when asked.</summary>
+    Private Sub ShowHost(Optional programmingLicence As Boolean = False)
+        _app.GlobalState.CADProgrammingLicenced = programmingLicence
+        _main.ClientSize = New Drawing.Size(1000, 700)
+        _main.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A mouse click in the CAD view where it draws the model point (x, y).</summary>
+    Private Sub ClickView(x As Double, y As Double)
+        Dim p = _cad.CADViewer.Map3DToXY(New VelvovexCADInterface.CADTypes.Coordinate3D(x, y, 0))
+        For Each handler In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_cad.CADViewerControl, {New MouseEventArgs(MouseButtons.Left, 1, CInt(p.X), CInt(p.Y), 0)})
+        Next
+    End Sub
+
+    ''' <summary>Pumps the window messages (the extension's update timer) for a while.</summary>
+    Private Shared Sub Pump(milliseconds As Integer)
+        Dim sw = Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < milliseconds
+            Application.DoEvents()
+        End While
     End Sub
 
     <Fact>
-    Public Sub LoadModel_FillsKernelModelAndRecordsRevision()
+    Public Sub LoadModel_FillsKernelModelThatARedrawKeeps()
+        ShowHost()
         LoadPart()
+        _cad.CADControl.tbRefreshCADOutput.PerformClick()
+        Pump(500)
         Assert.Equal(3, _cad.CADViewer.Shapes.Count)
         Assert.True(_cad.ModelLoaded)
         Dim q As New VelvovexCAD.ClosestPointQuery With {.testPoint = New CoOrdinate(10, 10, 25), .whatToFind = VelvovexCAD.EntityType.Face}
@@ -203,14 +233,14 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub MouseProbing_PicksPointOnModel()
+    Public Sub MouseProbing_ClickOnTheModelSendsTheStylusCentreToTheHost()
+        ShowHost(programmingLicence:=True)
         LoadPart()
-        Dim pick As New PickPointInteraction(_cad.View, Nothing)
-        Dim picked As CoordAndVec = Nothing
-        AddHandler pick.PointPicked, Sub(p) picked = p
-        pick.OnEvent(New MouseButtonEvent With {.ButtonPressed = True, .X = 10, .Y = -10})   ' model (10, 10) in the top view
-        Assert.Equal(20.0, picked.Coordinate.Z, 1)
-        Assert.Equal(1.0, picked.Vector.k, 6)
+        _cad.WorkpieceTypeProperties.TransformCADToMachineSet = True
+        _cad.CADControl.tbEnableProbe.PerformClick()
+        ClickView(10, 10)
+        ' The 2 mm ball on the block's top (z = 20), approaching downwards.
+        Assert.Matches("^ProbeEvent 10\.\d+, 10\.\d+, 21\.0000$|^ProbeEvent 9\.\d+, 9\.\d+, 21\.0000$", _app.DME.Commands.Single())
     End Sub
 
     <Fact>
@@ -243,13 +273,30 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub XYAlign_FromThreePointsSetsCadToMachineTransform()
+    Public Sub XYAlign_ThreePointsClickedInTheViewSetTheTransform()
+        ShowHost()
         LoadPart()
-        ' Machine X runs along the part's Y axis: the part lies turned 90 degrees on the table.
-        Dim manager = DirectCast(_cad, ICADManager)
-        Assert.True(manager.SetCadTransformFromPlanePoints(New CoOrdinate(0, 0, 0), New CoOrdinate(0, 10, 0), New CoOrdinate(-10, 0, 0)))
+        _cad.CADControl.tbXYAlign.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmAlignCADToMachine)().Single()
+        ' Origin, X along the part's Y edge, Y back along its X edge: the part lies turned 90 degrees on the table.
+        ClickView(90, 5) : ClickView(90, 55) : ClickView(10, 5)
+        Assert.True(form.tbOK.Visible)
         Assert.True(_cad.WorkpieceTypeProperties.TransformCADToMachineSet)
-        Assert.Equal(New CoOrdinate(5, 0, 0).ToString(), _cad.MachineToCad(New CoOrdinate(0, 5, 0)).ToString())
+        Assert.Equal(1.0, _cad.MachineToCad(New Vector(0, 1, 0)).i, 3)
+        form.tbOK.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub XYAlign_CameraViewTakesTheViewsRotation()
+        LoadPart()
+        _cad.CADViewer.CameraMatrix = {0, 1, 0, 0, -1, 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1}    ' the view turned 90 degrees about Z
+        _cad.CADControl.tbXYAlign.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmAlignCADToMachine)().Single()
+        form.tbSetComponentOrientation.PerformClick()
+        form.tbSetComponentOrientation.PerformClick()
+        Assert.True(form.tbOK.Visible)
+        Assert.Equal({0.0, 1, 0, -1, 0, 0, 0, 0, 1}, _cad.WorkpieceTypeProperties.TransformCADToMachine.RotationMatrix.Cast(Of Double)())
+        form.tbOK.PerformClick()
     End Sub
 
     <Fact>
@@ -300,18 +347,19 @@ Public Class VelvovexExtensionTests
         Assert.DoesNotContain(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
     End Sub
 
-    ''' <summary>Opens a plane form from its button, picks the block's top face (z = 20) and sets the offset.</summary>
-    Private Shared Function PickTopPlane(button As ToolStripItem, offset As Decimal) As ucModelPlane
+    ''' <summary>Opens a plane form from its button, clicks the block's top face (z = 20) in the view and sets the offset.</summary>
+    Private Function PickTopPlane(button As ToolStripItem, offset As Decimal) As ucModelPlane
         Assert.Empty(Ui.Dialogs(Sub() button.PerformClick()))
         Dim plane = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) f.Controls.OfType(Of ucModelPlane)()).Single()
         plane.tbSetPlane.PerformClick()
-        plane.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
+        ClickView(50, 45)
         plane.udOffset.Value = offset
         Return plane
     End Function
 
     <Fact>
     Public Sub ClipPlane_PickedFaceAndOffsetClipTheViewer()
+        ShowHost(programmingLicence:=True)
         LoadPart()
         Dim plane = PickTopPlane(_cad.CADControl.tbClipPlane, 5)
         Assert.Equal(-1.0, _cad.CADViewer.ClipNormal.k, 6)
@@ -322,6 +370,7 @@ Public Class VelvovexExtensionTests
 
     <Fact>
     Public Sub MeasurePlane_PickedFaceGivesPlaneAndPenetrationDepth()
+        ShowHost(programmingLicence:=True)
         LoadPart()
         Dim plane = PickTopPlane(_cad.CADControl.tbMeasurePlane, 3)
         Assert.Equal(3.0, _cad.CADControl.GetPenetrationDepth(), 6)
