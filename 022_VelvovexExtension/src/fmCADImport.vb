@@ -24,4 +24,9 @@ Friend Class fmCADImport
         _ucCADImport.Initialise(filename, CADImport)
     End Sub
 
+    ''' <summary>A closed window stops following the import, so later imports' progress does not reach it.</summary>
+    Private Sub fmCADImport_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        _ucCADImport.Initialise(Nothing, Nothing)
+    End Sub
+
 End Class

@@ -88,6 +88,24 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub SecondImport_EndsAndAfterCloseABadFileBringsItsMessage()
+        ShowHost()
+        LoadPart()
+        _cad.SetInspectionProperties(_app.Insp, _cad.GetInspectionProperties())    ' the inspection opened again: its model is loaded already
+        Assert.Empty(Application.OpenForms.OfType(Of fmCADImport)())
+        Dim second = Path.GetTempFileName()
+        File.Copy(PartFile(), second, True)
+        LoadPart(second)
+        Assert.Empty(Application.OpenForms.OfType(Of fmCADImport)())    ' its progress window closed when done
+        Assert.Equal(second, _cad.CADViewer.LoadedFile)
+        Ui.Dialogs(Sub() _cad.CADControl.tbCloseFile.PerformClick())
+        Dim bad = Path.GetTempFileName()
+        File.WriteAllText(bad, "torus 0 0 0 5 1")
+        Assert.Contains(LoadPart(bad), Function(t) t.Contains(MyLanguageFile.MsgString(LS.liModelFailedToBeImported)))
+        Assert.Empty(_cad.CADViewer.Shapes)
+    End Sub
+
+    <Fact>
     Public Sub CloseModel_ClearsViewerAndRecordsRevision()
         LoadPart()
         Ui.Dialogs(Sub() _cad.CADControl.tbCloseFile.PerformClick())
