@@ -170,6 +170,28 @@ Namespace Global.Velvovex.A3DCore
         End Function
     End Class
 
+    ''' <summary>The main window's display layer a feature is drawn on.</summary>
+    Public Class FeatureLayer
+        Public Visible As Boolean = True
+    End Class
+
+    Partial Public Class Feature
+        Public DisplayLayer As FeatureLayer
+        ''' <summary>
+        ''' Points taken for the feature on a workpiece: kept; a point feature's actual (and the
+        ''' nominal of one that has none) is the touched point, the stylus centre moved on along
+        ''' the approach by the stylus radius.
+        ''' </summary>
+        Public Sub PointsTaken(wp As Workpiece, points As List(Of DataPoint))
+            DataPointsActual(wp).AddRange(points)
+            If Type <> FeatureType.Point Then Exit Sub
+            Dim p = points.Last()
+            Dim d As New PointDefinition With {.Valid = True, .Point = p.Coordinate + p.ApproachVector * p.StylusRadius}
+            SetActual(wp, d)
+            If Not Template.Valid Then Template = d
+        End Sub
+    End Class
+
     ''' <summary>The geometry of a feature (nominal or measured).</summary>
     Partial Public Class FeatureDefinition
         Public Valid As Boolean

@@ -16,8 +16,13 @@ Namespace Global.Velvovex.DME
         Private Sub Record(name As String, args As IEnumerable(Of Object))
             Commands.Add(String.Join(" ", {name}.Concat(args.Select(Function(a) If(a Is Nothing, "-", a.ToString())))))
         End Sub
-        Public Sub AppInvoke_AppCommand(command As String, ParamArray args() As Object)
-            Record(command, args)
+        ''' <summary>A command to the host; "CreateFeature" adds a feature of the named type to the current workpiece type and hands it back.</summary>
+        Public Sub AppInvoke_AppCommand(command As String, arg As Object, Optional ByRef result As Object = Nothing)
+            Record(command, {arg})
+            If command <> "CreateFeature" Then Exit Sub
+            Dim features = Velvovex3D.GlobalVariables.A3D.CurrentWP.Type.Features
+            result = New Feature With {.Type = CType([Enum].Parse(GetType(FeatureType), CStr(arg)), FeatureType), .Index = features.Count, .DisplayLayer = New FeatureLayer}
+            features.Add(DirectCast(result, Feature))
         End Sub
         Public Sub AppEvent_AppCommand(command As String, args As Object)
             Record(command, If(TypeOf args Is IEnumerable(Of Object), DirectCast(args, IEnumerable(Of Object)), {args}))

@@ -143,15 +143,11 @@ Namespace Global.Velvovex.A3DCore
         End Sub
         Public Property Constructed As Object
         Public Property DisplayColour As Object
-        Public Property DisplayLayer As Object
         Public Property DisplayState As Object
         Public Shared Property DisplayStates As Object
         Public Property FeatureName As Object
         Public Property GetPredictedContactsFromMoves As Object
         Public Property HasDisplayState As Object
-        Public Function PointsTaken(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
         Public Property ProgramDetails As Object
         Public Function RemovePoint(ParamArray a() As Object) As Object
             Return Nothing

@@ -189,6 +189,23 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub ImportPoints_CreatesPointFeaturesThatCadOutputWrites()
+        LoadPart()
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"10 10 20 ""P1"""})
+        Dim form As New fmPointsImport(_cad, file)
+        ' The points as Browse reads them from the file.
+        Dim points = GetType(fmPointsImport).GetMethod("GetImportedPointsFromfile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {file})
+        GetType(fmPointsImport).GetField("_importedPoints", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, points)
+        form.tbOK.PerformClick()
+        Assert.Equal("P1", _app.CurrentWP.Type.Features.Single().FeatureName)
+        Dim stepFile = Path.GetTempFileName()
+        Assert.True(_cad.CADOutput.ClearAndAddAllFeatures(_app.CurrentWP.Type.Features, Drawing.Color.Transparent, New A3DError))
+        Assert.True(_cad.CADOutput.SaveAsSTEP(stepFile))
+        Assert.Contains("CARTESIAN_POINT('',(10.000000,10.000000,20.000000))", IO.File.ReadAllText(stepFile))
+    End Sub
+
+    <Fact>
     Public Sub ImportPoints_StopsAtBadLine()
         LoadPart()
         Dim file = Path.GetTempFileName()
