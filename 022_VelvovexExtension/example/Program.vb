@@ -70,6 +70,8 @@ Public Module Program
             setupMenu.DropDownItems.Add(New ToolStripMenuItem(entry.Key, Nothing, Sub() ShowSetupPage(entry)) With {.Name = "mi" & entry.Key})
         Next
         menu.Items.Add(setupMenu)
+        ' The extension's Settings buttons ask for the host's settings dialog at one of its pages.
+        AddHandler app.EventManager.ShowSettingsDialog, Sub(key, modal) ShowSetupPage(setupPages.Entries.Single(Function(p) p.Key = key))
         Dim reportsMenu As New ToolStripMenuItem("Reports") With {.Name = "miReports", .Enabled = reports.Count > 0}
         menu.Items.Add(reportsMenu)
         For Each d In dockables
@@ -97,15 +99,18 @@ Public Module Program
         Return cad
     End Function
 
-    ''' <summary>The host's setup dialog for one page: OK validates and applies the page, then saves the settings.</summary>
+    ''' <summary>The host's setup dialog for one page: OK validates and applies the page, then saves the settings; Cancel drops the changes.</summary>
     Function ShowSetupPage(entry As SetupInfoList(Of ucSetupControlBase).Entry) As DialogResult
         Dim page = DirectCast(Activator.CreateInstance(entry.ControlType), Velvovex.A3DCommonUI.ucSetupControl)
         page.Initialise(entry.UserData)
         Using dlg As New Form With {.Text = entry.Text, .Size = New Size(page.Width + 40, page.Height + 90)}
             Dim ok As New Button With {.Text = "OK", .Name = "bnOK", .Dock = DockStyle.Bottom}
+            Dim cancel As New Button With {.Text = "Cancel", .Name = "bnCancel", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.Cancel}
             page.Dock = DockStyle.Fill
             dlg.Controls.Add(page)
             dlg.Controls.Add(ok)
+            dlg.Controls.Add(cancel)
+            AddHandler cancel.Click, Sub() page.CancelChanges()
             AddHandler ok.Click, Sub()
                                      If page.ApplyChanges() Then
                                          Velvovex.A3DUtilities.ApplicationSettingsManager.SaveAll()

@@ -1172,9 +1172,11 @@ Namespace Global.Velvovex3D
         Public Function RaiseEvent_ResizeAndRedraw(ParamArray a() As Object) As Object
             Return Nothing
         End Function
-        Public Function RaiseEvent_ShowSettingsDialog(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
+        ''' <summary>An extension asks the host to show its settings dialog at one of the setup pages.</summary>
+        Public Event ShowSettingsDialog(pageKey As String, modal As Boolean)
+        Public Sub RaiseEvent_ShowSettingsDialog(pageKey As String, modal As Boolean)
+            RaiseEvent ShowSettingsDialog(pageKey, modal)
+        End Sub
         Public Event ReferenceFeaturesChanged(wpt As WorkpieceType, theFeature As Feature)
         Public Sub RaiseEvent_ReferenceFeaturesChanged(wpt As WorkpieceType, theFeature As Feature)
             RaiseEvent ReferenceFeaturesChanged(wpt, theFeature)

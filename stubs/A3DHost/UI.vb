@@ -271,6 +271,7 @@ Namespace Global.Velvovex.A3DCommonUI
         ''' <summary>What the host's OK button does: validate, then apply. True when applied.</summary>
         Public Function ApplyChanges() As Boolean
             Dim inError As Boolean, disableClose As Boolean
+            ResetControlsInError()
             DoValidateData(inError)
             If inError Then Return False
             DoApplyChanges(inError, disableClose)

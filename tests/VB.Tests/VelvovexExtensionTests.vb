@@ -233,12 +233,22 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub SetupPages_ApplyAndSaveCADSettings()
-        For Each page As Velvovex.A3DCommonUI.ucSetupControl In {New ucSetup_CADDisplayOptions, New ucSetup_CADColours, New ucSetup_CADOptions, New ucSetup_CADTechOptions, New ucSetup_CADDiagnostics}
-            page.Initialise(_cad)
-            Assert.True(page.ApplyChanges(), page.Name)
-        Next
-        ApplicationSettingsManager.SaveAll()
+    Public Sub Settings_HostDialogRefusesABadEntryThenTakesTheCorrectedOne()
+        Dim refused, accepted As Boolean
+        Ui.Dialogs(Sub() _cad.CADControl.tbSettings.PerformClick(),
+                   Sub(f)
+                       Dim size = Ui.Find(Of TextBox)(f, "txAxisCrossSize")
+                       size.Text = "x"
+                       Ui.Find(Of Button)(f, "bnOK").PerformClick()
+                       refused = f.DialogResult <> DialogResult.OK AndAlso Ui.Find(Of Label)(f, "llAxisCrossSize").ForeColor = Drawing.Color.Red
+                       size.Text = "30"
+                       Ui.Find(Of Button)(f, "bnOK").PerformClick()
+                       accepted = f.DialogResult = DialogResult.OK
+                       If Not accepted Then f.Close()
+                   End Sub)
+        Assert.True(refused)
+        Assert.True(accepted)
+        Assert.Equal(30.0F, CADProgramSettings.AppSettings.SetUp.DisplayOptions.AxisCrossSize)
         Assert.True(File.Exists(Path.Combine(SystemInfo.ApplicationDataPath(), "AppSettings", "CAD_Settings.xml")))
     End Sub
 
