@@ -87,7 +87,7 @@ Public Module Program
                 d.DockMe(New ContextMenuStrip With {.Name = "cmDROView"})
                 d.Dock = DockStyle.Fill
                 main.Controls.Add(d)
-                d.SendToBack()
+                d.BringToFront()    ' docked last, so it fills what the menu and toolbars leave
             End Sub
         For Each addin In addins
             Dim bar = TryCast(addin.Toolbar, ToolStrip)

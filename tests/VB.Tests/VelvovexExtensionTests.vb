@@ -479,6 +479,7 @@ Public Class VelvovexExtensionTests
         Ui.Dialogs(Sub() uc.tbDock.PerformClick())
         Assert.True(uc.IsDocked)
         Assert.Same(_main, uc.Parent)
+        Assert.Equal(_main.Controls.OfType(Of ToolStrip)().Max(Function(t) t.Bottom), uc.Top)    ' below the host's menu and toolbars
         Ui.Dialogs(Sub() uc.tbDock.PerformClick())
         Assert.False(uc.IsDocked)
         Assert.IsType(Of fmCAD)(uc.Parent)
