@@ -21,4 +21,7 @@ Public Enum CADCompareMarkupStyle As Integer
     <LRDescriptionAttribute(5357)> PointsOnly = 2
     <LRDescriptionAttribute(5358)> LabelsOnly = 3
     <LRDescriptionAttribute(5359)> WhiskersOnly = 4
+    ' The names some callers use.
+    Points = PointsOnly
+    PointsAndLabels = Labels
 End Enum

@@ -113,6 +113,12 @@ Public Class CADFeatureData
     End Set
   End Property
   Private _feature As Feature
+  ''' <summary>The feature, by the name some callers use.</summary>
+  Friend ReadOnly Property FeatureReference As Feature
+    Get
+      Return _feature
+    End Get
+  End Property
 
   Friend ReadOnly Property InfoPanelVisible As Boolean
     Get

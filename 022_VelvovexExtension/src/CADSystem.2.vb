@@ -482,7 +482,7 @@ Partial Public Class CADSystem
     ' pair is created and stored, so the result is Nothing only when the feature is Nothing, and
     ' each pair has at most one entry.
     Dim fd As CADFeatureData = _wptProperties.FeaturesData.Find(
-      Function(feature) feature.Feature Is selectedFeature AndAlso feature.DataSetID = selectedDatasetId
+      Function(feature) feature.FeatureReference Is selectedFeature AndAlso feature.DataSetID = selectedDatasetId
       )
     If fd Is Nothing Then
       fd = New CADFeatureData(selectedFeature, selectedDatasetId)
@@ -522,7 +522,7 @@ Partial Public Class CADSystem
     Try
       ' Find matches on the feature alone, so only the first entry for that feature is removed.
       ' Entries for its other datasets stay in the list.
-      Dim fd As CADFeatureData = _wptProperties.FeaturesData.Find(Function(feature) feature.Feature Is selectedFeature)
+      Dim fd As CADFeatureData = _wptProperties.FeaturesData.Find(Function(feature) feature.FeatureReference Is selectedFeature)
       If Not fd Is Nothing Then
         _wptProperties.FeaturesData.Remove(fd)
       End If
@@ -536,7 +536,7 @@ Partial Public Class CADSystem
     Try
       ' Removes every entry for this feature and dataset pair. Having none to remove is not an
       ' error.
-      _wptProperties.FeaturesData.RemoveAll(Function(f) f.Feature Is feature AndAlso dataSetID = f.DataSetID)
+      _wptProperties.FeaturesData.RemoveAll(Function(f) f.FeatureReference Is feature AndAlso dataSetID = f.DataSetID)
     Catch ex As Exception
       ' Probably not found - not critical, just means its not in the list anyway, so we could
       ' trace but ohterwise ignore this.

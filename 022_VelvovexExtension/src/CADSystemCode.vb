@@ -86,6 +86,7 @@ Partial Class CADSystem
     Hide
     ShowInactive
     ShowActive
+    Disabled = ShowInactive   ' the name some callers use
   End Enum
 
 

@@ -394,7 +394,7 @@ Partial Friend Class ucCAD
         Dim setting As Boolean = CADProgramSettings.UserPreferences.DisplayWhiskers
 
         ' The user preference picks whisker or point markup.
-        SetMarkupStyle(If(setting, CADCompareMarkupStyle.Whiskers, CADCompareMarkupStyle.PointsOnly))
+        SetMarkupStyle(If(setting, CADCompareMarkupStyle.Whiskers, CADCompareMarkupStyle.Points))
 
         ControlText.Tooltip(tbCADOutput, MsgID.miCADOutput)
 

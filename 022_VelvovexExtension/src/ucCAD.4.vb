@@ -301,7 +301,7 @@ Partial Friend Class ucCAD
             If _CADSystem.WPTPointsFitDone Then
                 ' Re-applies the probe state from the current button so the display is refreshed
                 ' with the new fit.
-                SetProbeState(If(tbEnableProbe.Checked, CADSystem.ProbeStates.ShowActive, CADSystem.ProbeStates.ShowInactive))
+                SetProbeState(If(tbEnableProbe.Checked, CADSystem.ProbeStates.ShowActive, CADSystem.ProbeStates.Disabled))
 
                 If _CADSystem.UsesAlignment Then
                     tbBestFit.Image = CustomisableResources.BestFitDone32x32

@@ -127,7 +127,7 @@ Partial Friend Class ucCAD
                 End Using
             End If
 
-            If _compareParameters.MarkupStyle = CADCompareMarkupStyle.Labels OrElse _compareParameters.MarkupStyle = CADCompareMarkupStyle.LabelsOnly Then
+            If _compareParameters.MarkupStyle = CADCompareMarkupStyle.PointsAndLabels OrElse _compareParameters.MarkupStyle = CADCompareMarkupStyle.LabelsOnly Then
                 'Add the labels to the image
                 _compareMarkup.GetLabelledImage(LabelsImageLocation, bmp, AppSettings.SetUp.MarkupLineWidth)
             End If
