@@ -32,29 +32,77 @@ Public Class VelvovexExtensionTests
         Return Path.Combine(d.FullName, "022_VelvovexExtension", "example", "part.cad")
     End Function
 
-    ''' <summary>Loads the test part as the host does when an inspection names it; waits for the import.</summary>
-    Private Sub LoadPart()
+    ''' <summary>
+    ''' Loads the test part (or a file) as the host does when an inspection names it; waits until
+    ''' the import has ended and its progress window is gone. Returns the messages shown.
+    ''' </summary>
+    Private Function LoadPart(Optional file As String = Nothing) As List(Of String)
         Dim data = DirectCast(_cad.GetInspectionProperties(), CADData)
-        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = PartFile()
-        Ui.Dialogs(Sub()
-                       _cad.SetInspectionProperties(_app.Insp, data)
-                       Dim sw = Stopwatch.StartNew()
-                       While Not _cad.ModelLoaded OrElse _cad.CADViewer.LoadedFile Is Nothing
-                           Application.DoEvents()
-                           If sw.ElapsedMilliseconds > 10000 Then Exit While
-                       End While
-                   End Sub)
+        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = If(file, PartFile())
+        Dim before = _cad.Model
+        Return Ui.Dialogs(Sub()
+                              _cad.SetInspectionProperties(_app.Insp, data)
+                              Dim sw = Stopwatch.StartNew()
+                              While (Application.OpenForms.OfType(Of fmCADImport)().Any() OrElse (_cad.Model Is before AndAlso _cad.CurrentFilename <> "")) AndAlso sw.ElapsedMilliseconds < 10000
+                                  Application.DoEvents()
+                              End While
+                          End Sub, Sub(f) If Not TypeOf f Is fmCADImport Then f.Close())
+    End Function
+
+    ''' <summary>The host window shown as a user sees it, the host licensed for CAD programming first when asked.</summary>
+    Private Sub ShowHost(Optional programmingLicence As Boolean = False)
+        _app.GlobalState.CADProgrammingLicenced = programmingLicence
+        _main.ClientSize = New Drawing.Size(1000, 700)
+        _main.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A mouse click in the CAD view where it draws the model point (x, y).</summary>
+    Private Sub ClickView(x As Double, y As Double)
+        Dim p = _cad.CADViewer.Map3DToXY(New VelvovexCADInterface.CADTypes.Coordinate3D(x, y, 0))
+        For Each handler In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_cad.CADViewerControl, {New MouseEventArgs(MouseButtons.Left, 1, CInt(p.X), CInt(p.Y), 0)})
+        Next
+    End Sub
+
+    ''' <summary>Pumps the window messages (the extension's update timer) for a while.</summary>
+    Private Shared Sub Pump(milliseconds As Integer)
+        Dim sw = Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < milliseconds
+            Application.DoEvents()
+        End While
     End Sub
 
     <Fact>
-    Public Sub LoadModel_FillsKernelModelAndRecordsRevision()
+    Public Sub LoadModel_FillsKernelModelThatARedrawKeeps()
+        ShowHost()
         LoadPart()
+        _cad.CADControl.tbRefreshCADOutput.PerformClick()
+        Pump(500)
         Assert.Equal(3, _cad.CADViewer.Shapes.Count)
         Assert.True(_cad.ModelLoaded)
         Dim q As New VelvovexCAD.ClosestPointQuery With {.testPoint = New CoOrdinate(10, 10, 25), .whatToFind = VelvovexCAD.EntityType.Face}
         Assert.Equal(VelvovexCAD.EntityType.Face, VelvovexCAD.Model_FindClosestPoint(VelvovexCAD.GeometryEngine_GetModel(1), q))
         Assert.Equal(20.0, q.closestPoint.Z, 6)
         Assert.Equal(1.0, q.surfaceNormal.Z, 6)
+    End Sub
+
+    <Fact>
+    Public Sub SecondImport_EndsAndAfterCloseABadFileBringsItsMessage()
+        ShowHost()
+        LoadPart()
+        _cad.SetInspectionProperties(_app.Insp, _cad.GetInspectionProperties())    ' the inspection opened again: its model is loaded already
+        Assert.Empty(Application.OpenForms.OfType(Of fmCADImport)())
+        Dim second = Path.GetTempFileName()
+        File.Copy(PartFile(), second, True)
+        LoadPart(second)
+        Assert.Empty(Application.OpenForms.OfType(Of fmCADImport)())    ' its progress window closed when done
+        Assert.Equal(second, _cad.CADViewer.LoadedFile)
+        Ui.Dialogs(Sub() _cad.CADControl.tbCloseFile.PerformClick())
+        Dim bad = Path.GetTempFileName()
+        File.WriteAllText(bad, "torus 0 0 0 5 1")
+        Assert.Contains(LoadPart(bad), Function(t) t.Contains(MyLanguageFile.MsgString(LS.liModelFailedToBeImported)))
+        Assert.Empty(_cad.CADViewer.Shapes)
     End Sub
 
     <Fact>
@@ -97,6 +145,21 @@ Public Class VelvovexExtensionTests
         Assert.True(outcome.rms < 0.000001)
     End Sub
 
+    <Fact>
+    Public Sub BestFit_WeighsEachFeaturesPointsByItsOwnWeight()
+        Dim model = VelvovexCAD.GeometryEngine_GetModel(VelvovexCAD.GeometryEngine_CreateModel())
+        VelvovexCAD.Model_AddBox(model, New CoOrdinate(0, 0, 0), New CoOrdinate(100, 60, 20))
+        ' Two features on the top face (face 2), one 0.3 above it (weight 3), one 0.1 above it (weight 1), at the
+        ' same places; a third on the front (3) and left (6) faces holds the part in X and Y.
+        Dim top = {New CoOrdinate(20, 20, 0), New CoOrdinate(80, 20, 0), New CoOrdinate(50, 50, 0)}
+        Dim pts = top.Select(Function(p) p + New CoOrdinate(0, 0, 20.3)).Concat(top.Select(Function(p) p + New CoOrdinate(0, 0, 20.1))).
+                  Concat({New CoOrdinate(20, 0, 10), New CoOrdinate(70, 0, 5), New CoOrdinate(0, 30, 10), New CoOrdinate(0, 50, 15)}).ToArray()
+        VelvovexCAD.BestFit_Calculate(model, 0, {1, 1, 2}, {2, 2, 3, 6}, {3, 3, 4}, pts, Nothing, New Double(9) {}, {3.0, 1.0, 1.0}, 30, Nothing)
+        Dim outcome As New VelvovexCAD.BestFitOutcome
+        VelvovexCAD.BestFit_GetOutcome(model, outcome)
+        Assert.Equal(-0.25, outcome.transform(11), 6)    ' down by the weighted mean, (3 x 0.3 + 0.1) / 4
+    End Sub
+
     Private Sub AddFitFeatures()
         ' A feature probed with a 1 mm stylus on the block's top (face 2), front (3) and left (6)
         ' faces, the part lying 0.3, -0.2, 0.1 away from where the model has it.
@@ -123,6 +186,23 @@ Public Class VelvovexExtensionTests
         Assert.Equal(-0.3, _cad.PointsFitResults.Transform(9), 4)
         Assert.Equal(0.2, _cad.PointsFitResults.Transform(10), 4)
         Assert.True(_cad.PointsFitResults.RMSError < 0.001)
+    End Sub
+
+    <Fact>
+    Public Sub ImportPoints_CreatesPointFeaturesThatCadOutputWrites()
+        LoadPart()
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"10 10 20 ""P1"""})
+        Dim form As New fmPointsImport(_cad, file)
+        ' The points as Browse reads them from the file.
+        Dim points = GetType(fmPointsImport).GetMethod("GetImportedPointsFromfile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {file})
+        GetType(fmPointsImport).GetField("_importedPoints", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, points)
+        form.tbOK.PerformClick()
+        Assert.Equal("P1", _app.CurrentWP.Type.Features.Single().FeatureName)
+        Dim stepFile = Path.GetTempFileName()
+        Assert.True(_cad.CADOutput.ClearAndAddAllFeatures(_app.CurrentWP.Type.Features, Drawing.Color.Transparent, New A3DError))
+        Assert.True(_cad.CADOutput.SaveAsSTEP(stepFile))
+        Assert.Contains("CARTESIAN_POINT('',(10.000000,10.000000,20.000000))", IO.File.ReadAllText(stepFile))
     End Sub
 
     <Fact>
@@ -153,12 +233,22 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub SetupPages_ApplyAndSaveCADSettings()
-        For Each page As Velvovex.A3DCommonUI.ucSetupControl In {New ucSetup_CADDisplayOptions, New ucSetup_CADColours, New ucSetup_CADOptions, New ucSetup_CADTechOptions, New ucSetup_CADDiagnostics}
-            page.Initialise(_cad)
-            Assert.True(page.ApplyChanges(), page.Name)
-        Next
-        ApplicationSettingsManager.SaveAll()
+    Public Sub Settings_HostDialogRefusesABadEntryThenTakesTheCorrectedOne()
+        Dim refused, accepted As Boolean
+        Ui.Dialogs(Sub() _cad.CADControl.tbSettings.PerformClick(),
+                   Sub(f)
+                       Dim size = Ui.Find(Of TextBox)(f, "txAxisCrossSize")
+                       size.Text = "x"
+                       Ui.Find(Of Button)(f, "bnOK").PerformClick()
+                       refused = f.DialogResult <> DialogResult.OK AndAlso Ui.Find(Of Label)(f, "llAxisCrossSize").ForeColor = Drawing.Color.Red
+                       size.Text = "30"
+                       Ui.Find(Of Button)(f, "bnOK").PerformClick()
+                       accepted = f.DialogResult = DialogResult.OK
+                       If Not accepted Then f.Close()
+                   End Sub)
+        Assert.True(refused)
+        Assert.True(accepted)
+        Assert.Equal(30.0F, CADProgramSettings.AppSettings.SetUp.DisplayOptions.AxisCrossSize)
         Assert.True(File.Exists(Path.Combine(SystemInfo.ApplicationDataPath(), "AppSettings", "CAD_Settings.xml")))
     End Sub
 
@@ -172,7 +262,10 @@ Public Class VelvovexExtensionTests
         Assert.True(_cad.CADOutput.SaveAsIGES(igesFile))
         Assert.StartsWith("ISO-10303-21;", File.ReadAllText(stepFile))
         Assert.Contains("SPHERICAL_SURFACE", File.ReadAllText(stepFile))
-        Assert.EndsWith("T      1", File.ReadAllLines(igesFile).Last())
+        Dim iges = File.ReadAllLines(igesFile)
+        Assert.EndsWith(";", String.Concat(iges.Where(Function(l) l(72) = "G"c).Select(Function(l) l.Substring(0, 72))).TrimEnd())    ' the global record whole
+        Assert.Contains(iges, Function(l) l.StartsWith("158,5.0000,0.0000,0.0000,0.0000;"))    ' the sphere with its radius
+        Assert.EndsWith("T      1", iges.Last())
     End Sub
 
     <Fact>
@@ -185,14 +278,14 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub MouseProbing_PicksPointOnModel()
+    Public Sub MouseProbing_ClickOnTheModelSendsTheStylusCentreToTheHost()
+        ShowHost(programmingLicence:=True)
         LoadPart()
-        Dim pick As New PickPointInteraction(_cad.View, Nothing)
-        Dim picked As CoordAndVec = Nothing
-        AddHandler pick.PointPicked, Sub(p) picked = p
-        pick.OnEvent(New MouseButtonEvent With {.ButtonPressed = True, .X = 10, .Y = -10})   ' model (10, 10) in the top view
-        Assert.Equal(20.0, picked.Coordinate.Z, 1)
-        Assert.Equal(1.0, picked.Vector.k, 6)
+        _cad.WorkpieceTypeProperties.TransformCADToMachineSet = True
+        _cad.CADControl.tbEnableProbe.PerformClick()
+        ClickView(10, 10)
+        ' The 2 mm ball on the block's top (z = 20), approaching downwards.
+        Assert.Matches("^ProbeEvent 10\.\d+, 10\.\d+, 21\.0000$|^ProbeEvent 9\.\d+, 9\.\d+, 21\.0000$", _app.DME.Commands.Single())
     End Sub
 
     <Fact>
@@ -225,13 +318,30 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
-    Public Sub XYAlign_FromThreePointsSetsCadToMachineTransform()
+    Public Sub XYAlign_ThreePointsClickedInTheViewSetTheTransform()
+        ShowHost()
         LoadPart()
-        ' Machine X runs along the part's Y axis: the part lies turned 90 degrees on the table.
-        Dim manager = DirectCast(_cad, ICADManager)
-        Assert.True(manager.SetCadTransformFromPlanePoints(New CoOrdinate(0, 0, 0), New CoOrdinate(0, 10, 0), New CoOrdinate(-10, 0, 0)))
+        _cad.CADControl.tbXYAlign.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmAlignCADToMachine)().Single()
+        ' Origin, X along the part's Y edge, Y back along its X edge: the part lies turned 90 degrees on the table.
+        ClickView(90, 5) : ClickView(90, 55) : ClickView(10, 5)
+        Assert.True(form.tbOK.Visible)
         Assert.True(_cad.WorkpieceTypeProperties.TransformCADToMachineSet)
-        Assert.Equal(New CoOrdinate(5, 0, 0).ToString(), _cad.MachineToCad(New CoOrdinate(0, 5, 0)).ToString())
+        Assert.Equal(1.0, _cad.MachineToCad(New Vector(0, 1, 0)).i, 3)
+        form.tbOK.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub XYAlign_CameraViewTakesTheViewsRotation()
+        LoadPart()
+        _cad.CADViewer.CameraMatrix = {0, 1, 0, 0, -1, 0, 0, 0, 0, 0, 1, 0, 0, 0, 0, 1}    ' the view turned 90 degrees about Z
+        _cad.CADControl.tbXYAlign.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmAlignCADToMachine)().Single()
+        form.tbSetComponentOrientation.PerformClick()
+        form.tbSetComponentOrientation.PerformClick()
+        Assert.True(form.tbOK.Visible)
+        Assert.Equal({0.0, 1, 0, -1, 0, 0, 0, 0, 1}, _cad.WorkpieceTypeProperties.TransformCADToMachine.RotationMatrix.Cast(Of Double)())
+        form.tbOK.PerformClick()
     End Sub
 
     <Fact>
@@ -282,18 +392,19 @@ Public Class VelvovexExtensionTests
         Assert.DoesNotContain(viewer.ShapeColours.Keys, Function(k) k.StartsWith("1/"))
     End Sub
 
-    ''' <summary>Opens a plane form from its button, picks the block's top face (z = 20) and sets the offset.</summary>
-    Private Shared Function PickTopPlane(button As ToolStripItem, offset As Decimal) As ucModelPlane
+    ''' <summary>Opens a plane form from its button, clicks the block's top face (z = 20) in the view and sets the offset.</summary>
+    Private Function PickTopPlane(button As ToolStripItem, offset As Decimal) As ucModelPlane
         Assert.Empty(Ui.Dialogs(Sub() button.PerformClick()))
         Dim plane = Application.OpenForms.Cast(Of Form)().SelectMany(Function(f) f.Controls.OfType(Of ucModelPlane)()).Single()
         plane.tbSetPlane.PerformClick()
-        plane.PointPicked(New VelvovexCADInterface.CADTypes.Coordinate3D(50, 30, 20), New VelvovexCADInterface.CADTypes.Vector3D(0, 0, 1), False)
+        ClickView(50, 45)
         plane.udOffset.Value = offset
         Return plane
     End Function
 
     <Fact>
     Public Sub ClipPlane_PickedFaceAndOffsetClipTheViewer()
+        ShowHost(programmingLicence:=True)
         LoadPart()
         Dim plane = PickTopPlane(_cad.CADControl.tbClipPlane, 5)
         Assert.Equal(-1.0, _cad.CADViewer.ClipNormal.k, 6)
@@ -304,6 +415,7 @@ Public Class VelvovexExtensionTests
 
     <Fact>
     Public Sub MeasurePlane_PickedFaceGivesPlaneAndPenetrationDepth()
+        ShowHost(programmingLicence:=True)
         LoadPart()
         Dim plane = PickTopPlane(_cad.CADControl.tbMeasurePlane, 3)
         Assert.Equal(3.0, _cad.CADControl.GetPenetrationDepth(), 6)
@@ -367,6 +479,7 @@ Public Class VelvovexExtensionTests
         Ui.Dialogs(Sub() uc.tbDock.PerformClick())
         Assert.True(uc.IsDocked)
         Assert.Same(_main, uc.Parent)
+        Assert.Equal(_main.Controls.OfType(Of ToolStrip)().Max(Function(t) t.Bottom), uc.Top)    ' below the host's menu and toolbars
         Ui.Dialogs(Sub() uc.tbDock.PerformClick())
         Assert.False(uc.IsDocked)
         Assert.IsType(Of fmCAD)(uc.Parent)
