@@ -73,14 +73,43 @@ Namespace Global.Velvovex.A3DControls
             Ten
         End Enum
     End Class
+    ' The host's colour-band bar: eight bands, each a colour and a share (percent) of the bar.
     Partial Public Class BandCtl
         Inherits UserControl
-        Public Property BandColour As Object
+        Private ReadOnly _colours(7) As Color
+        Private ReadOnly _percents(7) As Double
+        Public Property BandColour(i As Integer) As Color
+            Get
+                Return _colours(i)
+            End Get
+            Set(value As Color)
+                _colours(i) = value
+                Invalidate()
+            End Set
+        End Property
         Public Event BandColourChange()
         Public Sub RaiseEvent_BandColourChange()
             RaiseEvent BandColourChange()
         End Sub
-        Public Property BandPercent As Object
+        Public Property BandPercent(i As Integer) As Double
+            Get
+                Return _percents(i)
+            End Get
+            Set(value As Double)
+                _percents(i) = value
+                Invalidate()
+            End Set
+        End Property
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim total = _percents.Sum(), x = 0.0
+            For i = 0 To 7
+                Dim w = If(total > 0, Width * _percents(i) / total, 0)
+                Using b As New SolidBrush(_colours(i))
+                    e.Graphics.FillRectangle(b, CSng(x), 0, CSng(w), Height)
+                End Using
+                x += w
+            Next
+        End Sub
         Public Event BandSizeChange()
         Public Sub RaiseEvent_BandSizeChange()
             RaiseEvent BandSizeChange()

@@ -443,7 +443,7 @@ Namespace Global.Velvovex.GlobalTypes
         End Sub
         Public Shared Sub Load(Of T)(cb As ComboBox, selected As Object, Optional clearFirst As Boolean = True)
             If clearFirst Then cb.Items.Clear()
-            For Each v In [Enum].GetValues(GetType(T))
+            For Each v In [Enum].GetValues(GetType(T)).Cast(Of Object)().Distinct()
                 If CInt(v) >= 0 Then cb.Items.Add(New EnumItem(v))
             Next
             If selected IsNot Nothing Then SetSelectedItem(Of T)(cb, CType(selected, T), 0) Else If cb.Items.Count > 0 Then cb.SelectedIndex = 0
@@ -476,8 +476,9 @@ Namespace Global.Velvovex.GlobalTypes
 
     Partial Public Class EnumHelper
         Public Shared Function GetDescription(value As Object) As String
-            Dim f = value.GetType().GetField(value.ToString())
-            Dim a = If(f Is Nothing, Nothing, f.GetCustomAttribute(Of A3DUtilities.LRDescriptionAttribute)())
+            ' By value: an enum may give one value several names, only one of them described.
+            Dim a = value.GetType().GetFields(BindingFlags.Public Or BindingFlags.Static).Where(Function(f) f.GetValue(Nothing).Equals(value)) _
+                .Select(Function(f) f.GetCustomAttribute(Of A3DUtilities.LRDescriptionAttribute)()).FirstOrDefault(Function(d) d IsNot Nothing)
             Return If(a Is Nothing, value.ToString(), a.Description)
         End Function
     End Class

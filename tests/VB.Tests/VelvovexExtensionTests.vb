@@ -301,6 +301,12 @@ Public Class VelvovexExtensionTests
         Dim shown = Ui.Dialogs(Sub() keyDown.Invoke(form, {tolerance, New KeyEventArgs(Keys.Enter)}))
         Assert.Single(shown)
         Assert.Equal(0.25, parameters.Tolerance, 6)
+        form.Show()
+        ' Each markup style once, by its text (two of them have a second name).
+        Dim styles = Ui.Find(Of ComboBox)(form, "cbMarkupStyle").Items.Cast(Of Object)().Select(Function(i) i.ToString())
+        Assert.Equal(5, styles.Distinct().Count())
+        Assert.Equal(5, styles.Count())
+        form.Close()
     End Sub
 
     <Fact>
