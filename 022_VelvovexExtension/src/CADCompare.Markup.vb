@@ -414,7 +414,7 @@ Public Class CADCompareMarkup
 
         ' The two special label sets allow only 2 or 3 labels, whatever the size of the label
         ' pool.
-        If _compareParameters.PointLabelSet = CADComparePointLabelSet.MaxPositiveNegative Then
+        If _compareParameters.PointLabelSet = CADComparePointLabelSet.PositiveNegativeAndMinimum Then
             labelCount = 2
         ElseIf _compareParameters.PointLabelSet = CADComparePointLabelSet.MaxPositiveNegativeAndMinimum Then
             labelCount = 3
@@ -429,7 +429,7 @@ Public Class CADCompareMarkup
 
             ' The tolerance test is strict. Example: with a tolerance of 0.05, an error of -0.08
             ' is labelled and an error of 0.05 is not.
-            If _compareParameters.PointLabelSource = CADComparePointLabelSource.Visible OrElse Math.Abs(points(pointIndex).PointError) > _compareParameters.Tolerance Then
+            If _compareParameters.PointLabelSource = CADComparePointLabelSource.AllPoints OrElse Math.Abs(points(pointIndex).PointError) > _compareParameters.Tolerance Then
                 points(pointIndex).HasLabel = True
                 list.Add(points(pointIndex))
             End If

@@ -4,11 +4,13 @@ Public Enum CADComparePointLabelSet As Integer
     <LRDescriptionAttribute(5352)> MaxPositiveNegative = 0
     <LRDescriptionAttribute(5353)> MaxPositiveNegativeAndMinimum = 1
     <LRDescriptionAttribute(5354)> MaxPositiveNegativeAndMinimumAndAssorted = 2
+    PositiveNegativeAndMinimum = MaxPositiveNegative   ' the name some callers use (the two-label set)
 End Enum
 
 Public Enum CADComparePointLabelSource As Integer
     <LRDescriptionAttribute(5349)> Visible = 0
     <LRDescriptionAttribute(5350)> OutOfTolerance = 1
+    AllPoints = Visible   ' the name some callers use
 End Enum
 
 Public Enum CADCompareMarkupStyle As Integer
