@@ -59,7 +59,7 @@ namespace BribeDorServer
 
         public ControllerErrorCodes MoveTarget(short Handle, ProbeModeTypes ProbeMode, bool MoveComplete, double target)
         {
-            Segment s = To(target);
+            Segment s = To(target - Config.PositionOffset);
             s.Probing = ProbeMode != ProbeModeTypes.ProbeOffType;
             return m.Queue(s, Handle, MoveComplete, m.Speed);
         }

@@ -1,7 +1,8 @@
 // Stands in for the controller's digital I/O object (Controller.IO, ClassIOClass): the controller's
 // own digital I/O system, whose inputs carry the simulated machine's signals (Machine.cs), and
-// TTL and the probe interface's PICS lines of outputs; outputs are kept as set. An input found changed when the
-// program reads the inputs is reported as an IO item through the controller's and its own IOEvent.
+// TTL and the probe interface's PICS lines of outputs; outputs are kept as set. An input found
+// changed when the program reads the inputs is reported as an IO item through the controller's
+// and its own IOEvent.
 using System;
 using System.Collections.Generic;
 using BribeDor;

@@ -227,6 +227,13 @@ namespace BribeDorServer
             return p;
         }
 
+        /// <summary>A position a program gives (shifted as the controller reports them) back on the machine.</summary>
+        public Vec Unshown(Vec p)
+        {
+            for (int i = 0; i < Axes.Count; i++) p[i] -= Axes[i].PositionOffset;
+            return p;
+        }
+
         public static bool InPart(Vec p) =>
             p.X > PartMin.X && p.X < PartMax.X && p.Y > PartMin.Y && p.Y < PartMax.Y && p.Z > PartMin.Z && p.Z < PartMax.Z && !Bore.InAny(p);
 
@@ -277,7 +284,7 @@ namespace BribeDorServer
             }
             else
             {
-                Post(new ProbeItem(ProbeEventTypes.ProbeProtectionType, s.Handle, new Point(tip), new Point(normal)));
+                Post(new ProbeItem(ProbeEventTypes.ProbeProtectionType, s.Handle, new Point(Shown(tip)), new Point(normal)));
                 Fail(s.Handle, ControllerErrorCodes.motionProbeProtection, ControllerErrorTypes.motionAxisEmergency);
             }
         }

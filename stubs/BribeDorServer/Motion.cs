@@ -25,7 +25,7 @@ namespace BribeDorServer
 
         public ControllerErrorCodes Linear(short Handle, ProbeModeTypes ProbeMode, double x, double y, double z, bool MoveComplete)
         {
-            Segment s = Segment.Line(m.QueueEnd, new Vec(x, y, z));
+            Segment s = Segment.Line(m.QueueEnd, m.Unshown(new Vec(x, y, z)));
             s.Probing = ProbeMode != ProbeModeTypes.ProbeOffType;
             return m.Queue(s, Handle, MoveComplete, m.Speed);
         }
@@ -33,7 +33,7 @@ namespace BribeDorServer
         public ControllerErrorCodes Circular(short Handle, ProbeModeTypes ProbeMode, CircleAxesTypes CircleAxes, CircleModeTypes CircleMode, double x, double y, double z, double centrex, double centrey, double centrez, bool MoveComplete)
         {
             int a = CircleAxes == CircleAxesTypes.CircleYZType ? 1 : 0, b = CircleAxes == CircleAxesTypes.CircleXYType ? 1 : 2;
-            Vec s0 = m.QueueEnd, e = new Vec(x, y, z), c = new Vec(centrex, centrey, centrez);
+            Vec s0 = m.QueueEnd, e = m.Unshown(new Vec(x, y, z)), c = m.Unshown(new Vec(centrex, centrey, centrez));
             if (CircleMode == CircleModeTypes.cmtCWThrough || CircleMode == CircleModeTypes.cmtCCWThrough)
             {
                 // The given point lies on the arc: the centre is where the chords' bisectors meet.
@@ -88,7 +88,7 @@ namespace BribeDorServer
 
         public ControllerErrorCodes Spherical(short Handle, ProbeModeTypes ProbeMode, CircleModeTypes CircleMode, double x, double y, double z, double centrex, double centrey, double centrez, bool MoveComplete)
         {
-            Vec c = new Vec(centrex, centrey, centrez), s0 = m.QueueEnd, e = new Vec(x, y, z);
+            Vec c = m.Unshown(new Vec(centrex, centrey, centrez)), s0 = m.QueueEnd, e = m.Unshown(new Vec(x, y, z));
             double r0 = (s0 - c).Length, r1 = (e - c).Length;
             Vec d1 = (e - c).Unit, d0 = r0 > 1e-9 ? (s0 - c).Unit : d1;
             // Turn d0 into d1 about the axis square to both (a great circle), the short or long way.
@@ -114,7 +114,7 @@ namespace BribeDorServer
             if (n.Length < 1e-9)
                 return ControllerErrorCodes.ControllerInvalidVectorLength;
             n = n.Unit;
-            Vec p = new Vec(x, y, z) - m.ProbeOffset;
+            Vec p = m.Unshown(new Vec(x, y, z)) - m.ProbeOffset;
             Segment approach = Segment.Line(m.QueueEnd, p + n * m.DistanceApproach);
             ControllerErrorCodes r = m.Queue(approach, Handle, MoveComplete, m.Speed);
             if (r != ControllerErrorCodes.motionOk)

@@ -69,7 +69,7 @@ namespace BribeDorServer
         public ControllerErrorCodes MakeContactVector(short Handle, ScanContactTypes ContactType, double x, double y, double z, double iv, double jv, double kv, bool MoveComplete)
         {
             if (ScanProbeType == ScanProbeTypes.NoScanProbeType) return ControllerErrorCodes.ControllerInvalidScanProbeType;
-            Vec n = new Vec(iv, jv, kv), p = new Vec(x, y, z);
+            Vec n = new Vec(iv, jv, kv), p = m.Unshown(new Vec(x, y, z));
             if (n.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
             n = n.Unit;
             // The probe comes from the side of the point that is free of the part (the programs here
@@ -114,7 +114,7 @@ namespace BribeDorServer
         {
             ControllerErrorCodes r = CanScan(Interval);
             if (r != ControllerErrorCodes.motionOk) return r;
-            Vec s0 = contact.Surface, n = contact.Normal, d = new Vec(x, y, z) - s0;
+            Vec s0 = contact.Surface, n = contact.Normal, d = m.Unshown(new Vec(x, y, z)) - s0;
             int steps = Math.Max(1, (int)Math.Ceiling(d.Length / Interval));
             var points = new List<(Vec s, Vec n)>();
             for (int k = 1; k <= steps; k++)
@@ -133,7 +133,7 @@ namespace BribeDorServer
         {
             ControllerErrorCodes r = CanScan(Interval);
             if (r != ControllerErrorCodes.motionOk) return r;
-            Vec a = new Vec(iv, jv, kv), c = new Vec(centrex, centrey, centrez);
+            Vec a = new Vec(iv, jv, kv), c = m.Unshown(new Vec(centrex, centrey, centrez));
             if (a.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
             a = a.Unit;
             Vec v0 = contact.Surface - c, h0 = a * v0.Dot(a);
@@ -167,10 +167,10 @@ namespace BribeDorServer
             ControllerErrorCodes r = CanScan(Interval);
             if (r != ControllerErrorCodes.motionOk) return r;
             if (n < 1) return ControllerErrorCodes.motionIllegalConfigParameter;
-            Vec e = new Vec(xend, yend, zend), axis = new Vec(iend, jend, kend);
+            Vec e = m.Unshown(new Vec(xend, yend, zend)), axis = new Vec(iend, jend, kend);
             if (EndType != ScanUnknownEndTypes.ScanUnknownEndSphereType && axis.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
             axis = axis.Unit;
-            Vec s = contact.Surface, normal = contact.Normal, plane = normal.Cross(new Vec(x, y, z) - s);
+            Vec s = contact.Surface, normal = contact.Normal, plane = normal.Cross(m.Unshown(new Vec(x, y, z)) - s);
             if (plane.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
             plane = plane.Unit;
             double radius = diameter / 2;
@@ -256,7 +256,7 @@ namespace BribeDorServer
                 Vec axis = AxisAt(p.s, p.n);
                 Segment seg = Segment.Line(from, axis);
                 seg.Backoff = true;
-                var item = new ScanItem(new Point(axis), new Point(p.n * Deflection), p.n);
+                var item = new ScanItem(new Point(m.Shown(axis)), new Point(p.n * Deflection), p.n);
                 seg.Done = () => Record(seg, item);
                 ControllerErrorCodes r = m.Queue(seg, handle, report, speed > 0 ? speed : m.SpeedScan);
                 if (r != ControllerErrorCodes.motionOk)
@@ -379,7 +379,7 @@ namespace BribeDorServer
         {
             ControllerErrorCodes r = CanScan(Interval);
             if (r != ControllerErrorCodes.motionOk) return r;
-            Vec s0 = contact.Surface, n0 = contact.Normal, n1 = new Vec(iend, jend, kend), d = new Vec(x, y, z) - s0;
+            Vec s0 = contact.Surface, n0 = contact.Normal, n1 = new Vec(iend, jend, kend), d = m.Unshown(new Vec(x, y, z)) - s0;
             if (n1.Length < 1e-9) return ControllerErrorCodes.ControllerInvalidVectorLength;
             // The end vector may be given out of the surface or into it.
             n1 = n1.Dot(n0) < 0 ? n1.Unit * -1 : n1.Unit;
@@ -413,7 +413,7 @@ namespace BribeDorServer
             if (r != ControllerErrorCodes.motionOk || !TakePoint || contact == null) return r;
             Segment touch = m.Segments[m.Segments.Count - 1];
             Vec surface = contact.Surface;
-            touch.Done = () => m.Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, Handle, new Point(surface), new Point(new Vec(ip, jp, kp))));
+            touch.Done = () => m.Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, Handle, new Point(m.Shown(surface)), new Point(new Vec(ip, jp, kp))));
             return r;
         }
     }

@@ -138,6 +138,20 @@ Public Class SimpleActiveXTests
         Click("_cmdAxisPositionOffset_0")
         Run(0)
         Assert.Equal("241.000", [Get](Of Label)("_labelComboAxisData_0").Text)
+        ' With an offset of 5, targets and points are given as positions are shown.
+        [Get](Of TextBox)("_textAxisMoveTo_0").Text = "5"
+        Click("_cmdAxisPositionOffset_0")
+        [Get](Of TextBox)("_textAxisMoveTo_0").Text = "255"
+        Click("_cmdAxisMoveToTarget_0")
+        Run()
+        Assert.Equal("255.000", [Get](Of Label)("_labelComboAxisData_0").Text)
+        Assert.True([Get](Of CheckBox)("_checkAtTarget_0").Checked)
+        MoveTo(255, 200, -195)
+        Tick("checkProbeEnable")
+        [Get](Of ComboBox)("comboProbeVector").SelectedIndex = 4
+        Click("cmdProbeVector")
+        Run()
+        Assert.Equal("ProbeTriggeredType. 255.000, 200.000, -200.000, 0.000, 0.000, 1.000", Member("labelProbeEvent").Text)
     End Sub
 
     <Fact>

@@ -69,7 +69,7 @@ Public Class SimpleScannerTests
         RunUntil("Motion Event (5): Move Complete")
     End Sub
 
-    ''' <summary>The operator's moves (the joystick here): to each point without probing.</summary>
+    ''' <summary>The operator's moves, as linear moves of the controller: to each point without probing.</summary>
     Private Sub MoveTo(ParamArray points As Vec())
         For Each p As Vec In points
             Assert.Equal(ControllerErrorCodes.motionOk, ctl.Motion.Linear(9, ProbeModeTypes.ProbeOffType, p.X, p.Y, p.Z, False))
