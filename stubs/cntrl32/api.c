@@ -592,7 +592,7 @@ EXPORT short allocate_event_item(void)
 
 #define ITEM_OR_FAIL(e, id) EventItem *e; do { OPEN_OR_FAIL; if (!(e = event_item(id))) return fail(motionInvalidParameter); } while (0)
 
-EXPORT short release_event_item(unsigned short id) { ITEM_OR_FAIL(e, id); e->used = 0; return 1; }
+EXPORT short release_event_item(unsigned short id) { ITEM_OR_FAIL(e, id); e->used = e->count = 0; return 1; }
 EXPORT short reset_event_item(unsigned short id) { ITEM_OR_FAIL(e, id); e->count = 0; return 1; }
 EXPORT short enable_event_item(unsigned short id) { ITEM_OR_FAIL(e, id); e->enabled = 1; return 1; }
 EXPORT short disable_event_item(unsigned short id) { ITEM_OR_FAIL(e, id); e->enabled = 0; return 1; }
@@ -645,7 +645,7 @@ EXPORT short close_path(unsigned short id)
 {
     PATH_OR_FAIL(mo, id);
     if (!mo->held) return fail(motionQueueEmpty);
-    mo->held = 0;
+    mo->held = mo->path_len = 0;
     return 1;
 }
 
@@ -752,7 +752,8 @@ EXPORT short enable_signal_generator(void) { OPEN_OR_FAIL; C.signal_generator = 
 EXPORT short disable_signal_generator(void) { OPEN_OR_FAIL; C.signal_generator = 0; return 1; }
 
 /* capture: camera captures taken along each move the motion queues from now on (1-25, the
- * captures a CAM_MOTION_EVENT_ITEM holds); each is a capture for the event items. */
+ * captures a CAM_MOTION_EVENT_ITEM holds); each is a capture for the event items. It needs the
+ * cam motion open; close_cam_motion turns it off. */
 EXPORT short enable_motion_capture(unsigned short id, uint32_t capture)
 {
     OPEN_OR_FAIL;
@@ -787,13 +788,15 @@ EXPORT uint32_t alloc_control_ptr(unsigned short bytes)
 /* ---- cam motion: the camera's focus along one axis ---- */
 
 EXPORT short open_cam_motion(void) { OPEN_OR_FAIL; C.cam_open = 1; return 1; }
-EXPORT void close_cam_motion(void) { machine_update(); C.cam_open = 0; }
+EXPORT void close_cam_motion(void) { machine_update(); C.cam_open = 0; for (int k = 0; k < MAX_MOTIONS; k++) M.motion[k].capture = 0; }
 
 /* A sweep of the axis over distance (negative way if neg_dir) at measure_speed. The focus measure
  * at p is 1 / (1 + (p - best)^2) (mm), best being the part's face on that axis (part_max of
- * X/Y/Z); the sweep captures the position of its best focus in the axis's probe_posn. find:
- * back to it at traverse_speed if its measure reaches threshold, else motionCamMotionError. The
- * motion's event at the end has result CAM_MOTION_EVENT. */
+ * X/Y/Z) while the other axes stand over the part (elsewhere nothing is in focus: 0); a sweep
+ * from above the face stops there, not running into the part. The sweep captures the position
+ * of its best focus in the axis's probe_posn. find: back to it at traverse_speed if its measure
+ * reaches threshold, else motionCamMotionError. The motion's event at the end has result
+ * CAM_MOTION_EVENT. */
 static short focus(unsigned short id, unsigned short handle, unsigned short axisid, double traverse, double measure,
                    double distance, unsigned short neg_dir, double threshold, int find)
 {
@@ -818,8 +821,12 @@ static short focus(unsigned short id, unsigned short handle, unsigned short axis
     m.blk[0].transform = TRANSFORM_LINEAR;
     m.start[0] = planned_position(mo, i);
     m.blk[0].target = m.start[0] + (neg_dir ? -distance : distance);
+    double q[3];                                         /* the other axes over the part: its face in focus */
+    for (int k = 0; k < 3; k++) q[k] = xyz_axis(k) < 0 ? 0 : planned_position(mo, xyz_axis(k));
+    if (xyz && *xyz) q[xyz - "XYZ"] = (M.part_min[xyz - "XYZ"] + M.part_max[xyz - "XYZ"]) / 2;
+    double face = xyz && *xyz && in_part(q, 0) ? M.part_max[xyz - "XYZ"] : INFINITY;
+    if (m.start[0] >= face) m.blk[0].target = fmax(m.blk[0].target, face);
     double lo = fmin(m.start[0], m.blk[0].target), hi = fmax(m.start[0], m.blk[0].target);
-    double face = xyz && *xyz && M.has_part == 3 ? M.part_max[xyz - "XYZ"] : INFINITY;
     m.focus_posn = fmax(lo, fmin(hi, face));
     int found = 1 / (1 + pow(m.focus_posn - face, 2)) >= threshold;
     m.cam = !find ? CAM_RESULT : found ? CAM_SWEEP : CAM_FAILED;

@@ -362,6 +362,8 @@ int axis_index(unsigned id);                        /* -1 if no registered axis 
 int plan_move(Move *m);                             /* 0 or an error code */
 void flush_motion(Motion *mo);
 int probe_touching(void);                           /* tip on the part's surface */
+int xyz_axis(int k);                                /* index of the axis named X, Y or Z (k 0-2), or -1 */
+int in_part(const double *q, double grow);          /* the point x y z inside the part (grown by grow) */
 void axis_status(int i, REAL_AXIS_STATUS *s);
 int input_bit(int n);                               /* digital input n of I/O system 1 */
 double analog_output(int n);

@@ -322,7 +322,7 @@ int plan_move(Move *m)
 
 /* ---- the probe and the part ---- */
 
-static int xyz_axis(int k)                   /* index of the axis named X, Y or Z, or -1 */
+int xyz_axis(int k)                          /* index of the axis named X, Y or Z, or -1 */
 {
     for (int i = 0; i < MAX_AXES; i++) if (M.axis[i].configured && M.axis[i].name == "XYZ"[k]) return i;
     return -1;
@@ -338,7 +338,7 @@ static void tip_at(const Move *m, const double *p, double *q)
     }
 }
 
-static int in_part(const double *q, double grow)
+int in_part(const double *q, double grow)
 {
     if (M.has_part != 3) return 0;
     for (int k = 0; k < 3; k++) if (q[k] <= M.part_min[k] - grow || q[k] >= M.part_max[k] + grow) return 0;

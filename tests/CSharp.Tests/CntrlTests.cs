@@ -176,6 +176,10 @@ namespace Cmm.Tests
             Assert.Equal(1, Event().handle);
             Assert.Equal(2, Event().handle);
             Assert.Equal(new[] { 50.0, 30 }, new[] { Position(1), Position(2) });
+            // The closed path no longer holds the moves queued after it.
+            To(3, 1, 60);
+            Assert.Equal(3, Event().handle);
+            Assert.Equal(60, Position(1));
         }
 
         [Fact]
@@ -227,7 +231,9 @@ namespace Cmm.Tests
             Open();
             Datum(1, 2, 3);
             Assert.NotEqual(0, Cntrl.open_cam_motion());
-            // Down 150 from Z 0: the part's top face (-100) is in best focus.
+            // Over the part (X 200, Y 0), down 150 from Z 0: the part's top face (-100) is in best focus.
+            To(1, 1, 200);
+            Event();
             Assert.NotEqual(0, Cntrl.find_focus(motion, 7, 3, 25, 25, 150, 1, 0.9));
             var found = Event();
             Assert.Equal(Cntrl.EVENT_RESULT.CAM_MOTION_EVENT, found.result);
