@@ -64,13 +64,13 @@ Public Class CADImport
     End Property
 
     ''' <summary>
-    ''' Only Initialising, Rendering, Done, Aborted and Error count as idle.
+    ''' Only Initialising, Rendering, Aborted and Error count as idle. Done counts as busy, so Reset
+    ''' is needed before loading another file after a completed import.
     ''' </summary>
     Public ReadOnly Property Busy() As Boolean
         Get
             If _state = CADTypes.FileLoadState.Initialising OrElse
                 _state = CADTypes.FileLoadState.Rendering OrElse
-                _state = CADTypes.FileLoadState.Done OrElse
                 _state = CADTypes.FileLoadState.Aborted OrElse
                 _state = CADTypes.FileLoadState.[Error] Then
                 Return False

@@ -170,14 +170,14 @@ Namespace Global.Velvovex.A3DCore
         End Sub
         Public Sub New(a0 As Object, ParamArray a() As Object)
         End Sub
-        Public Property Constructed As Object
+        Public Property Constructed As Boolean
         Public Property DisplayColour As Object
         Public Property DisplayState As Object
         Public Shared Property DisplayStates As Object
         Public Property FeatureName As Object
         Public Property GetPredictedContactsFromMoves As Object
         Public Property HasDisplayState As Object
-        Public Property ProgramDetails As Object
+        Public Property ProgramDetails As New FeatureProgramDetails
         Public Function RemovePoint(ParamArray a() As Object) As Object
             Return Nothing
         End Function
@@ -185,6 +185,12 @@ Namespace Global.Velvovex.A3DCore
             Return Nothing
         End Function
         Public Property TeachPoints As Object
+    End Class
+    ''' <summary>A feature's program: its steps, the move-vias taught for it and its penetration (a new feature's: none, none, 0).</summary>
+    Public Class FeatureProgramDetails
+        Public Steps As New List(Of ProgramStep)
+        Public TaughtMoveViaList As New List(Of MoveViaStep)
+        Public Penetration As Double
     End Class
     Partial Public Class FeatureDefinition
     End Class
@@ -281,14 +287,24 @@ Namespace Global.Velvovex.A3DUtilities
     Partial Public Module ControlText
     End Module
     Partial Public Class GeometryUtils
-        Public Shared Property ABUnShift As Object
+        ''' <summary>The rotation, by rows, that turns the unit vector n onto +Z the shortest way (about X when n is -Z).</summary>
+        Friend Shared Function TurnToZ(n As Vector) As Double()
+            If n.k < -0.999999 Then Return {1, 0, 0, 0, -1, 0, 0, 0, -1}
+            Dim f = 1 / (1 + n.k)
+            Return {1 - n.i * n.i * f, -n.i * n.j * f, -n.i, -n.i * n.j * f, 1 - n.j * n.j * f, -n.j, n.i, n.j, n.k}
+        End Function
+        ''' <summary>A vector given about Z (a feature's own XY plane), turned as +Z turns onto the normal.</summary>
+        Public Shared Function ABUnShift(v As Vector, normal As Vector) As Vector
+            Dim r = TurnToZ(New Vector(normal.i, normal.j, normal.k, True))
+            Return New Vector(r(0) * v.i + r(3) * v.j + r(6) * v.k, r(1) * v.i + r(4) * v.j + r(7) * v.k, r(2) * v.i + r(5) * v.j + r(8) * v.k)
+        End Function
         Public Shared Property CalArcMoveAngle As Object
         Public Shared Property PointOnPlane As Object
         Public Shared Property PointToPlaneDistance As Object
         Public Shared Property PointToPoint As Object
-        Public Shared Function ProjectPoint(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
+        Public Shared Sub ProjectPoint(p As CoOrdinate, direction As Vector, distance As Double, ByRef result As CoOrdinate)
+            result = p.Project(direction, distance)
+        End Sub
         Public Shared Property RotatePointAboutLine As Object
         Public Shared Property SweepAngle As Object
     End Class
@@ -546,10 +562,10 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class CADShapeDetails
     End Class
-    Partial Public Class CameraOrientation
-        Public Shared Property Front As Object
-        Public Shared Property Home As Object
-    End Class
+    Public Enum CameraOrientation
+        Home
+        Front
+    End Enum
     Partial Public Class CartesianPlane
         Public Shared Property XY As Object
     End Class
@@ -1012,10 +1028,20 @@ Namespace Global.Velvovex.GlobalTypes
     End Class
     Partial Public Class Scales
     End Class
+    ''' <summary>
+    ''' The view's camera, turning the viewer's camera matrix: Home is the top view (looking down
+    ''' -Z), Front looks along +Y; given a vector, it looks along it, turned from the top view the
+    ''' shortest way.
+    ''' </summary>
     Partial Public Class SceneCamera
-        Public Function ChangeOrientation(ParamArray a() As Object) As Object
-            Return Nothing
-        End Function
+        Friend Viewer As VelvovexCADInterface.CADTypes.CADViewer
+        Public Sub ChangeOrientation(orientation As CameraOrientation)
+            ChangeOrientation(If(orientation = CameraOrientation.Front, New Vector(0, 1, 0), New Vector(0, 0, -1)))
+        End Sub
+        Public Sub ChangeOrientation(lookAlong As Vector)
+            Dim r = GeometryUtils.TurnToZ(New Vector(-lookAlong.i, -lookAlong.j, -lookAlong.k, True))    ' the view's Z axis, towards the camera
+            Viewer.CameraMatrix = {r(0), r(1), r(2), 0, r(3), r(4), r(5), 0, r(6), r(7), r(8), 0, 0, 0, 0, 1}
+        End Sub
     End Class
     Partial Public Class SerialisableColour
     End Class

@@ -38,7 +38,7 @@ Namespace Global.Velvovex.GlobalTypes
         Public Sub New(cadInterface As Object)
             Me.CADInterface = cadInterface
             Viewer = TryCast(TryCast(cadInterface, VelvovexCADInterface.CADTypes.CADInterface)?.GetCADViewer(), VelvovexCADInterface.CADTypes.CADViewer)
-            If Viewer IsNot Nothing Then Viewer.View = Me
+            If Viewer IsNot Nothing Then Viewer.View = Me : Camera.Viewer = Viewer
         End Sub
     End Class
 

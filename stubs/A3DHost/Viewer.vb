@@ -103,7 +103,7 @@ Namespace Global.VelvovexCADInterface.CADTypes
         Public ShapeSelectEnabled As Boolean
         Public PointSelectEnabled As Boolean
         Public ProbeState As DMEInterfaceState = DMEInterfaceState.Off
-        ''' <summary>The scene view whose interaction handler gets the mouse buttons.</summary>
+        ''' <summary>The scene view whose interaction handler gets the left mouse button.</summary>
         Friend View As IView
         Public ReadOnly ShapeColours As New Dictionary(Of String, Color)
         Public Scale As Double = 1
@@ -146,10 +146,12 @@ Namespace Global.VelvovexCADInterface.CADTypes
                 Next
                 LoadedFile = filename
                 Redraw()
-                RaiseEvent FileLoadStateEvent(FileLoadState.Rendering, 100, cancel)
                 RaiseEvent FileLoadStateEvent(FileLoadState.Done, 100, cancel)
+                RaiseEvent FileLoadStateEvent(FileLoadState.Rendering, 100, cancel)
             Catch ex As Exception
                 Trace.WriteLine(ex.ToString(), "CADViewer.ImportFile")
+                Model_Reset(Model)
+                Shapes.Clear()
                 RaiseEvent FileLoadStateEvent(FileLoadState.Error, 0, cancel)
             End Try
         End Sub
@@ -195,9 +197,9 @@ Namespace Global.VelvovexCADInterface.CADTypes
 
         ''' <summary>
         ''' A mouse button on the control at pixel (x, y), as the host's viewer handles it: the
-        ''' plug-in's mouse event and the view's interaction handler get it; a left press on the
-        ''' model picks the face under it through the kernel and raises the point, shape and
-        ''' probe events that are enabled.
+        ''' plug-in's mouse event gets every button, the view's interaction handler the left one;
+        ''' a left press on the model picks the face under it through the kernel and raises the
+        ''' point, shape and probe events that are enabled.
         ''' </summary>
         Friend Sub MouseButton(x As Integer, y As Integer, buttons As MouseButtons, pressed As Boolean)
             Dim button = If(buttons = MouseButtons.Right, MouseButtonValue.Right, If(buttons = MouseButtons.Middle, MouseButtonValue.Middle, MouseButtonValue.Left))
@@ -206,7 +208,7 @@ Namespace Global.VelvovexCADInterface.CADTypes
             Dim onModel = q.TestPoint.Valid AndAlso Model_FindClosestPoint(Model, q) <> 0
             Dim handled As Integer
             RaiseEvent MouseButtonEvent(x, y, button, pressed, Nothing, If(onModel, ClickObject.CADShape, ClickObject.CADUnset), handled)
-            View?.TheInteractionHandler?.OnEvent(New MouseButtonEvent With {.ButtonPressed = pressed, .X = x, .Y = y})
+            If button = MouseButtonValue.Left Then View?.TheInteractionHandler?.OnEvent(New MouseButtonEvent With {.ButtonPressed = pressed, .X = x, .Y = y})
             If Not onModel OrElse Not pressed OrElse button <> MouseButtonValue.Left Then Exit Sub
             Dim c = q.ClosestPoint, n = q.SurfaceNormal, r = StylusDiameter / 2
             If PointSelectEnabled Then RaiseEvent PickedPointEvent(CSng(c.X), CSng(c.Y), CSng(c.Z), CSng(n.X), CSng(n.Y), CSng(n.Z), CSng(q.MaxCurv), True, q.ClosestFace)

@@ -14,6 +14,16 @@ Public Module Ui
         GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
+    ''' <summary>An answer for Dialogs: types the path into Mono's open/save file dialog and confirms.</summary>
+    Public Function ChooseFile(path As String) As Action(Of Form)
+        Const any = BindingFlags.NonPublic Or BindingFlags.Instance
+        Return Sub(f)
+                   Dim dialog = f.GetType().GetField("owner", any).GetValue(f)
+                   DirectCast(GetType(FileDialog).GetField("fileNameComboBox", any).GetValue(dialog), ComboBox).Text = path
+                   DirectCast(GetType(FileDialog).GetField("openSaveButton", any).GetValue(dialog), Button).PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>The text a dialog shows: a message box's message, else its caption and controls.</summary>
     Public Function TextOf(f As Form) As String
         Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)

@@ -33,20 +33,27 @@ Public Class VelvovexExtensionTests
     End Function
 
     ''' <summary>
-    ''' Loads the test part (or a file) as the host does when an inspection names it; waits until
-    ''' the import has ended and its progress window is gone. Returns the messages shown.
+    ''' Loads the test part (or a file) as the host does when an inspection names it, or as the user
+    ''' does through the import button's file dialog; waits until the import has ended and its
+    ''' progress window is gone. Returns the messages shown.
     ''' </summary>
-    Private Function LoadPart(Optional file As String = Nothing) As List(Of String)
+    Private Function LoadPart(Optional file As String = Nothing, Optional importButton As Boolean = False) As List(Of String)
         Dim data = DirectCast(_cad.GetInspectionProperties(), CADData)
-        data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = If(file, PartFile())
+        If Not importButton Then data.GetDataForWorkpieceType(_app.CurrentWP.Type).CADFilename = If(file, PartFile())
         Dim before = _cad.Model
         Return Ui.Dialogs(Sub()
-                              _cad.SetInspectionProperties(_app.Insp, data)
+                              If importButton Then _cad.CADControl.tbImportFile.PerformButtonClick() Else _cad.SetInspectionProperties(_app.Insp, data)
                               Dim sw = Stopwatch.StartNew()
                               While (Application.OpenForms.OfType(Of fmCADImport)().Any() OrElse (_cad.Model Is before AndAlso _cad.CurrentFilename <> "")) AndAlso sw.ElapsedMilliseconds < 10000
                                   Application.DoEvents()
                               End While
-                          End Sub, Sub(f) If Not TypeOf f Is fmCADImport Then f.Close())
+                          End Sub, Sub(f)
+                                       If f.GetType().DeclaringType Is GetType(CommonDialog) Then    ' the file dialog
+                                           Ui.ChooseFile(file)(f)
+                                       ElseIf Not TypeOf f Is fmCADImport Then
+                                           f.Close()
+                                       End If
+                                   End Sub)
     End Function
 
     ''' <summary>The host window shown as a user sees it, the host licensed for CAD programming first when asked.</summary>
@@ -57,11 +64,11 @@ Public Class VelvovexExtensionTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>A mouse click in the CAD view where it draws the model point (x, y).</summary>
-    Private Sub ClickView(x As Double, y As Double)
+    ''' <summary>A mouse click (left unless told) in the CAD view where it draws the model point (x, y).</summary>
+    Private Sub ClickView(x As Double, y As Double, Optional button As MouseButtons = MouseButtons.Left)
         Dim p = _cad.CADViewer.Map3DToXY(New VelvovexCADInterface.CADTypes.Coordinate3D(x, y, 0))
         For Each handler In {"OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_cad.CADViewerControl, {New MouseEventArgs(MouseButtons.Left, 1, CInt(p.X), CInt(p.Y), 0)})
+            GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(_cad.CADViewerControl, {New MouseEventArgs(button, 1, CInt(p.X), CInt(p.Y), 0)})
         Next
     End Sub
 
@@ -103,6 +110,18 @@ Public Class VelvovexExtensionTests
         File.WriteAllText(bad, "torus 0 0 0 5 1")
         Assert.Contains(LoadPart(bad), Function(t) t.Contains(MyLanguageFile.MsgString(LS.liModelFailedToBeImported)))
         Assert.Empty(_cad.CADViewer.Shapes)
+    End Sub
+
+    <Fact>
+    Public Sub ImportDialog_FileFailingOnItsSecondLineLeavesNoModel()
+        ShowHost(programmingLicence:=True)
+        Dim bad = Path.GetTempFileName()
+        File.WriteAllLines(bad, {"box 0 0 0 50 50 10", "torus 25 25 10 8 2"})
+        Assert.Contains(LoadPart(bad, importButton:=True), Function(t) t.Contains(MyLanguageFile.MsgString(LS.liModelFailedToBeImported)))
+        Assert.False(_cad.ModelLoaded)
+        Assert.Empty(_cad.CADViewer.Shapes)
+        Dim q As New VelvovexCAD.ClosestPointQuery With {.testPoint = New CoOrdinate(25, 25, 10), .whatToFind = VelvovexCAD.EntityType.Face}
+        Assert.Equal(VelvovexCAD.EntityType.None, VelvovexCAD.Model_FindClosestPoint(VelvovexCAD.GeometryEngine_GetModel(1), q))
     End Sub
 
     <Fact>
@@ -269,6 +288,28 @@ Public Class VelvovexExtensionTests
     End Sub
 
     <Fact>
+    Public Sub CadOutput_RefreshAndSaveAsStepWriteACircleAndTheFeatureAfterIt()
+        ShowHost()
+        Dim circle As Object = Nothing, point As Object = Nothing
+        _app.DME.AppInvoke_AppCommand("CreateFeature", "Circle", circle)
+        DirectCast(circle, Feature).Template = New CircleDefinition With {.Valid = True, .Centre = New CoOrdinate(40, 45, 15), .Rad = 10, .Plane = New Plane With {.Normal = New Vector(0, 0, 1)}}
+        _app.DME.AppInvoke_AppCommand("CreateFeature", "Point", point)
+        DirectCast(point, Feature).Template = New PointDefinition With {.Valid = True, .Point = New CoOrdinate(5, 6, 7)}
+        Assert.Empty(Ui.Dialogs(Sub()
+                                    _cad.CADControl.tbRefreshCADOutput.PerformClick()
+                                    Pump(500)
+                                End Sub))
+        Dim stepFile = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".stp")
+        Ui.Dialogs(Sub()
+                       _cad.CADControl.tbSaveAsSTEP.PerformClick()
+                       Pump(500)
+                   End Sub, Ui.ChooseFile(stepFile))
+        Dim text = File.ReadAllText(stepFile)
+        Assert.Matches("CYLINDRICAL_SURFACE\('face \d+',#\d+,10\.000000,10\.000000,", text)
+        Assert.Contains("CARTESIAN_POINT('',(5.000000,6.000000,7.000000))", text)
+    End Sub
+
+    <Fact>
     Public Sub CtrlKeys_SendMeasureCommandsToHost()
         Dim processKey = GetType(ucCAD).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim msg As New Message
@@ -334,6 +375,37 @@ Public Class VelvovexExtensionTests
         Assert.True(form.tbOK.Visible)
         Assert.True(_cad.WorkpieceTypeProperties.TransformCADToMachineSet)
         Assert.Equal(1.0, _cad.MachineToCad(New Vector(0, 1, 0)).i, 3)
+        form.tbOK.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub XYAlign_RightAndMiddleClicksTakeNoPoint()
+        ShowHost(programmingLicence:=True)
+        LoadPart()
+        _cad.CADControl.tbXYAlign.PerformClick()
+        ClickView(90, 5, MouseButtons.Right)
+        Assert.True(_cad.CADControl.cmCADTools.Visible)    ' the right button's CAD tools menu
+        _cad.CADControl.cmCADTools.Close()
+        ClickView(90, 5, MouseButtons.Middle)
+        Assert.Empty(_cad.Scene.Markup.Visuals.OfType(Of SphereVisual)())
+        ClickView(90, 5)
+        Assert.Single(_cad.Scene.Markup.Visuals.OfType(Of SphereVisual)())    ' the origin's marker
+        Application.OpenForms.OfType(Of fmAlignCADToMachine)().Single().tbCancel.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub XYAlign_TopFaceClickedBecomesTheMachinesTop()
+        ShowHost(programmingLicence:=True)
+        Dim model = Path.GetTempFileName()
+        File.WriteAllLines(model, {"box 10 5 0 130 85 15", "face 0 0 30 20 0 30 20 20 40"})
+        LoadPart(model)
+        _cad.CADControl.tbXYAlign.PerformClick()
+        Dim form = Application.OpenForms.OfType(Of fmAlignCADToMachine)().Single()
+        form.tbSetTopFace.PerformClick()
+        ClickView(15, 4)    ' on the slanted face, normal (0, -0.447, 0.894)
+        Pump(1500)          ' the alignment is taken once the view has turned
+        Assert.True(form.tbOK.Visible)
+        Assert.Equal(1.0, _cad.MachineToCad(New Vector(0, -1, 2, True)).k, 3)
         form.tbOK.PerformClick()
     End Sub
 
