@@ -29,6 +29,7 @@ namespace Cmm.Tests
             if (!dir.EndsWith("/")) setup.ApplicationBase = dir + "/";
             form = Ui.Show(new VelbetorCmmControlForm());
             sim = Registry.Controllers.Last().Machine;
+            Run(0);   // the form's timer has synced its boxes (Enable starts checked) with the controller, as a user sees it
         }
 
         public void Dispose()
