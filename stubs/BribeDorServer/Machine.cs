@@ -386,9 +386,13 @@ namespace BribeDorServer
         public int AxesOf(Segment s)
         {
             int mask = s.DatumAxes;
+            Vec a = s.Path(0);
             for (int k = 1; k <= 16; k++)
+            {
+                Vec b = s.Path(k / 16.0);
                 for (int i = 0; i < Axes.Count; i++)
-                    if (Math.Abs(s.Path(k / 16.0)[i] - s.Path(0)[i]) > 1e-9) mask |= 1 << i;
+                    if (Math.Abs(b[i] - a[i]) > 1e-9) mask |= 1 << i;
+            }
             return mask;
         }
 

@@ -28,13 +28,14 @@ namespace BribeDorServer
         {
             Machine m = controller.Machine;
             m.Update();
+            Vec shown = m.Shown(m.Position);
             text.Text = string.Join("\r\n", new[]
             {
                 "Power: " + m.PowerStatus,
                 "Machine: " + m.MachineType,
                 "Axes homed: " + m.AxesHomed + ", in motion: " + m.Moving + ", in error: " + m.InError,
                 "Probe: " + (m.ProbeEnabled ? "on" : "off") + ", offset " + m.ProbeOffset,
-            }.Concat(m.Axes.Select((a, i) => string.Format("{0}: {1:0.000}  {2}{3}", a.Name, m.Shown(m.Position)[i],
+            }.Concat(m.Axes.Select((a, i) => string.Format("{0}: {1:0.000}  {2}{3}", a.Name, shown[i],
                 a.Enabled ? "enabled" : "disabled", a.Homed ? ", homed" : ""))));
         }
     }

@@ -802,8 +802,10 @@ static short focus(unsigned short id, unsigned short handle, unsigned short axis
 {
     OPEN_OR_FAIL;
     Motion *mo = motion(id);
+    static const char XYZ[] = "XYZ";
     int i = axis_index(axisid);
-    const char *xyz = i < 0 ? 0 : strchr("XYZ", M.axis[i].name);
+    const char *xyz = i < 0 || !M.axis[i].name ? 0 : strchr(XYZ, M.axis[i].name);
+    int f = xyz ? (int)(xyz - XYZ) : -1;                 /* the axis is X, Y or Z (0-2) */
     if (!mo) return fail(motionIllegalMotionId);
     if (!C.cam_open) return fail(motionCamMotionError);
     if (i < 0) return fail(motionNonExistantAxisId);
@@ -823,8 +825,8 @@ static short focus(unsigned short id, unsigned short handle, unsigned short axis
     m.blk[0].target = m.start[0] + (neg_dir ? -distance : distance);
     double q[3];                                         /* the other axes over the part: its face in focus */
     for (int k = 0; k < 3; k++) q[k] = xyz_axis(k) < 0 ? 0 : planned_position(mo, xyz_axis(k));
-    if (xyz && *xyz) q[xyz - "XYZ"] = (M.part_min[xyz - "XYZ"] + M.part_max[xyz - "XYZ"]) / 2;
-    double face = xyz && *xyz && in_part(q, 0) ? M.part_max[xyz - "XYZ"] : INFINITY;
+    if (f >= 0) q[f] = (M.part_min[f] + M.part_max[f]) / 2;
+    double face = f >= 0 && in_part(q, 0) ? M.part_max[f] : INFINITY;
     if (m.start[0] >= face) m.blk[0].target = fmax(m.blk[0].target, face);
     double lo = fmin(m.start[0], m.blk[0].target), hi = fmax(m.start[0], m.blk[0].target);
     m.focus_posn = fmax(lo, fmin(hi, face));
