@@ -53,7 +53,7 @@ namespace BribeDorServer
                 Vec end = (hit ?? nominal - n * m.DistanceSearch) - m.ProbeOffset;
                 var search = Segment.Line(start - m.ProbeOffset, end);
                 search.Probing = true;
-                if (hit != null) search.Done = () => { touched.Add(hit.Value); m.Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, handle, new Point(hit.Value), new Point(n))); };
+                if (hit != null) search.Done = () => { touched.Add(hit.Value); m.Post(new ProbeItem(ProbeEventTypes.ProbeTriggeredType, handle, new Point(m.Shown(hit.Value)), new Point(n))); };
                 last = Segment.Line(end, start - m.ProbeOffset);
                 last.Backoff = true;
                 ControllerErrorCodes r = m.Queue(Segment.Line(at, start - m.ProbeOffset), handle, true, m.Speed);
