@@ -577,6 +577,19 @@ namespace AxisTuner
             /* get params for selected axis */
             m_nSelectedAxis = AxisComboBox.SelectedIndex;
 
+            /* Force the shared io text boxes to be repainted for the new axis */
+            if (m_nSelectedAxis != -1)
+            {
+                unsafe
+                {
+                    for (i = 0; i < m_NumAxisDigitalInputs; i++)
+                    {
+                        m_nAxisInputValues[m_nSelectedAxis * m_NumAxisDigitalInputs + i] = int.MinValue;
+                        m_nAuxAxisInputValues[m_nSelectedAxis * m_NumAxisDigitalInputs + i] = int.MinValue;
+                    }
+                }
+            }
+
             try
             {
                 decimal fTemp;
@@ -1188,7 +1201,7 @@ namespace AxisTuner
                 }
             }
 
-            if (String.IsNullOrEmpty(StatusTextBox.Text) || (m_ErrValue == 0))
+            if (String.IsNullOrEmpty(StatusTextBox.Text) || (m_ErrValue == 0) || (ErrNum == 0))
             {
                 if ((m_ErrValue != ErrNum) && (ErrNum != -44))  /* Test if pending ignore */
                 {
