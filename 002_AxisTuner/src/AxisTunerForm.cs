@@ -381,10 +381,10 @@ namespace AxisTuner
 
 				Ip = (IntPtr)Module1.Velbetor_Load_Icon(instancePtr.ToPointer());
 
-				// Icon.FromHandle does not take ownership of the native handle, so the form's icon
-				// is only valid while that handle is alive; the handle is released on the next
-				// line.
-				Icon = Icon.FromHandle(Ip);
+				// Icon.FromHandle does not take ownership of the native handle, so the form keeps
+				// its own copy of the icon, which stays valid after the handle is released on the
+				// next line.
+				Icon = (Icon)Icon.FromHandle(Ip).Clone();
 
 				// The native icon handle is released straight after it is wrapped, so no handle is
 				// left to free in Dispose.
@@ -617,47 +617,55 @@ namespace AxisTuner
 				// constructor, so they are freed here without a null check. The sized I/O buffers
 				// below are only freed when they were allocated.
 				Module1.delete((void *)m_DisplayStates);
+				m_DisplayStates = null;
 
 				
 				if(m_nAxisInputValues != null)
-					Module1.delete((void *)m_nAxisInputValues);
+					{ Module1.delete((void *)m_nAxisInputValues); m_nAxisInputValues = null; }
 				
 				if(m_nDriveEnabled != null)
-					Module1.delete((void *)m_nDriveEnabled);
+					{ Module1.delete((void *)m_nDriveEnabled); m_nDriveEnabled = null; }
 				
 				if(m_nInputValues != null)
-					Module1.delete((void *)m_nInputValues);
+					{ Module1.delete((void *)m_nInputValues); m_nInputValues = null; }
 				
 				if(m_nOutputValues != null)
-					Module1.delete((void *)m_nOutputValues);					
+					{ Module1.delete((void *)m_nOutputValues); m_nOutputValues = null; }
 				
 				if(m_nTtlInputValues != null)
-					Module1.delete((void *)m_nTtlInputValues);
+					{ Module1.delete((void *)m_nTtlInputValues); m_nTtlInputValues = null; }
 				
 				if(m_nTtlOutputValues != null)
-					Module1.delete((void *)m_nTtlOutputValues);
+					{ Module1.delete((void *)m_nTtlOutputValues); m_nTtlOutputValues = null; }
 				
 				if(m_nPicsInputValues != null)
-					Module1.delete((void *)m_nPicsInputValues);
+					{ Module1.delete((void *)m_nPicsInputValues); m_nPicsInputValues = null; }
 				
 				if(m_nPicsOutputValues != null)
-					Module1.delete((void *)m_nPicsOutputValues);
+					{ Module1.delete((void *)m_nPicsOutputValues); m_nPicsOutputValues = null; }
 				
 				if(m_nAuxAxisInputValues != null)
-					Module1.delete((void *)m_nAuxAxisInputValues);
+					{ Module1.delete((void *)m_nAuxAxisInputValues); m_nAuxAxisInputValues = null; }
 
 				// Native memory is freed only on the disposing path; a finalizer-only path leaves
 				// these blocks allocated.
 				Module1.delete((void *)m_pAutoAxisPositions1);
+				m_pAutoAxisPositions1 = null;
 				Module1.delete((void *)m_pAutoAxisPositions2);
+				m_pAutoAxisPositions2 = null;
 
 
 				Module1.delete((void *)m_nAxisIndexes);
+				m_nAxisIndexes = null;
 				Module1.delete((void *)m_nOutputAxisIndexes);
+				m_nOutputAxisIndexes = null;
 
 				Module1.delete((void *)m_pbDisableLimits);
+				m_pbDisableLimits = null;
 				Module1.delete((void *)m_pdPosLimits);
+				m_pdPosLimits = null;
 				Module1.delete((void *)m_pdNegLimits);
+				m_pdNegLimits = null;
 
 			}
 			// Called on both paths so the base form releases its window handle whether or not
