@@ -49,7 +49,7 @@ namespace AxisTuner {
             IntPtr hInst = System.Runtime.InteropServices.Marshal.GetHINSTANCE(System.Reflection.Assembly.GetExecutingAssembly().GetModules()[0]);
             IntPtr hIconImage = (IntPtr)_libn5api_wrapperPINVOKE.Velbetor_Load_Icon(hInst.ToPointer());
             
-            this.Icon = System.Drawing.Icon.FromHandle(hIconImage);
+            this.Icon = (System.Drawing.Icon)System.Drawing.Icon.FromHandle(hIconImage).Clone();
 
             _libn5api_wrapperPINVOKE.Velbetor_Destroy_Icon((void*)hIconImage);
 
@@ -1244,7 +1244,6 @@ namespace AxisTuner {
                 }
                 while (drng > 10.0);
             }
-            drng = tmprng;
             if (tmprng < 1.0)
             {
                 do
