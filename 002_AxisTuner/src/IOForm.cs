@@ -58,12 +58,12 @@ namespace AxisTuner
                 InitializeComponent();
 
                 // Loads the icon from this module through the native call. The native handle is
-                // destroyed right after Icon.FromHandle, so the form relies on the icon that
-                // FromHandle built.
+                // destroyed right after Icon.FromHandle, so the form uses a copy of the icon
+                // that FromHandle built.
                 IntPtr h = Marshal.GetHINSTANCE(System.Reflection.Assembly.GetExecutingAssembly().GetModules()[0]);
                 void* p = (void*)h;
                 IntPtr handle   = (IntPtr)Module1.Velbetor_Load_Icon(p);
-                System.Drawing.Icon icon = System.Drawing.Icon.FromHandle(handle);
+                System.Drawing.Icon icon = (System.Drawing.Icon)System.Drawing.Icon.FromHandle(handle).Clone();
 
                 Module1.Velbetor_Destroy_Icon((void*)handle);
                 Icon            = icon;
