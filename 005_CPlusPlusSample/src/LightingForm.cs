@@ -587,8 +587,11 @@ namespace CPlusPlusSample
                 // width 4 on 32 LEDs give start -1 → 31 and end 2, which is the wrap-around case
                 // handled by currentLED > width. For 16 LEDs the lowest start is -15 - 7 = -22,
                 // still positive after adding 32.
-                currentLED = (currentLED + 32) % count;
-                width = (width + 32) % count;
+                if ( 0 < count )
+                {
+                    currentLED = (currentLED + 32) % count;
+                    width = (width + 32) % count;
+                }
 
                 int i = 0;
                 int k = 0;
