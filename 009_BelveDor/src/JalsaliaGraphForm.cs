@@ -928,7 +928,7 @@ namespace BelveDor
 
         public void SetAxisList(int nNumAxes, int nAxisIndex)
         {
-            m_nAxisIndex = 0;
+            m_nAxisIndex = nAxisIndex;
             m_nNumAxes = nNumAxes;
         }
 
