@@ -3012,7 +3012,8 @@ namespace VelbetorCmmControlPanel
 		/// </summary>
 		private void OnClose(object sender, System.EventArgs e)
 		{
-			Close();
+			if(!(e is FormClosingEventArgs))
+				Close();
 		}
 
 		private BribeDor.ControllerErrorCodes JogAxis(short Axis, bool bPos)
@@ -3328,7 +3329,7 @@ namespace VelbetorCmmControlPanel
 				if(error != BribeDor.ControllerErrorCodes.Cntrl_ERR_NONE)
 					ErrorTextBox.Text = axController.ErrorText(error);
 			}				
-			m_JogClearMask = (short)(1 << m_JogAxis);
+			m_JogClearMask = (short)(m_JogAxis != -1 ? (1 << m_Axis4Index) : 0);
 			m_JogAxis = -1;
 			m_JogUp = false;
 		}
@@ -3440,7 +3441,7 @@ namespace VelbetorCmmControlPanel
 				if(error != BribeDor.ControllerErrorCodes.Cntrl_ERR_NONE)
 					ErrorTextBox.Text = axController.ErrorText(error);
 			}				
-			m_JogClearMask = (short)(1 << m_JogAxis);
+			m_JogClearMask = (short)(m_JogAxis != -1 ? (1 << m_Axis4Index) : 0);
 			m_JogAxis = -1;
 			m_JogUp = false;
 		}
@@ -3591,10 +3592,10 @@ namespace VelbetorCmmControlPanel
 			double a = 0;
 			double b = 0;
 
-			// Both combo texts must parse as numbers in the current culture; double.Parse throws
-			// on empty or non-numeric text.
-			a = double.Parse(APosComboBox.Text);
-			b = double.Parse(BPosComboBox.Text);
+			// Both combo texts must parse as numbers in the current culture; on empty or
+			// non-numeric text nothing is sent.
+			if(!double.TryParse(APosComboBox.Text, out a) || !double.TryParse(BPosComboBox.Text, out b))
+				return;
 			BribeDor.ProbeHeadControllerErrorCodes error = axController.ProbeHeadController.RotateAB (a,b);         
 			if( error != BribeDor.ProbeHeadControllerErrorCodes.PanelProbeHeadController_ERR_NONE )
 			{
