@@ -2548,6 +2548,17 @@ namespace BribeDorSampleAppCSharp
                     CirclePts[3].z = Centre.z + m_dRadius;
                     break;
             }
+            // The straight move to the last corner comes first, so the first arc starts on the
+            // circle and the four arcs end back at that corner.
+            Result = Controller.Motion.Linear(m_xyzHandle, m_ProbeMode, CirclePts[3].x, CirclePts[3].y, CirclePts[3].z, true);
+            if (Result != ControllerErrorCodes.cerNone)
+            {
+                AddStatusText("Error on Circular Move Initial Move : " + Result.ToString());
+            }
+            else
+            {
+                AddInuseHandles(m_xyzHandle);
+            }
             sCount2 = 0;
             for (sCount = 0; sCount < 4; sCount++)
             {
