@@ -731,7 +731,7 @@ namespace DalriTec
 
                                 int nChannelIndex = -1;
                                 int nCompareChannelIndex = -1;
-                                for (int j = 0; j < 16; j++)
+                                for (int j = 15; j >= 0; j--)
                                 {
                                     string TestString = "Axis" + j.ToString();
                                     if (Entry1.m_RegLocation.Contains(TestString))
@@ -753,7 +753,7 @@ namespace DalriTec
                                     {
                                         BackupEntryClass Entry2 = FindMatchingMasterBackup(j);
 
-                                        for (int k = 0; k < 16; k++)
+                                        for (int k = 15; k >= 0; k--)
                                         {
                                             string TestString = "Axis" + k.ToString();
                                             if (Entry2.m_RegLocation.Contains(TestString))
@@ -1383,7 +1383,10 @@ namespace DalriTec
                 }
                 // When -1 was among the found values, the loop above fills slots 0 to nNumFound-2,
                 // and this puts -1 in the last one.
-                Index[nNumFound - 1] = -1;
+                if (nID < nNumFound)
+                {
+                    Index[nNumFound - 1] = -1;
+                }
                 pNumEntries = nNumFound;
 
                 return Index;
@@ -1472,7 +1475,10 @@ namespace DalriTec
                         }
                     }
                 }
-                Index[nNumFound - 1] = -2;
+                if (nID < nNumFound)
+                {
+                    Index[nNumFound - 1] = -2;
+                }
                 pNumEntries = nNumFound;
 
                 return Index;

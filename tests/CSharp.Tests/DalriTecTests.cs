@@ -134,6 +134,22 @@ namespace Cmm.Tests
         }
 
         [Fact]
+        public void SortsKeepTheHighestIndexAndAxisWhenEveryEntryHasOne()
+        {
+            string file = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".xml"), entry =
+                "<ArchiveEntries><RegKey>Gain</RegKey><RegLocation>SOFTWARE\\Velbetor\\Velbetor004\\Axis{0}</RegLocation><KeyType>1</KeyType><RegDataType>4</RegDataType><VelbetorId>4</VelbetorId><Index>{0}</Index><Value>1{0}</Value></ArchiveEntries>";
+            File.WriteAllText(file, "<Backup><Path>C:\\Backup</Path>" + string.Format(entry, 3) + string.Format(entry, 0) + "</Backup>");
+            using (var form = Ui.Show(new ViewCompareForm(file, null)))
+            {
+                var sort = Ui.Find<ComboBox>(form, "SortByComboBox");
+                sort.SelectedIndex = 2;
+                Assert.Equal(new[] { "0", "3" }, List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[2].Text));
+                sort.SelectedIndex = 4;
+                Assert.Equal(new[] { "Axis0", "Axis3" }, List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[1].Text.Substring(11).Split('\\')[4]));
+            }
+        }
+
+        [Fact]
         public void DiffByComparesAxesOrChannelsOfTheMasterAlone()
         {
             using (var form = Ui.Show(new ViewCompareForm(Data("master.xml"), null)))
