@@ -554,6 +554,8 @@ namespace NorbeNex
 
         private void BtnStore_Click(object sender, RoutedEventArgs e)
         {
+            if (_controller.Tools.CurrentTool() == null) return;
+
             ControllerErrorCodes result = _controller.Tools.CurrentTool().Store(StoreHandle);
             
             if (result != ControllerErrorCodes.ControllerNoError)
@@ -650,8 +652,8 @@ namespace NorbeNex
         private void OnMotionEvent(ClassMotionItem item)
         {
             Dispatcher.Invoke(() => {
-                // A failure also falls through to the handle switch below, so the buttons disabled
-                // here can be re-enabled by the matching handle case.
+                // A failure skips the handle switch below, so the buttons disabled here stay
+                // disabled until a reset.
                 if (item.EventType == MotionEventTypes.MotionFailureType)
                 {
                     MessageBox.Show("Motion failure", "Error", MessageBoxButton.OK, MessageBoxImage.Error);
@@ -663,6 +665,8 @@ namespace NorbeNex
                     IsIdle = true;
 
                     UpdateUI();
+
+                    return;
                 }
                 
                 switch (item.Handle)
