@@ -62,6 +62,10 @@ namespace Velbetor
 			{
 				// Both branches free the same pointer, so the flag only chooses the route, not
 				// whether the block is freed.
+				if (native == null)
+				{
+					return;
+				}
 				if (h != false)
 				{
 					NativeModule.delete(native);
@@ -70,6 +74,7 @@ namespace Velbetor
 				{
 					this.FinalizeNative();
 				}
+				native = null;
 			}
 
 			public void Dispose()
