@@ -101,7 +101,7 @@ namespace HelpMe
                                 foundFiles.Add(new FileInfo(filePath, fileVersion));
                             }
                         }
-                        catch (UnauthorizedAccessException)
+                        catch (Exception)
                         {
                             if (exiting)
                                 return foundFiles;
