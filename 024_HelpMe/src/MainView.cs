@@ -214,9 +214,9 @@ namespace HelpMe
 
             _outputTextBox.Text += "\n" + divider;
             // Both config files are read from the Windows directory, not from the paths the search
-            // found. If a file is absent, the StreamReader constructor throws and the rest of
-            // ScanSystem does not run.
+            // found. A file that is absent is skipped.
             _outputTextBox.Text += "\tSystem.cfg file (read from " + Environment.GetEnvironmentVariable("windir") + "\\system.cfg)\n\n";
+            if (System.IO.File.Exists(Environment.GetEnvironmentVariable("windir") + "\\system.cfg"))
             using (System.IO.StreamReader configFile = 
                        new System.IO.StreamReader(Environment.GetEnvironmentVariable("windir") + "\\system.cfg"))
             {
@@ -224,6 +224,7 @@ namespace HelpMe
             }
             _outputTextBox.Text += "\n" + divider;
             _outputTextBox.Text += "\tAxis.cfg file (read from " + Environment.GetEnvironmentVariable("windir") + "\\axis.cfg)\n\n";
+            if (System.IO.File.Exists(Environment.GetEnvironmentVariable("windir") + "\\axis.cfg"))
             using (System.IO.StreamReader configFile =
                        new System.IO.StreamReader(Environment.GetEnvironmentVariable("windir") + "\\axis.cfg"))
             {
@@ -252,11 +253,19 @@ namespace HelpMe
             // The scan runs on the UI thread, so the timer only ticks inside the DoEvents calls
             // made during ScanSystem. Disabling it and hiding the label afterwards means the label
             // never stays visible after a scan.
+            _rescanButton.Enabled = false;
             timer1.Enabled = true;
             _workingLabel.Visible = true;
-            ScanSystem();
-            timer1.Enabled = false;
-            _workingLabel.Visible = false;
+            try
+            {
+                ScanSystem();
+            }
+            finally
+            {
+                timer1.Enabled = false;
+                _workingLabel.Visible = false;
+                _rescanButton.Enabled = true;
+            }
             // A close asked for during the search was held until the search stopped.
             if (isExiting) Close();
         }

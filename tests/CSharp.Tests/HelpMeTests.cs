@@ -30,6 +30,25 @@ namespace Cmm.Tests
         }
 
         [Fact]
+        public void GenerateCompletesOnAMachineWithoutConfigFiles()
+        {
+            string windir = Environment.GetEnvironmentVariable("windir"), empty = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
+            Directory.CreateDirectory(empty);
+            Environment.SetEnvironmentVariable("windir", empty);
+            try
+            {
+                using (var form = Ui.Show(new MainView()))
+                {
+                    Ui.Find<Button>(form, "_rescanButton").PerformClick();
+                    Assert.StartsWith("Complete.", ((ToolStripStatusLabel)Field(form, "_statusLabel")).Text);
+                    Assert.False(Ui.Find<Label>(form, "_workingLabel").Visible);
+                    Assert.True(Ui.Find<Button>(form, "_rescanButton").Enabled);
+                }
+            }
+            finally { Environment.SetEnvironmentVariable("windir", windir); }
+        }
+
+        [Fact]
         public void CopyToClipboardHoldsTheReport()
         {
             using (var form = Ui.Show(new MainView()))
