@@ -1,5 +1,6 @@
 namespace Velbetor
 {
+    using System;
     using System.Runtime.InteropServices;
 
     /// <summary>
@@ -59,11 +60,16 @@ namespace Velbetor
         private const string DLLImportReference = "lghtlb64.dll";
 
         /// <summary>
-        /// The returned native string is marshalled into a managed string by the runtime's default
-        /// string-return rules.
+        /// The returned native string is owned by the driver and is copied into a managed string
+        /// without being freed.
         /// </summary>
+        public static string lightlib_version()
+        {
+            return Marshal.PtrToStringAnsi(lightlib_version_native());
+        }
+
         [DllImport("lghtlb64.dll", EntryPoint = "lightlib_version", ExactSpelling = true)]
-        public static extern string lightlib_version();
+        private static extern IntPtr lightlib_version_native();
 
         [DllImport("lghtlb64.dll", EntryPoint = "open_light", ExactSpelling = true)]
         public static extern short open_light();

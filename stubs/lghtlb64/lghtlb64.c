@@ -76,8 +76,8 @@ static void step(void)
 
 const char *lightlib_version(void)
 {
-    /* The caller's marshaller frees the returned string, so it is heap memory. */
-    return strdup("lghtlb64 stand-in 1.0");
+    /* The string is the driver's own; the caller copies it. */
+    return "lghtlb64 stand-in 1.0";
 }
 
 short open_light(void)
