@@ -5,7 +5,7 @@ using System.Runtime.InteropServices;
 namespace Velbetor
 {
     /// <summary>
-    /// cntrl32.dll functions that 019 and 007 call and Cntrl.2.cs does not declare, and the
+    /// cntrl32.dll functions that 019 and 007 call and Cntrl.Functions.cs does not declare, and the
     /// attribute enums of their API generation. Each returns 0 on failure, with the reason
     /// from motion_result().
     /// </summary>

@@ -54,7 +54,7 @@ Partial Friend Class ucCAD
         Tool = 2048
     End Enum
 
-    ' Shortcut menu items named by ShortcutButton_Click (ucCAD.10) that this version has no
+    ' Shortcut menu items named by ShortcutButton_Click (ucCAD.ShortcutButtons.vb) that this version has no
     ' menu entries for; they stay Nothing.
     Friend WithEvents tbRedrawLabels As ToolStripMenuItem
     Friend WithEvents tbMarkerLineWidth As ToolStripMenuItem
