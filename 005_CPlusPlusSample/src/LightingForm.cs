@@ -378,7 +378,7 @@ namespace CPlusPlusSample
             {
                 m_Leds.Clear();
 
-                LED[] tempding = new LED[64];
+                LED[] unordered = new LED[64];
 
                 // lay down the inner ring of LEDS (2->64) CCW
                 for ( int i = 2; i < (64 + 2); i += 4 )
@@ -395,10 +395,10 @@ namespace CPlusPlusSample
                     // Even positions (index, index2) use radii 65 and 85, and odd positions
                     // (index3, index4) use radii 75 and 95. This staggers neighbouring pairs so
                     // they don't overlap.
-                    tempding[index] = new LED( Math.Cos( postionAngle ) * 65 + 123, 122 -
+                    unordered[index] = new LED( Math.Cos( postionAngle ) * 65 + 123, 122 -
                                                 Math.Sin( postionAngle ) * 65, m_isPowerOn, GetBrushFromIntensity() );
 
-                    tempding[index2] = new LED( Math.Cos( postionAngle ) * 85 + 123, 122 -
+                    unordered[index2] = new LED( Math.Cos( postionAngle ) * 85 + 123, 122 -
                                                 Math.Sin( postionAngle ) * 85, m_isPowerOn, GetBrushFromIntensity() );
 
                     int index3 = i;
@@ -406,10 +406,10 @@ namespace CPlusPlusSample
 
                     postionAngle = (index3) * (Math.PI / (m_maxDirection + 1));
 
-                    tempding[index3] = new LED( Math.Cos( postionAngle ) * 75 + 123, 122 -
+                    unordered[index3] = new LED( Math.Cos( postionAngle ) * 75 + 123, 122 -
                                                 Math.Sin( postionAngle ) * 75, m_isPowerOn, GetBrushFromIntensity() );
 
-                    tempding[index4] = new LED( Math.Cos( postionAngle ) * 95 + 123, 122 -
+                    unordered[index4] = new LED( Math.Cos( postionAngle ) * 95 + 123, 122 -
                                                 Math.Sin( postionAngle ) * 95, m_isPowerOn, GetBrushFromIntensity() );
                 }
 
@@ -417,7 +417,7 @@ namespace CPlusPlusSample
                 // So we just put them in in the correct order here.
                 for ( int i = 0; i < 64; i++ )
                 {
-                    m_Leds.Add( tempding[i] );
+                    m_Leds.Add( unordered[i] );
                 }
                 LightRingGroupBox.Invalidate();
             }

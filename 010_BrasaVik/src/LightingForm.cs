@@ -666,13 +666,13 @@ namespace BrasaVik
             if (m_Leds.Count != 16)
             {
                 m_Leds.Clear();
-                int nIntensity = 80;
-                int num2 = 122;
-                int num3 = 123;
+                int radius = 80;
+                int centreY = 122;
+                int centreX = 123;
 
                 for (int i = 0; i < 16; i++)
                 {
-                    m_Leds.Add(new LED(num3 + (nIntensity * Math.Cos(((15.5 - i) / 8.0) * Math.PI)), num2 - (nIntensity * Math.Sin(((15.5 - i) / 8.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity()));
+                    m_Leds.Add(new LED(centreX + (radius * Math.Cos(((15.5 - i) / 8.0) * Math.PI)), centreY - (radius * Math.Sin(((15.5 - i) / 8.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity()));
                 }
             }
 
@@ -689,20 +689,20 @@ namespace BrasaVik
             if (m_Leds.Count != 64)
             {
                 m_Leds.Clear();
-                int num1 = 65;
-                int num2 = 85;
-                int num3 = 75;
-                int num4 = 95;
-                int num5 = 122;
-                int num6 = 123;
+                int innerRadius = 65;
+                int outerRadius = 85;
+                int offsetInnerRadius = 75;
+                int offsetOuterRadius = 95;
+                int centreY = 122;
+                int centreX = 123;
                 LED[] ledArray = new LED[64];
 
                 for (int i = 0; i < 64; i += 4)
                 {
-                    ledArray[i] = new LED(num6 + (num1 * Math.Cos((i / 32.0) * Math.PI)), num5 - (num1 * Math.Sin((i / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
-                    ledArray[i + 1] = new LED(num6 + (num2 * Math.Cos((i / 32.0) * Math.PI)), num5 - (num2 * Math.Sin((i / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
-                    ledArray[i + 2] = new LED(num6 + (num3 * Math.Cos(((i + 2) / 32.0) * Math.PI)), num5 - (num3 * Math.Sin(((i + 2) / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
-                    ledArray[i + 3] = new LED(num6 + (num4 * Math.Cos(((i + 2) / 32.0) * Math.PI)), num5 - (num4 * Math.Sin(((i + 2) / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
+                    ledArray[i] = new LED(centreX + (innerRadius * Math.Cos((i / 32.0) * Math.PI)), centreY - (innerRadius * Math.Sin((i / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
+                    ledArray[i + 1] = new LED(centreX + (outerRadius * Math.Cos((i / 32.0) * Math.PI)), centreY - (outerRadius * Math.Sin((i / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
+                    ledArray[i + 2] = new LED(centreX + (offsetInnerRadius * Math.Cos(((i + 2) / 32.0) * Math.PI)), centreY - (offsetInnerRadius * Math.Sin(((i + 2) / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
+                    ledArray[i + 3] = new LED(centreX + (offsetOuterRadius * Math.Cos(((i + 2) / 32.0) * Math.PI)), centreY - (offsetOuterRadius * Math.Sin(((i + 2) / 32.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
                 }
 
                 m_Leds.AddRange(ledArray);
@@ -719,16 +719,16 @@ namespace BrasaVik
             if (m_Leds.Count != 32)
             {
                 m_Leds.Clear();
-                int num1 = 75;
-                int num3 = 90;
-                int num5 = 122;
-                int num6 = 123;
+                int innerRadius = 75;
+                int outerRadius = 90;
+                int centreY = 122;
+                int centreX = 123;
                 LED[] ledArray = new LED[32];
 
                 for (int i = 0; i < 32; i += 2)
                 {
-                    ledArray[i] = new LED(num6 + (num1 * Math.Cos((i / 16.0) * Math.PI)), num5 - (num1 * Math.Sin((i / 16.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
-                    ledArray[i + 1] = new LED(num6 + (num3 * Math.Cos(((i + 1) / 16.0) * Math.PI)), num5 - (num3 * Math.Sin(((i + 1) / 16.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
+                    ledArray[i] = new LED(centreX + (innerRadius * Math.Cos((i / 16.0) * Math.PI)), centreY - (innerRadius * Math.Sin((i / 16.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
+                    ledArray[i + 1] = new LED(centreX + (outerRadius * Math.Cos(((i + 1) / 16.0) * Math.PI)), centreY - (outerRadius * Math.Sin(((i + 1) / 16.0) * Math.PI)), m_isPowerOn, GetBrushFromIntensity());
                 }
 
                 m_Leds.AddRange(ledArray);
