@@ -65,9 +65,9 @@ namespace BelveDor
             }
         }
 
-        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool flag)
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (flag)
+            if (disposing)
             {
                 try
                 {

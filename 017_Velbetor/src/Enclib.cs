@@ -58,7 +58,7 @@ namespace Velbetor
 			}
 
 			[HandleProcessCorruptedStateExceptions]
-			protected virtual unsafe void Dispose([MarshalAs(UnmanagedType.U1)] bool h)
+			protected virtual unsafe void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
 			{
 				// Both branches free the same pointer, so the flag only chooses the route, not
 				// whether the block is freed.
@@ -66,7 +66,7 @@ namespace Velbetor
 				{
 					return;
 				}
-				if (h != false)
+				if (disposing != false)
 				{
 					NativeModule.delete(native);
 				}
