@@ -117,7 +117,7 @@ Public Class CADProbe
     End Sub
 
     ''' <summary>
-    ''' Get the Offset - this will be zero'd in the MergeAPI for ONLC (issue #449).
+    ''' Get the Offset - this will be zero'd in the MergeAPI for ONLC.
     ''' </summary>
     Public Overrides ReadOnly Property Offset As Velvovex.GlobalTypes.CoOrdinate
         Get
