@@ -1379,6 +1379,8 @@ namespace AxisTuner {
                 {
                     // Dispose of any components that need disposing.
                     if (components != null) components.Dispose();
+                    // A second Dispose finds the memory already freed.
+                    if (m_FifoData == null) return;
 
                     // Cleanup any unmanaged memory used
                     Marshal.FreeHGlobal((IntPtr)m_FifoData[0]);
@@ -1390,6 +1392,7 @@ namespace AxisTuner {
                     Marshal.FreeHGlobal((IntPtr)m_bFifoFull);
                     Marshal.FreeHGlobal((IntPtr)m_nMultiAxisIndexes);
                     Marshal.FreeHGlobal((IntPtr)m_pScaleValues);
+                    m_FifoData = null;
                 }
                 finally
                 {

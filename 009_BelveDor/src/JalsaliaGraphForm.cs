@@ -209,6 +209,11 @@ namespace BelveDor
                 components.Dispose();
             }
 
+            // A second Dispose finds the memory already freed.
+            if (m_FifoData == null)
+            {
+                return;
+            }
             // Each inner data buffer is deleted before the pointer array that holds it, because
             // deleting the array first would lose those pointers.
             Module1.delete(m_FifoData[0]);
@@ -218,6 +223,7 @@ namespace BelveDor
             Module1.delete(m_bFifoFull);
             Module1.delete(m_nMultiAxisIndexes);
             Module1.delete(m_pScaleValues);
+            m_FifoData = null;
         }
         
         /*------------------------------------------------------------------------------
