@@ -22,6 +22,12 @@ namespace Cmm.Tests
                 i.SubItems[1].Text.Split('\\').Last() + i.SubItems[1].Text.Substring(8, 3) + "=" + i.SubItems[3].Text + "/" + i.SubItems[4].Text + ":" + i.ImageIndex).ToArray();
         }
 
+        /// <summary>Each row's registry key, from its leading backslash.</summary>
+        static string[] Keys(Form form)
+        {
+            return List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[1].Text.Substring(11)).ToArray();
+        }
+
         static Color Summary(Form form)
         {
             return ((Bitmap)Ui.Find<PictureBox>(form, "StatusPictureBox").Image).GetPixel(2, 2);
@@ -119,15 +125,14 @@ namespace Cmm.Tests
             using (var form = Ui.Show(new ViewCompareForm(Data("master.xml"), Data("comparison.xml"))))
             {
                 var sort = Ui.Find<ComboBox>(form, "SortByComboBox");
-                Func<string[]> keys = () => List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[1].Text.Substring(11)).ToArray();
                 sort.SelectedIndex = 1; // device groups in order of first appearance
-                Assert.Equal(new[] { @"\SOFTWARE\Velbetor\Velbetor004\Axis1\Gain", @"\SOFTWARE\Velbetor\Velbetor004\Axis0\Gain", @"\SOFTWARE\Velbetor\Velbetor001\Filter", @"\SOFTWARE\Velbetor\Velbetor001\Offset" }, keys());
+                Assert.Equal(new[] { @"\SOFTWARE\Velbetor\Velbetor004\Axis1\Gain", @"\SOFTWARE\Velbetor\Velbetor004\Axis0\Gain", @"\SOFTWARE\Velbetor\Velbetor001\Filter", @"\SOFTWARE\Velbetor\Velbetor001\Offset" }, Keys(form));
                 sort.SelectedIndex = 2; // indexes 0-15, then -1
                 Assert.Equal(new[] { "0", "1", "-1", "-1" }, List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[2].Text));
                 sort.SelectedIndex = 3; // differing, then one-sided, then identical
                 Assert.Equal(new[] { 0, 2, 2, 1 }, List(form).Items.Cast<ListViewItem>().Select(i => i.ImageIndex));
                 sort.SelectedIndex = 4; // axis 0, axis 1, then no axis
-                Assert.Equal(new[] { "Axis0", "Axis1" }, keys().Take(2).Select(k => k.Split('\\')[4]));
+                Assert.Equal(new[] { "Axis0", "Axis1" }, Keys(form).Take(2).Select(k => k.Split('\\')[4]));
                 sort.SelectedIndex = 0;
                 Assert.Equal(new[] { "Gain004=120/120:1", "Filter001=3/No Data:2", "Offset001=No Data/7:2", "Gain004=110/150:0" }, Rows(form));
             }
@@ -145,7 +150,7 @@ namespace Cmm.Tests
                 sort.SelectedIndex = 2;
                 Assert.Equal(new[] { "0", "3" }, List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[2].Text));
                 sort.SelectedIndex = 4;
-                Assert.Equal(new[] { "Axis0", "Axis3" }, List(form).Items.Cast<ListViewItem>().Select(i => i.SubItems[1].Text.Substring(11).Split('\\')[4]));
+                Assert.Equal(new[] { "Axis0", "Axis3" }, Keys(form).Select(k => k.Split('\\')[4]));
             }
         }
 
