@@ -117,7 +117,7 @@ Public Class MainForm
             WriteOut("Calling Cntrl.report_axis on index " + i.ToString())
             Dim axisId As UShort = CType(Me._axisId(i), UShort)
             If Cntrl.report_axis(Me._motionId, i, axisId) = 0 Then
-                MessageBox.Show("Failed to report axis: \n" + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + "\n\nThis application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("Failed to report axis: " + vbCrLf + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + vbCrLf + vbCrLf + "This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Cntrl.close_control()
                 Me.Close()
                 Exit Sub
@@ -133,7 +133,7 @@ Public Class MainForm
             Me._axisControl(i).servo_enable_req = 1
             WriteOut("Calling Cntrl.set_axis_control_by_id on index " + i.ToString())
             If Cntrl.set_axis_control_by_id(Me._axisId(i), Me._axisControl(i)) = 0 Then
-                MessageBox.Show("Failed to set axis control by ID: \n" + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + "\n\nThis application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("Failed to set axis control by ID: " + vbCrLf + [Enum].GetName(GetType(MOTION_ERROR_CODES), Cntrl.motion_result()) + vbCrLf + vbCrLf + "This application will now close", "File Load Failed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Cntrl.close_control()
                 Me.Close()
                 Exit Sub
