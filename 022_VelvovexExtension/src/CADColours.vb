@@ -287,6 +287,8 @@ Public Class CADPointsFitDebugOptions
    End Sub
 
    Public Sub CopyFrom(other As CADPointsFitDebugOptions)
+      ShowCADOutputBeforeFit = other.ShowCADOutputBeforeFit
+      ShowCADOutputAfterFit = other.ShowCADOutputAfterFit
       ShowAutoLinkPoints = other.ShowAutoLinkPoints
       ShowPointsBefore = other.ShowPointsBefore
       ShowPointsAfter = other.ShowPointsAfter
