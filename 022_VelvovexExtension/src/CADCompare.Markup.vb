@@ -370,6 +370,8 @@ Public Class CADCompareMarkup
 
                         If pt.LabelIndex = -1 Then
                             newLabelIndex(labelledPointIndex) = GetBestFreeLabel(pt, pt.PointIndex)
+                        Else
+                            newLabelIndex(labelledPointIndex) = pt.LabelIndex
                         End If
                     Next
                 End If
@@ -1479,6 +1481,7 @@ L0:
                 End If
                 ' Pressures are recalculated after every swap, so later comparisons in this pass
                 ' see the new assignment.
+                Array.Clear(rot, 0, rot.Length)
                 CalcPressures(crosses, rot, NewLabelIndexes, points)
             End If
         Next
