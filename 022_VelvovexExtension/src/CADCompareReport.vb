@@ -128,7 +128,7 @@ Public MustInherit Class CADCompareReport
                 If Parameters.AddPageBreakAfter Then
                     Parameters.Worksheet.AddHPageBreak(CurrentRow)
                 End If
-                If _itemNumber < (lastItem - 1) Then
+                If _itemNumber < lastItem Then
                     'Don't add rows for last item because we've already added a blank row above so there's 2 rows
                     AddRows(Parameters.Worksheet, 2, CurrentRow)
                 End If
