@@ -93,13 +93,14 @@ Public Class CADGraphicDetailsReport
                 CurrentRow = row
                 CurrentCol = col
             End If
-            CADSystem.ClearReportFeature()
         Catch ex As ReportManagerCore.ReportException
             ' Report exceptions are passed on unwrapped; any other exception is wrapped with
             ' the method name.
             Throw ex
         Catch ex As Exception
             Throw New A3DException("CADGraphicsDetails.DoReport()", ex, ex.Message)
+        Finally
+            CADSystem.ClearReportFeature()
         End Try
     End Sub
 
