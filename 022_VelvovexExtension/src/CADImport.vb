@@ -64,11 +64,14 @@ Public Class CADImport
     End Property
 
     ''' <summary>
-    ''' Only Initialising, Rendering, Aborted and Error count as idle. Done counts as busy, so Reset
+    ''' Only Initialising, Rendering, Aborted and Error count as idle, Initialising only while no
+    ''' import thread is running. Done counts as busy, so Reset
     ''' is needed before loading another file after a completed import.
     ''' </summary>
     Public ReadOnly Property Busy() As Boolean
         Get
+            Dim t As Threading.Thread = _importThread
+            If _state = CADTypes.FileLoadState.Initialising AndAlso t IsNot Nothing AndAlso t.IsAlive Then Return True
             If _state = CADTypes.FileLoadState.Initialising OrElse
                 _state = CADTypes.FileLoadState.Rendering OrElse
                 _state = CADTypes.FileLoadState.Aborted OrElse
@@ -162,6 +165,11 @@ Public Class CADImport
             ' join.
             _importThread = Nothing
         Catch ex As Exception
+            If Not _abort Then
+                _state = CADTypes.FileLoadState.[Error]
+                RaiseEvent StatusChange(_filename, _state, _percentageComplete)
+                RaiseEvent ImportFileError()
+            End If
         End Try
     End Sub
 
