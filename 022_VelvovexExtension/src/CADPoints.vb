@@ -172,7 +172,7 @@ Public Class CADPoints
 
                 Dim greatestPositiveErrorPoint As CADPoint = visiblePoints(greatestPositiveErrorIndex)
                 greatestPositiveErrorPoint.Highlighted = True
-                filteredPoints.Add(greatestPositiveErrorPoint)
+                If greatestPositiveErrorIndex <> greatestNegativeErrorIndex Then filteredPoints.Add(greatestPositiveErrorPoint)
 
                 If maxCount = 2 Then
                     Return filteredPoints.AsReadOnly()
