@@ -95,7 +95,7 @@ Partial Public Class CADProbeManager
 
     Public Overloads Overrides Function CreateProbeSelectorControl(Optional ByVal InitialSelectedProbe As String = "") As DME.ucProbeSelector
         _ProbePullDown = New ucProbeSelector(SelectorType.Alignment, SelectorMode.Normal, True)
-        _ProbePullDown.Initialise(Me, ProbeNames(), ActiveProbeName())
+        _ProbePullDown.Initialise(Me, ProbeNames(), If(String.IsNullOrEmpty(InitialSelectedProbe), ActiveProbeName(), InitialSelectedProbe))
         Return _ProbePullDown
     End Function
 
@@ -209,7 +209,7 @@ Partial Public Class CADProbeManager
             ' sides, and Nothing is returned when there is no match.
             If String.IsNullOrEmpty(probeName) Then
                 Return _activeProbe
-            ElseIf probeName Is "<No Probe>" Then
+            ElseIf probeName = "<No Probe>" Then
                 Return _unknownProbe
             Else
                 Return CADProbes.List.Find(Function(probe As CADProbe) probe.Name.Trim = probeName.Trim)
@@ -223,6 +223,7 @@ Partial Public Class CADProbeManager
 
     Public Overrides Function BestProbeStateOfType(ByVal types As CMMProbe.ProbeTypes) As ProbeData
         Dim prb As CMMProbe = Me.BestProbeOfType(types)
+        If prb Is Nothing Then Return Nothing
         Return New ProbeData(prb.Name)
     End Function
 
