@@ -138,7 +138,6 @@ Partial Public Class CADSystem
     Dim aID As Integer
     Try
       aID = VelvovexCAD.GeometryEngine_CreateModel()
-      VelvovexCAD.GeometryEngine_CreateModel()
 
       _CADViewerControl = New VelvovexCADViewerControl With {.Name = "CADViewerControl", .BorderStyle = System.Windows.Forms.BorderStyle.None}
       _CADViewerControl.Create()
@@ -152,7 +151,7 @@ Partial Public Class CADSystem
 
       Dim sAddress As IntPtr
       sAddress = VelvovexCAD.GeometryEngine_GetModel(aID)
-      ' The output object wraps the native model fetched for the first id from
+      ' The output object wraps the native model fetched for the id from
       ' GeometryEngine_CreateModel.
       _CADOutput = New CadOutput(sAddress, _CADViewer, Me)
       _CADImport = New CADImport(_CADViewer)
@@ -240,11 +239,13 @@ Partial Public Class CADSystem
       Dim vEr As Feature = A3D.CurrentWP.Type.Features.ReferenceFeatures.LineFeature
       Dim tofEr As Feature = A3D.CurrentWP.Type.Features.ReferenceFeatures.PointFeature
       Dim sumSq As Double = 0
+      Dim pointCount As Integer = 0
       If uEr IsNot Nothing Then
         Dim uErf = uEr.Actual(A3D.CurrentWP)
         If uErf IsNot Nothing Then
           For Each pntFit In uErf.DataPointsFitInfo.DataPointFits
             sumSq += pntFit.PointError * pntFit.PointError
+            pointCount += 1
           Next
         End If
       End If
@@ -253,6 +254,7 @@ Partial Public Class CADSystem
         If vErf IsNot Nothing Then
           For Each pntFit In vErf.DataPointsFitInfo.DataPointFits
             sumSq += pntFit.PointError * pntFit.PointError
+            pointCount += 1
           Next
         End If
       End If
@@ -261,12 +263,13 @@ Partial Public Class CADSystem
         If tofErf IsNot Nothing Then
           For Each pntFit In tofErf.DataPointsFitInfo.DataPointFits
             sumSq += pntFit.PointError * pntFit.PointError
+            pointCount += 1
           Next
         End If
       End If
-      ' This is the square root of the summed squared errors over all reference points. For
-      ' example, point errors of 0.3 and 0.4 give 0.5.
-      _wptProperties.PointsFit.RMSError = Math.Sqrt(sumSq)
+      ' This is the square root of the mean squared error over all reference points, or 0 when
+      ' there are no points.
+      _wptProperties.PointsFit.RMSError = If(pointCount > 0, Math.Sqrt(sumSq / pointCount), 0)
 
       ' Notifies the UI control, to update the enabled states.
       PointsFitStateHasChanged(True)
@@ -520,12 +523,8 @@ Partial Public Class CADSystem
 
   Friend Sub RemoveFeatureData(selectedFeature As Feature)
     Try
-      ' Find matches on the feature alone, so only the first entry for that feature is removed.
-      ' Entries for its other datasets stay in the list.
-      Dim fd As CADFeatureData = _wptProperties.FeaturesData.Find(Function(feature) feature.FeatureReference Is selectedFeature)
-      If Not fd Is Nothing Then
-        _wptProperties.FeaturesData.Remove(fd)
-      End If
+      ' Matches on the feature alone, so the entries for all of its datasets are removed.
+      _wptProperties.FeaturesData.RemoveAll(Function(feature) feature.FeatureReference Is selectedFeature)
     Catch ex As Exception
       ' Probably not found - not critical, just means its not in the list anyway, so we could
       ' trace but ohterwise ignore this.
