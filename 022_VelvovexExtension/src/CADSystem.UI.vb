@@ -91,13 +91,13 @@ Partial Public Class CADSystem
     Private Sub _fmCAD_Shown(sender As Object, e As EventArgs) Handles _fmCAD.Shown
 
         Try
-            ' Every showing resizes the form to the screen size divided by 1.5 and moves it to
-            ' 64,64, which replaces any size or location restored in CreateCADForm. For
+            ' With no saved size or location, the form is sized to the screen size divided by 1.5
+            ' and moved to 64,64. A size or location restored in CreateCADForm is kept. For
             ' example, a 1920x1080 screen gives 1280x720.
             Dim padM As New Size(CInt(Utils.GetScreenWidth() / 1.5), CInt(Utils.GetScreenHeight() / 1.5))
 
-            _fmCAD.Size = padM
-            _fmCAD.Location = New Point(64, 64)
+            If CADProgramSettings.UserPreferences.CADFormSize.IsEmpty Then _fmCAD.Size = padM
+            If CADProgramSettings.UserPreferences.CADFormLocation.IsEmpty Then _fmCAD.Location = New Point(64, 64)
 
             _fmCAD.FormBorderStyle = FormBorderStyle.Sizable
 
@@ -439,16 +439,6 @@ Partial Public Class CADSystem
 
         Dim dir As String = ""
 
-        If _wptProperties.CADFilename <> filename Then
-            If _wptProperties.CADFilename = "" Then
-                'CT-304 Record the addition of a CAD model in the inspection info
-                CType(A3D, A3DCoreApp).Insp.InspectionInfo.AddSystemRevision("CAD model added", filename)
-            Else
-                'CT-304 Record the change of a CAD model in the inspection info
-                CType(A3D, A3DCoreApp).Insp.InspectionInfo.AddSystemRevision("CAD model changed", filename)
-            End If
-        End If
-
         ' The browse dialog opens in the current model's folder when one is loaded.
         If Not String.IsNullOrWhiteSpace(_wptProperties.CADFilename) Then
             dir = System.IO.Path.GetDirectoryName(_wptProperties.CADFilename)
@@ -463,6 +453,15 @@ Partial Public Class CADSystem
 
 
         If Not String.IsNullOrWhiteSpace(filename) Then
+            If _wptProperties.CADFilename <> filename Then
+                If _wptProperties.CADFilename = "" Then
+                    'CT-304 Record the addition of a CAD model in the inspection info
+                    CType(A3D, A3DCoreApp).Insp.InspectionInfo.AddSystemRevision("CAD model added", filename)
+                Else
+                    'CT-304 Record the change of a CAD model in the inspection info
+                    CType(A3D, A3DCoreApp).Insp.InspectionInfo.AddSystemRevision("CAD model changed", filename)
+                End If
+            End If
             ImportCADFile(filename, theForm)
         End If
 
@@ -593,7 +592,7 @@ Partial Public Class CADSystem
                         res.EvaluationMesage = String.Format(MyLanguageFile.MsgString(5613, 0))
                         res.EvaluationStatus = Dimension.SeverityLevel.Critical
                         res.IsValid = False
-                    ElseIf cadFeatureData.PointsTotal > 0 Then
+                    ElseIf cadFeatureData.PointsUsed < cadFeatureData.PointsTotal Then
                         res.EvaluationMesage = String.Format(MyLanguageFile.MsgString(5614, 0), cadFeatureData.PointsUsed, cadFeatureData.CADPoints.Count)
                         res.EvaluationStatus = Dimension.SeverityLevel.Important
                         res.IsValid = True
