@@ -225,7 +225,7 @@ Partial Public Class CADSystem
 
             Case CADShapeDetails.ShapeType.Unknown, CADShapeDetails.ShapeType.Undefined, CADShapeDetails.ShapeType.SurfaceOfExtrusion,
                  CADShapeDetails.ShapeType.SurfaceOfRevolution, CADShapeDetails.ShapeType.BsplineSurface,
-                 CADShapeDetails.ShapeType.BezierSurface, CADShapeDetails.ShapeType.Torus
+                 CADShapeDetails.ShapeType.BezierSurface, CADShapeDetails.ShapeType.Torus, CADShapeDetails.ShapeType.OffsetSurface
                 Dim UnknownType As String = "Unknown"
 
                 Select Case details.Type
@@ -286,7 +286,9 @@ Partial Public Class CADSystem
     End Function
 
     Friend Sub SetCustomView(index As Integer)
-        Dim ImageFile As String = Path.ChangeExtension(Path.GetTempFileName, ".png") 'Change to avoid loading a tempory image file
+        Dim TempFile As String = Path.GetTempFileName
+        Dim ImageFile As String = Path.ChangeExtension(TempFile, ".png") 'Change to avoid loading a tempory image file
+        File.Delete(TempFile)
 
         ' The 128 by 96 thumbnail is written before the camera view is captured into the
         ' stored view.
@@ -297,18 +299,23 @@ Partial Public Class CADSystem
         ' image and the control's thumbnail stay as they were.
         WorkpieceTypeProperties.Views(index).Valid = True
         If IO.File.Exists(ImageFile) Then
-            Dim bmp = Bitmap.FromFile(ImageFile)
+            Dim bmp As Bitmap
+            Using fileImage = Bitmap.FromFile(ImageFile)
+                bmp = New Bitmap(fileImage)
+            End Using
+            Dim oldImage = WorkpieceTypeProperties.Views(index).ViewImage
             WorkpieceTypeProperties.Views(index).ViewImage = bmp
 
             Try
-                ' Image.FromFile keeps the file open while the bitmap lives, so this delete
-                ' can fail; the failure is ignored.
+                ' The image has been copied into memory and the file released; any failure
+                ' to delete it is ignored.
                 If File.Exists(ImageFile) Then File.Delete(ImageFile)
             Catch ex As Exception
                 'Do nothing just stops dialog appearing as a temp file is in use
             End Try
 
             _CADControl.CustomViewSet(index, bmp, WorkpieceTypeProperties.Views(index).Transparency)
+            oldImage?.Dispose()
         End If
 
     End Sub
@@ -371,8 +378,8 @@ Partial Public Class CADSystem
     End Sub
 
     ''' <summary>
-    ''' Returns the negated minimum corner of the model volume, not its centre; e.g. a volume
-    ''' from (10, 20, -5) to (60, 80, 15) gives (-10, -20, 5).
+    ''' Returns the negated centre of the model volume; e.g. a volume
+    ''' from (10, 20, -5) to (60, 80, 15) gives (-35, -50, -5).
     ''' </summary>
     Private Function GetAlignmentOriginFromModel() As CoOrdinate
         'This function is used to create a displacement transform used when setting the alignment from the current CAD model view. 
@@ -396,7 +403,7 @@ Partial Public Class CADSystem
                 Math.Abs(yMax) >= Single.MaxValue OrElse
                 Math.Abs(zMax) >= Single.MaxValue Then Return New CoOrdinate
         'If none of the model is in view then simply return no translation
-        transform = New CoOrdinate(-xMin, -yMin, -zMin)
+        transform = New CoOrdinate(-(xMin + xMax) / 2, -(yMin + yMax) / 2, -(zMin + zMax) / 2)
 
         Return transform
     End Function
@@ -509,7 +516,7 @@ Partial Public Class CADSystem
         ' Nothing is redisplayed without a valid inspection.
         If Not A3D.GlobalState.InspectionValid Then Exit Sub
 
-        If description.HasFlag(Dimensions.ChangeDescription._Nominal_Value Or Dimensions.ChangeDescription._Toleranced_Values) OrElse
+        If description.HasFlag(Dimensions.ChangeDescription._Nominal_Value) OrElse
             description.HasFlag(Dimensions.ChangeDescription._Toleranced_Values) Then
             _CADControl.RedisplaySelectedFeature(A3D.CurrentWP)
         End If

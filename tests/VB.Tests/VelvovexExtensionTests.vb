@@ -419,6 +419,7 @@ Public Class VelvovexExtensionTests
         form.tbSetComponentOrientation.PerformClick()
         Assert.True(form.tbOK.Visible)
         Assert.Equal({0.0, 1, 0, -1, 0, 0, 0, 0, 1}, _cad.WorkpieceTypeProperties.TransformCADToMachine.RotationMatrix.Cast(Of Double)())
+        Assert.Equal({-50.0, -30, -22.5}, _cad.WorkpieceTypeProperties.TransformCADToMachine.TranslationMatrix)    ' the part's volume centre (0..100, 0..60, 0..45) is the origin
         form.tbOK.PerformClick()
     End Sub
 
