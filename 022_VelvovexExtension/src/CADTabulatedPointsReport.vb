@@ -83,7 +83,7 @@ Public Class CADTabulatedPointsReport
                 col = startCol
                 ' With startCol 1 the RMS label spans columns 1 to 6 and its value columns 7
                 ' to 13.
-                ws.Merge(row, col, row, 6)
+                ws.Merge(row, col, row, col + 5)
                 ws.SetCellText(row, col, 1, MyLanguageFile.MsgString(LanguageString.eRMS), HAlignType.Left)
                 ws.FormatCell(row, col, Me.DataHeader1Style)
                 col += 6
@@ -107,8 +107,6 @@ Public Class CADTabulatedPointsReport
 
             CADTabulatedPointsData.DrawTabulatedPointsTable(ws, Me, theData, theTrans, row, col)
 
-            CADSystem.ClearReportFeature()
-
             'Add the table border
             If col > 1 AndAlso Me.Parameters.AddBorder Then
                 ws.AddBorder(startRow, startCol, row, col, 1)
@@ -121,6 +119,8 @@ Public Class CADTabulatedPointsReport
             Throw ex
         Catch ex As Exception
             Throw New A3DException("CADTabulatedPointsReport.DoReport()", ex, ex.Message)
+        Finally
+            CADSystem.ClearReportFeature()
         End Try
     End Sub
 
