@@ -112,7 +112,9 @@ Public Class CADWorkpieceTypeData
         Dim view As CameraView = Views(i)
         If view.Valid AndAlso view.zSer_ImageData IsNot Nothing Then
           Using memoryStream As New MemoryStream(view.zSer_ImageData)
-            view.ViewImage = Image.FromStream(memoryStream)
+            Using streamImage As Image = Image.FromStream(memoryStream)
+              view.ViewImage = New Bitmap(streamImage)
+            End Using ' streamImage
           End Using ' memoryStream
         End If ' view.Valid AndAlso view.zSer_ImageData IsNot Nothing
       Next i
