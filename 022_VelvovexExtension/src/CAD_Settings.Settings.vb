@@ -118,9 +118,9 @@ Public Class CAD_Settings
         For i As Integer = 2 To 7
             ' Bands 2 to 7 take band 1's colours.
             BandErrorColours(i).Above = BandErrorColours(1).Above
-            BandPercentages(0).Above = 0.0
+            BandPercentages(i).Above = 0.0
             BandErrorColours(i).Below = BandErrorColours(1).Below
-            BandPercentages(0).Below = 0.0
+            BandPercentages(i).Below = 0.0
         Next
 
         With PartLocationOptions
