@@ -73,7 +73,7 @@ Public Class CadOutput
                     ' out of the error list.
                     If Not .Constructed AndAlso (.DisplayLayer IsNot Nothing) AndAlso .DisplayLayer.Visible Then
                         Dim ret As Integer = AddFeature(feat, False, colour)
-                        If ret = -1 Then
+                        If ret < 0 Then
                             ' Index is zero-based, so one is added for the number shown to the
                             ' user.
                             errors.AddMsg("CADOutput", "Unable to output feature : {0}  ({1})", .Index + 1, .Description)
