@@ -153,6 +153,7 @@ Friend Class MarkupLabel
                 Label.Visible = False
             End If
         End If
+        HideInfo()
         CADPointIndex = -1
         MarkupLine = Nothing
         HasMoved = False
