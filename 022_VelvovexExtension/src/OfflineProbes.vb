@@ -133,10 +133,9 @@ Public Class CADProbe
 
         Dim length As Double
 
-        ' The new length is the distance of the current offset from the origin plus the stylus
-        ' radius. For example, an offset of (0,0,-20) with radius 1 gives a length of 21 along
-        ' the new vector.
-        length = A3DUtilities.GeometryUtils.PointToPoint(_offset, Nothing) + StylusRadius
+        ' The new length is the distance of the current offset from the origin. For example, an
+        ' offset of (0,0,-20) gives a length of 20 along the new vector.
+        length = A3DUtilities.GeometryUtils.PointToPoint(_offset, Nothing)
         ' The constructor, this method and RestoreReferences only ever call Project on a
         ' cleared offset. The result therefore depends on the vector and length alone.
         _offset = Nothing
@@ -530,14 +529,14 @@ Public Class OfflineProbes
             ' equals the null probe's name is skipped, and it is neither added nor counted.
             If p.Name <> NullProbe.Name Then
                 Dim match As Extension.CADProbe = List.Find(Function(p2 As DME.CMMProbe) p2.Name = p.Name)
-                If match IsNot Nothing Then
-                    towipe.Add(match)
-                End If
                 Try
                     ' A probe that cannot be converted is skipped and not counted. Duplicates
                     ' inside DMEProbes are not collapsed, because Find looks only in the
                     ' existing List, so each one is added.
                     toadd.Add(New CADProbe(p))
+                    If match IsNot Nothing Then
+                        towipe.Add(match)
+                    End If
                 Catch
                 End Try
             End If
