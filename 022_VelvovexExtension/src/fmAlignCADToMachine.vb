@@ -339,6 +339,7 @@ Partial Class fmAlignCADToMachine
         pbSmiley.Visible = False
         tbOK.Visible = False
         tbCancel.Visible = True
+        _facePicker.Disable() ' in case we were doing that
         _pointPicker.Enable()
         ControlText.SetText(tbCancel, 202, Nothing)
         ControlText.SetText(lblInstructions, 1452, False)
@@ -493,6 +494,7 @@ Partial Class fmAlignCADToMachine
         e.Graphics.FillEllipse(sbr, xLocation.X - CSng(r), xLocation.Y - CSng(r), CSng(dia), CSng(dia))
         sbr.Color = _YCoordinateColour
         e.Graphics.FillEllipse(sbr, yLocation.X - CSng(r), yLocation.Y - CSng(r), CSng(dia), CSng(dia))
+        sbr.Dispose()
 
         ' Draws four hatch lines on each side of the origin at 30° (cos 0.866, sin 0.5). Each line
         ' is 0.4 of the box width long, for example 95.2 pixels at a width of 238.
