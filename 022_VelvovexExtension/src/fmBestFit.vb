@@ -1133,7 +1133,7 @@ Friend Class fmBestFit
             Dim bestFitPointsData As CADSystem.PointsFitResultsData = _CADSystem.PointsFitResults
             fd.RMSError = bestFitPointsData.RMSError
 
-            count = bestFitPointsData.StylusRads.GetUpperBound(0)
+            count = bestFitPointsData.StylusRads.Length
 
             Dim bestFitPoints As New List(Of DataPoint)
 
@@ -1200,7 +1200,8 @@ Friend Class fmBestFit
 
 
         Catch
-            ' Do nothing
+            ' The results are incomplete, so they are not marked valid
+            Return False
         End Try
         Return True
     End Function
@@ -1484,7 +1485,7 @@ Friend Class fmBestFit
             ' the most recently added one.
             If _bestFitFeature.Points.Count > 0 Then
                 _bestFitFeature.Points.RemoveAt(_bestFitFeature.Points.Count - 1) ' Remove last entry (assume that it is removed)
-            Else
+            ElseIf pointsFit.PointsFitFeatures.Count > 0 Then
                 Dim af As CADPointsFitFeature = pointsFit.PointsFitFeatures(pointsFit.PointsFitFeatures.Count - 1)
                 While pointsFit.PointsFitFeatures.Count > 0 AndAlso af.Feature Is args.Feature
                     count += 1
@@ -1493,6 +1494,7 @@ Friend Class fmBestFit
                         Exit While
                     Else
                         pointsFit.PointsFitFeatures.RemoveLast()
+                        If pointsFit.PointsFitFeatures.Count = 0 Then Exit While
                         af = pointsFit.PointsFitFeatures(pointsFit.PointsFitFeatures.Count - 1)
                     End If
                 End While
