@@ -285,6 +285,7 @@ Friend Class fmCADProbeManager
                 ' Detaching the handler stops the closed child form from reaching this form
                 ' through AddProbes.
                 RemoveHandler OfflineProbeForm.AddProbes, AddressOf AddProbes
+                OfflineProbeForm.Dispose()
             End If
         End Try
     End Sub
