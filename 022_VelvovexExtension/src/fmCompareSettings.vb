@@ -193,10 +193,10 @@ Friend Class fmCompareSettings
         BandsBelow.BandColour(0) = Color.FromArgb(0, 255, 0)
         BandsBelow.BandPercent(1) = 50
         BandsBelow.BandColour(1) = Color.FromArgb(0, 0, 255)
-        ' Above and below differ from band 2 onward: above keeps 50%, below gets 0%.
+        ' From band 2 onward, above and below keep the colour of band 1 and get 0%.
         For i = 2 To 7
             BandsAbove.BandColour(i) = BandsAbove.BandColour(1)
-            BandsAbove.BandPercent(i) = 50
+            BandsAbove.BandPercent(i) = 0
             BandsBelow.BandColour(i) = BandsBelow.BandColour(1)
             BandsBelow.BandPercent(i) = 0
         Next i
