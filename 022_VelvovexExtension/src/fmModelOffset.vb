@@ -140,9 +140,9 @@ Partial Friend Class fmModelOffset
         ' Check the entered values.
         ' First default offset... as long as it's a number
         Dim v As Double
-        ' A blank entry passes this check. Only non-blank text that Double.TryParse rejects under
-        ' the current culture is flagged.
-        If Not String.IsNullOrWhiteSpace(Me.txDefaultOffset.Text) AndAlso _
+        ' A blank entry is flagged, as is any text that Double.TryParse rejects under
+        ' the current culture.
+        If String.IsNullOrWhiteSpace(Me.txDefaultOffset.Text) OrElse _
            Double.TryParse(Me.txDefaultOffset.Text, v) = False Then
 
             Me.llDefaultOffsetError.Visible = True
