@@ -46,7 +46,7 @@ Friend Class fmOfflineProbe
     Me.cbAPos.Items.AddRange(listA.ToArray)
 
     Dim listB As New List(Of String)
-    For i As Double = CADProgramSettings.AppSettings.SetUp.HeadIndex_BMin To CADProgramSettings.AppSettings.SetUp.HeadIndex_BMax Step CADProgramSettings.AppSettings.SetUp.HeadIndex_AStep
+    For i As Double = CADProgramSettings.AppSettings.SetUp.HeadIndex_BMin To CADProgramSettings.AppSettings.SetUp.HeadIndex_BMax Step CADProgramSettings.AppSettings.SetUp.HeadIndex_BStep
       listB.Add(i.ToString("0.0"))
     Next i
     Me.cbBPos.Items.AddRange(listB.ToArray)
