@@ -107,14 +107,13 @@ Partial Friend Class ucCAD
                 result = UserPreferences.ConfigurableButtonsCP
             Case CADMode.CADCompare
                 result = UserPreferences.ConfigurableButtonsCC
-                ' A stored "tbErrorScale" entry gets a tbCompareSettings entry at the same slot
-                ' index, added to the list itself. "tbErrorScale" is not in
+                ' A stored "tbErrorScale" entry is renamed to tbCompareSettings at the same slot
+                ' index, in the list itself. "tbErrorScale" is not in
                 ' _configurableMenuItems, so only the compare-settings item is shown in that slot.
                 Dim errorScaleButton = result.FirstOrDefault(Function(x) x.ControlName = "tbErrorScale")
                 Dim compareSettingsButton = result.FirstOrDefault(Function(x) x.ControlName = NameOf(tbCompareSettings))
                 If errorScaleButton IsNot Nothing AndAlso compareSettingsButton Is Nothing Then
-                    result.Add(New ConfigurableButton With {.ControlName = NameOf(tbCompareSettings),
-                                                            .ButtonIndex = errorScaleButton.ButtonIndex})
+                    errorScaleButton.ControlName = NameOf(tbCompareSettings)
                 End If
             Case CADMode.CADOutput
                 result = UserPreferences.ConfigurableButtonsCO
@@ -346,7 +345,7 @@ Partial Friend Class ucCAD
                 If A3D.GlobalState.Offline Then PopulateProbeList(A3D.DME.Controller.ProbeManager.ActiveProbeName)
             End If
         Catch ex As Exception
-
+            A3DMsgBox(ex.Message, MsgBoxStyle.OkOnly, Nothing)
         Finally
             ' Cleared even if saving throws, so the next request creates a new window.
             _fmCADProbeManager = Nothing
@@ -406,9 +405,9 @@ Partial Friend Class ucCAD
         ' never stored.
         If _fmPointsImport.WindowState = FormWindowState.Normal Then
             UserPreferences.PointsImportFormLocation = _fmPointsImport.Location
-            ' An empty filename leaves the last imported file unchanged.
-            If _fmPointsImport.Filename <> "" Then _lastImportedPointsFile = _fmPointsImport.Filename
         End If
+        ' An empty filename leaves the last imported file unchanged.
+        If _fmPointsImport.Filename <> "" Then _lastImportedPointsFile = _fmPointsImport.Filename
     End Sub
 
     Private Sub _fmPointsImport_FormClosed(sender As Object, e As FormClosedEventArgs) _
@@ -490,7 +489,7 @@ Partial Friend Class ucCAD
         End If
 
         ' Not consumed either; it falls through to the checks below.
-        If keyData.HasFlag(Keys.Alt) AndAlso keyData.HasFlag(Keys.Control) AndAlso keyData.HasFlag(Keys.D) Then
+        If keyData.HasFlag(Keys.Alt) AndAlso keyData.HasFlag(Keys.Control) AndAlso (keyData And Keys.KeyCode) = Keys.D Then
             _CADSystem.ShowVisualTree()
         End If
 
