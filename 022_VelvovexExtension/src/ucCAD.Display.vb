@@ -87,7 +87,7 @@ Partial Friend Class ucCAD
 
             If _compareMarkup IsNot Nothing Then _compareMarkup.CompareParameters = _compareParameters
 
-            If IsFormVisible(_fmCompareSettings) Then _fmCompareSettings.UpdateParameters(value)
+            If IsFormVisible(_fmCompareSettings) Then _fmCompareSettings.UpdateParameters(_compareParameters)
         End Set
     End Property
 
@@ -426,11 +426,9 @@ Partial Friend Class ucCAD
 
         ' Flags still pending for a different feature are processed now, before info.Feature is
         ' overwritten, because one UpdateInfo can carry only one feature.
-        If Not tmWasEnabled Then
-            If info.Feature IsNot Nothing Then
-                If info.Feature IsNot theFeature Then
-                    ProcessUpdates(info)
-                End If
+        If info.Feature IsNot Nothing Then
+            If info.Feature IsNot theFeature Then
+                ProcessUpdates(info)
             End If
         End If
 
@@ -664,7 +662,7 @@ Partial Friend Class ucCAD
         Static inDisplayMarkup As Boolean
 
         Tracer.MyTrace.LogCallInfo(GlobalTypes.Instrumentation.TS_CAD, TraceEventType.Information)
-        ClearMarkup(Not _compareMarkup.LabelsLocked, False)
+        If _compareMarkup IsNot Nothing Then ClearMarkup(Not _compareMarkup.LabelsLocked, False)
         If inDisplayMarkup Then
             Tracer.MyTrace.LogCallInfo(GlobalTypes.Instrumentation.TS_CAD, TraceEventType.Information, "inDisplayMarkup=", inDisplayMarkup)
             Exit Sub
