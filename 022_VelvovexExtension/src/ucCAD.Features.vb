@@ -67,9 +67,10 @@ Partial Friend Class ucCAD
         If _CADViewer Is Nothing Then Return Nothing
 
         Dim bmp As Bitmap = Nothing
+        Dim ClientSize As Size
         Try
             'Save the existing window size.
-            Dim ClientSize As Size = _CADViewerControl.ClientSize
+            ClientSize = _CADViewerControl.ClientSize
 
             ' When labels are not locked the render is the whole bitmap, so labels and the info
             ' panel are placed from its top-left corner.
@@ -96,7 +97,7 @@ Partial Friend Class ucCAD
 
             ' The viewer is undocked and sized to the image so the render and the label positions
             ' match the output size. ControlResized makes the markup recompute for that size. Both
-            ' are put back after the labels are drawn.
+            ' are put back when the call ends, whether or not it succeeds.
             _CADViewerControl.Dock = DockStyle.None
             _CADViewerControl.ClientSize = ImageSize
             _compareMarkup.ControlResized()
@@ -109,9 +110,11 @@ Partial Friend Class ucCAD
             _CADViewer.WriteImage(ImageSize.Width, ImageSize.Height, imageFile, CADTypes.ImageBackgroundType.XOR_256_GREY, 300)
 
             If _compareMarkup.LabelsLocked = False Then
-                ' A Bitmap built from a file keeps that file open until the bitmap is disposed.
-                ' The caller owns the returned bitmap.
-                bmp = New Bitmap(imageFile)
+                ' A Bitmap built from a file keeps that file open until the bitmap is disposed, so
+                ' a copy is returned and the file is released. The caller owns the returned bitmap.
+                Using BmpFromFile As Bitmap = New Bitmap(imageFile)
+                    bmp = New Bitmap(BmpFromFile)
+                End Using
             Else
 
                 Using BmpToCopy As Bitmap = New Bitmap(imageFile)
@@ -133,14 +136,15 @@ Partial Friend Class ucCAD
             End If
             DrawFeatureInfoPanel(LabelsImageLocation, bmp)
 
-            'Reset the viewer
-            _CADViewerControl.Dock = DockStyle.Fill
-            _CADViewerControl.ClientSize = ClientSize
-            _compareMarkup.ControlResized()
-
-
         Catch ex As Exception
             'Do nothing
+        Finally
+            'Reset the viewer
+            If _CADViewerControl IsNot Nothing AndAlso _CADViewerControl.Dock = DockStyle.None Then
+                _CADViewerControl.Dock = DockStyle.Fill
+                _CADViewerControl.ClientSize = ClientSize
+                _compareMarkup?.ControlResized()
+            End If
         End Try
         Return bmp
     End Function
@@ -639,7 +643,7 @@ Partial Friend Class ucCAD
             ssMain.Refresh()
             If _compareMarkup IsNot Nothing Then
                 Cursor = Cursors.WaitCursor
-                _compareMarkup.ShowCADPoints(fd, True, lineWidth)
+                _compareMarkup.ShowCADPoints(fd, optimiseLines, lineWidth)
 
             End If
 
@@ -668,7 +672,7 @@ Partial Friend Class ucCAD
 
     Friend Sub ModelOffsetChanged(redoFit As Boolean)
         ' Clears locked labels as well, except while a points fit is running.
-        If Visible AndAlso Not _CADSystem.PointsFitInProgress Then _compareMarkup.Clear(True, True)
+        If Visible AndAlso Not _CADSystem.PointsFitInProgress Then _compareMarkup?.Clear(True, True)
         Dim wp As Workpiece = Velvovex3D.A3D.CurrentWP
         If redoFit Then UpdatePointsFit(wp)
         If _displayedFeatureData IsNot Nothing Then
