@@ -84,7 +84,7 @@ Partial Class ucCAD
 
 
         Try
-            Using originalFileStream As IO.FileStream = New IO.FileStream(compressedName, IO.FileMode.Open)
+            Using originalFileStream As IO.FileStream = New IO.FileStream(compressedName, IO.FileMode.Open, IO.FileAccess.Read)
                 ' GetTempFileName creates an empty .tmp file, which File.Create then overwrites
                 ' with the decompressed data.
                 outputFilename = System.IO.Path.GetTempFileName()
@@ -109,6 +109,7 @@ Partial Class ucCAD
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            outputFilename = Nothing
         End Try
         Return outputFilename
     End Function
