@@ -140,6 +140,7 @@ Partial Friend Class ucCAD
                                     ' always turns by a positive step.
                                     If a1 < 0 Then
                                         c.v = c.v.Inverse
+                                        dist1 = -dist1
                                     End If
 
                                     Dim pl As Plane = New Plane(c.v, c.p)
