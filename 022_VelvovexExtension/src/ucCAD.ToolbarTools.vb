@@ -673,7 +673,7 @@ Partial Friend Class ucCAD
     Private Sub cmCADTools_Opening(sender As Object, e As CancelEventArgs) Handles cmCADTools.Opening
         ' When docked, the resize item is hidden and the panel drops its border and margin;
         ' the resize handlers also do nothing while docked.
-        If IsDocked Then tbResizeToMatchReport.Visible = False
+        tbResizeToMatchReport.Visible = Not IsDocked AndAlso _mode = CADMode.CADCompare
         If IsDocked Then
             paCADViewerPanel.BorderStyle = BorderStyle.None
             paCADViewerPanel.Margin = New Padding(left:=0, top:=0, right:=0, bottom:=0)
