@@ -50,7 +50,7 @@ Friend Class ucModelPlane
         ' "0.000" gives 3 places.
         Dim p As Integer = formatString.IndexOfAny(New Char() {","c, "."c}, 0)
         If (p = -1) Then
-            p = 0
+            p = formatString.Length
         Else
             p += 1
         End If
@@ -177,6 +177,7 @@ Friend Class ucModelPlane
             End If
             If (ok) Then
                 _planeDetails.Normal = New Vector(i, j, k)
+                _planeDetails.NormalValid = True
                 _planeDetails.Offset = 0.0#
                 udOffset.Value = 0.0#
                 ' ValueChanged fires only when the value differs, so this call makes sure
