@@ -137,7 +137,7 @@ Partial Friend Class ucProbeSelector
 
     Private Sub _ProbeManager_ActiveProbeChanged(ActiveProbe As CMMProbe) Handles _probeManager.ActiveProbeChanged
         ActiveProbeChanged(ActiveProbe.Name)
-        tbProbeSelector.ToolTipText = _probeManager.ActiveProbeName
+        tbProbeSelector.ToolTipText = GetProbeTooltipText(_probeManager.ActiveProbeName)
     End Sub
 
     Private Sub _ProbeChanger_ProbesChanged(ProbeList As List(Of CMMProbe), ActiveProbe As CMMProbe) Handles _probeManager.ProbesChanged
@@ -346,7 +346,7 @@ Partial Friend Class ucProbeSelector
             'Resize to new size then centre vertically
             cbProbes.Left = 0
             cbProbes.Width = (Math.Abs(size.Width))
-            cbProbes.Top = ((Me.Height - cbProbes.Height) \ 2)
+            cbProbes.Top = ((size.Height - cbProbes.Height) \ 2)
         End If
 
         Me.Size = size
