@@ -119,6 +119,8 @@ Friend Class ucSetup_CADDiagnostics : Inherits ucSetupControl
             ' Both limits must parse, or neither stored limit changes.
             If Double.TryParse(txMaxError.Text, maxError) = True AndAlso
                 Double.TryParse(txMinError.Text, minError) = True Then
+                If txMaxError.Text = CADProgramSettings.DebugOptions.ComparePointErrorMax.ToString("0.000") Then maxError = CADProgramSettings.DebugOptions.ComparePointErrorMax
+                If txMinError.Text = CADProgramSettings.DebugOptions.ComparePointErrorMin.ToString("0.000") Then minError = CADProgramSettings.DebugOptions.ComparePointErrorMin
                 'If Requested Error Change...
                 If (CADProgramSettings.DebugOptions.ComparePointErrorMax <> maxError) OrElse (CADProgramSettings.DebugOptions.ComparePointErrorMin <> minError) Then
 
