@@ -89,10 +89,10 @@ Friend Class ucSetup_CADDisplayOptions
         ckShowAxisCross.Checked = _displayOptions.ShowAxisCross
         ckShowRotationCube.Checked = _displayOptions.ShowRotationCube
         ' For example, 12.34 shows as "12.3".
-        txAxisCrossSize.Text = _displayOptions.AxisCrossSize.ToString("###.#")
+        txAxisCrossSize.Text = _displayOptions.AxisCrossSize.ToString("##0.#")
         txMinAxisCrossSizePixels.Text = _displayOptions.MinSizePixels.ToString
         txAxisCrossMargin.Text = _displayOptions.MarginPixels.ToString
-        txRotationCubeSize.Text = _displayOptions.RotationCubeSize.ToString("###.#")
+        txRotationCubeSize.Text = _displayOptions.RotationCubeSize.ToString("##0.#")
 
     End Sub
 
