@@ -20,7 +20,7 @@ Module ModuleDefs
         Dim dycorrection As Double = (pt(2).Point.y - pt(1).Point.y) / (pt(2).Point.x - pt(1).Point.x)
         ' The centre y divides by this slope, so a horizontal first chord returns False with
         ' TheCircle only partly filled.
-        If 0 = dxcorrection Then
+        If 0 = dxcorrection OrElse Double.IsInfinity(dxcorrection) OrElse Double.IsNaN(dxcorrection) OrElse Double.IsInfinity(dycorrection) OrElse Double.IsNaN(dycorrection) Then
             Return False
         End If
         TheCircle.dCentre.x = ((dxcorrection * dycorrection * (pt(0).Point.y - pt(2).Point.y)) + (dycorrection * (pt(0).Point.x + pt(1).Point.x)) - (dxcorrection * (pt(1).Point.x + pt(2).Point.x))) / (2 * (dycorrection - dxcorrection))
@@ -43,7 +43,7 @@ Module ModuleDefs
         TheCircle.dCentre.x = (pt(0).Point.x + pt(1).Point.x + pt(2).Point.x) / 3
         Dim dxcorrection As Double = (pt(1).Point.y - pt(0).Point.y) / (pt(1).Point.z - pt(0).Point.z)
         Dim dycorrection As Double = (pt(2).Point.y - pt(1).Point.y) / (pt(2).Point.z - pt(1).Point.z)
-        If 0 = dxcorrection Then
+        If 0 = dxcorrection OrElse Double.IsInfinity(dxcorrection) OrElse Double.IsNaN(dxcorrection) OrElse Double.IsInfinity(dycorrection) OrElse Double.IsNaN(dycorrection) Then
             Return False
         End If
         TheCircle.dCentre.z = ((dxcorrection * dycorrection * (pt(0).Point.y - pt(2).Point.y)) + (dycorrection * (pt(0).Point.z + pt(1).Point.z)) - (dxcorrection * (pt(1).Point.z + pt(2).Point.z))) / (2 * (dycorrection - dxcorrection))

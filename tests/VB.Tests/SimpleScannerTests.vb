@@ -304,6 +304,7 @@ Public Class SimpleScannerTests
         Assert.True(fit.Invoke(Nothing, args))
         Assert.Equal(1, args(1).dRadius, 9)
         Assert.False(fit.Invoke(Nothing, {New ClassProbeItem() {Item(0, 1), Item(2, 1), Item(1, 0)}, Nothing}))
+        Assert.False(fit.Invoke(Nothing, {New ClassProbeItem() {Item(1, 0), Item(1, 2), Item(0, 1)}, Nothing}))    ' an upright first chord
     End Sub
 
     Private Shared Function Item(x As Double, y As Double) As ClassProbeItem
