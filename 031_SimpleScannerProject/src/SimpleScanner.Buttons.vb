@@ -341,7 +341,7 @@ Partial Friend Class SimpleScanner
 
 		If (gControl Is Nothing) Then
 			Exit Sub
-		ElseIf (txtFlyRadius.Text <> "") Then
+		ElseIf (txtFlyRadius.Text <> "") AndAlso IsNumeric(txtFlyRadius.Text) Then
 			gControl.Motion.BlendParameter = CDbl(txtFlyRadius.Text)
 		End If
 
@@ -351,7 +351,7 @@ Partial Friend Class SimpleScanner
 
 		If (gControl Is Nothing) Then
 			Exit Sub
-		ElseIf (txtTolerance.Text <> "") Then
+		ElseIf (txtTolerance.Text <> "") AndAlso IsNumeric(txtTolerance.Text) Then
 			gControl.Probe.MakeContactTolerance = CDbl(txtTolerance.Text)
 		End If
 
@@ -361,7 +361,7 @@ Partial Friend Class SimpleScanner
 
 		If (gControl Is Nothing) Then
 			Exit Sub
-		ElseIf (txtSpeed.Text <> "") Then
+		ElseIf (txtSpeed.Text <> "") AndAlso IsNumeric(txtSpeed.Text) Then
 			gControl.Motion.Speed = CDbl(txtSpeed.Text)
 		End If
 
@@ -371,7 +371,7 @@ Partial Friend Class SimpleScanner
 
 		If (gControl Is Nothing) Then
 			Exit Sub
-		ElseIf (txtSpeedJoystick.Text <> "") Then
+		ElseIf (txtSpeedJoystick.Text <> "") AndAlso IsNumeric(txtSpeedJoystick.Text) Then
 			gControl.Joystick.Speed = CDbl(txtSpeedJoystick.Text)
 		End If
 
@@ -381,7 +381,7 @@ Partial Friend Class SimpleScanner
 
 		If (gControl Is Nothing) Then
 			Exit Sub
-		ElseIf (txtSpeedProbe.Text <> "") Then
+		ElseIf (txtSpeedProbe.Text <> "") AndAlso IsNumeric(txtSpeedProbe.Text) Then
 			gControl.Probe.SpeedSearch = CDbl(txtSpeedProbe.Text)
 		End If
 
@@ -391,7 +391,7 @@ Partial Friend Class SimpleScanner
 
 		If (gControl Is Nothing) Then
 			Exit Sub
-		ElseIf (txtSpeedScan.Text <> "") Then
+		ElseIf (txtSpeedScan.Text <> "") AndAlso IsNumeric(txtSpeedScan.Text) Then
 			gControl.Probe.SpeedScan = CDbl(txtSpeedScan.Text)
 			' Scan acceleration is kept at twice the scan speed, so a speed of 10 gives an
 			' acceleration of 20.

@@ -158,6 +158,9 @@ Public Class SimpleScannerTests
         Assert.Equal({12.0, 8, 16, 3, 0.2, 2.5}, {sim.Speed, sim.SpeedScan, sim.AccelerationScan, sim.SpeedSearch, sim.MakeContactTolerance, sim.BlendParameter})
         Assert.Equal(20, ctl.Joystick.Speed)
         Assert.Equal(BlendModeTypes.MaxDistanceFromTargetType, sim.BlendMode)
+        f.txtSpeed.Text = "-"    ' a value being typed: the controller keeps its speed
+        f.txtTolerance.Text = "."
+        Assert.Equal({12.0, 0.2}, {sim.Speed, sim.MakeContactTolerance})
     End Sub
 
     <Fact>
