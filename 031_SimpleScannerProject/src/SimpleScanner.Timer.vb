@@ -586,6 +586,7 @@ Partial Friend Class SimpleScanner
                     If Err <> 0 Then
                         ScanState = 0
                         Me.ShowError(gControl.ErrorText(Err), "Method Error", WaitHandle)
+                        Exit For
                     End If
                 Next
                 gControl.Motion.BlendMode = BlendModeTypes.BlendNone
