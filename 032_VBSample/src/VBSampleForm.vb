@@ -110,9 +110,9 @@ Public Class VBSampleForm
                     Camlib.reset_capture(m_ChainCaptureId)
                     Camlib.free_capture(m_ChainCaptureId)
                     m_ChainCaptureId = 0
-                    ' The timer is stopped only in this branch, when a chain capture exists.
-                    Me.ChainTimer.Enabled = False
                 End If
+                ' The timer is stopped whether or not a chain capture exists.
+                Me.ChainTimer.Enabled = False
 
                 Me.ModePanel.Enabled = False
 
@@ -138,6 +138,7 @@ Public Class VBSampleForm
         If m_NumCameras = 0 Then
             MessageBox.Show("Error no Cameras")
             Camlib.close_cam()
+            m_CamLibHandle = 0
             Me.Close()
             Exit Sub
         End If
