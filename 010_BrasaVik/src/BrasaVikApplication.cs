@@ -825,6 +825,7 @@ namespace BrasaVik
     private void OnIntegrationChanged(object sender, EventArgs e)
     {
       m_IntegrationTime = (double)IntegrationNumericUpDown.Value;
+      m_adjust_params.exposure.nominal_integration_time = m_IntegrationTime;
       if (m_bCapturing)
       {
         ApplyButton.Enabled = true;
@@ -834,6 +835,7 @@ namespace BrasaVik
     private void OnGainChanged(object sender, EventArgs e)
     {
       m_Gain = (double)GainNumericUpDown.Value;
+      m_adjust_params.exposure.nominal_gain = m_Gain;
       if (m_bCapturing)
       {
         ApplyButton.Enabled = true;
