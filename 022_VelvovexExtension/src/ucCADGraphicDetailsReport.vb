@@ -132,9 +132,7 @@ Partial Friend Class ucCADGraphicDetailsReport
         ' would change SelectedItems while it is being enumerated.
         Dim toDelete As New List(Of ListViewItem)
         For Each item As ListViewItem In lvSelectedItems.SelectedItems
-            ' Removal goes straight into _parameters, while added items only reach it through
-            ' GetUIState on apply.
-            _parameters.RemoveItem(item.Tag)
+            ' Like added items, the removal reaches _parameters only through GetUIState on apply.
             toDelete.Add(item)
         Next
         For Each itemToDelete In toDelete

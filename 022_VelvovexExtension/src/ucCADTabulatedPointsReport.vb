@@ -132,10 +132,9 @@ Friend Class ucCADTabulatedPointsReport
     Private Sub bnRemoveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bnRemoveItem.Click
         Dim itemsToRemove As New List(Of ListViewItem)
         For Each item As ListViewItem In lvSelectedItems.SelectedItems
-            ' Removal updates the parameters at once, while Clear All only empties the list until
-            ' changes are applied. Rows are collected first so the Items collection is not changed
-            ' while SelectedItems is being enumerated.
-            _parameters.RemoveItem(item.Tag)
+            ' Like Clear All, removal only empties the list until changes are applied. Rows are
+            ' collected first so the Items collection is not changed while SelectedItems is being
+            ' enumerated.
             itemsToRemove.Add(item)
         Next
 
