@@ -67,11 +67,9 @@ Partial Friend Class formSimpleActiveX
             Case 1 ' Channel 1 is Y+/Y- axis of joystick, lock/unlock it. 
                 '  Four channels are available: 0, 1, 2 and 3.
                 Controller1.Joystick.get_JoyAxisArray(1).Locked = CBool(checkChannelLock(Index).CheckState)
-            ' Checkbox 2 drives joystick channel 3, not channel 2, so channel 2 is never locked
-            ' from this screen.
             Case 2 ' Channel 2 is Angle conversion of joystick, lock/unlock it.
                 '  Four channels are available: 0, 1, 2 and 3.
-                Controller1.Joystick.get_JoyAxisArray(3).Locked = CBool(checkChannelLock(Index).CheckState)
+                Controller1.Joystick.get_JoyAxisArray(2).Locked = CBool(checkChannelLock(Index).CheckState)
         End Select
     End Sub
 

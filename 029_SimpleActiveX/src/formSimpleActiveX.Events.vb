@@ -259,7 +259,7 @@ Partial Friend Class formSimpleActiveX
     Next i
     checkChannelLock(CShort(0)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(0)).Locked, 1, 0), CheckState)
     checkChannelLock(CShort(1)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(1)).Locked, 1, 0), CheckState)
-    checkChannelLock(CShort(2)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(3)).Locked, 1, 0), CheckState)
+    checkChannelLock(CShort(2)).CheckState = CType(IIf(Controller1.Joystick.get_JoyAxisArray(CShort(2)).Locked, 1, 0), CheckState)
     checkJoystickEnable.CheckState = CType(IIf(Controller1.Joystick.Enable, 1, 0), CheckState)
     ' Reads bank 0 of the controller I/O system; checkDigInput must have at least as many boxes as
     ' reported inputs.

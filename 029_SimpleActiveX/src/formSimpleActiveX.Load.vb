@@ -52,7 +52,7 @@ Partial Friend Class formSimpleActiveX
 		Next
 		frameAxis.Height = cmdJogPos(Controller1.NumAxes - 1).Bottom + 8
 
-		' Joystick channels 0 and 1 and the angle channel (3) that checkChannelLock(0..2) lock.
+		' Joystick channels 0 and 1 and the angle channel (2) that checkChannelLock(0..2) lock.
 		For i = 1 To 2
 			LoadElement(checkChannelLock, i, 80, 0)
 			LoadElement(labelJoystickControlChannelName, i, 80, 0)

@@ -13,7 +13,7 @@ namespace BribeDorServer
         public Joystick(Machine machine)
         {
             m = machine;
-            // Four channels: the stick's three axes and the angle conversion (channel 3).
+            // Four channels, 0 to 3; 029 locks Z (0), Y (1) and the angle conversion (2).
             axes = Enumerable.Range(0, 4).Select(c => new JoystickAxis()).ToArray();
         }
 

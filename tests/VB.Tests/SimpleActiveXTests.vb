@@ -107,8 +107,8 @@ Public Class SimpleActiveXTests
     <Fact>
     Public Sub ChannelLockBoxesLockJoystickChannelsZYAndAngle()
         Tick("_checkChannelLock_2")
-        Assert.True(ctl.Joystick.get_JoyAxisArray(3).Locked)
-        Assert.False(ctl.Joystick.get_JoyAxisArray(2).Locked)
+        Assert.True(ctl.Joystick.get_JoyAxisArray(2).Locked)
+        Assert.False(ctl.Joystick.get_JoyAxisArray(3).Locked)
         Run(0)
         Assert.True([Get](Of CheckBox)("_checkChannelLock_2").Checked)
     End Sub
