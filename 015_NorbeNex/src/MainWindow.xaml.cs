@@ -782,7 +782,7 @@ namespace NorbeNex
         /// </summary>
         private void ProcessAddToolHandle()
         {
-            string[] currentComponents = _controller.Tools.CurrentComponentList
+            string[] currentComponents = (_controller.Tools.CurrentComponentList ?? "")
                 .Split(new [] { '+' }, StringSplitOptions.RemoveEmptyEntries)
                 .Select(c => c.Trim())
                 .ToArray();
@@ -942,11 +942,11 @@ namespace NorbeNex
         }
         
         /// <summary>
-        /// Throws if CurrentComponentList or a port's Contents is null; the callers check neither.
+        /// Throws if a port's Contents is null; the callers do not check it.
         /// </summary>
         private bool IsComponentPresent(string component)
         {
-            if (_controller.Tools.CurrentComponentList
+            if ((_controller.Tools.CurrentComponentList ?? "")
                 .Split(new[] { '+' }, StringSplitOptions.RemoveEmptyEntries)
                 .Any(c => c.Trim() == component)) return true;
 
