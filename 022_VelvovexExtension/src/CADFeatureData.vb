@@ -272,8 +272,8 @@ Public Class CADFeatureData
     Dim returnMessage As String = Nothing
 
     Try
-      ' This count is taken before points are added or removed. It is also set when a guard
-      ' below returns early and leaves the statistics unchanged.
+      ' This count is taken before points are added or removed, so it is set again with the
+      ' statistics below. It is also set when a guard below returns early.
       PointsTotal = _CADPoints.Count
 
       If CADSystem.CADImport.Busy Then Return returnMessage
@@ -354,6 +354,7 @@ Public Class CADFeatureData
         ' For example, 20 points with 3 failures give PointsUsed = 17, and RMS = sqrt(sum of
         ' squares / 17).
         PointsUsed = (_CADPoints.Count - missingContactPoints.Count)
+        PointsTotal = _CADPoints.Count
         RMSError = Math.Sqrt(sumOfErrorsSquared / PointsUsed)
 
         If missingContactPoints.Count > 0 Then
