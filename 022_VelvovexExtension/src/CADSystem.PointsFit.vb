@@ -235,8 +235,8 @@ Partial Public Class CADSystem
             For Each pointsFitFeature As CADPointsFitFeature In _wptProperties.PointsFit.PointsFitFeatures
                 ' This filter must match the one in the filling loop below. A feature counted here
                 ' but skipped there, or the reverse, puts the index counters out of step with the
-                ' array sizes.
-                If pointsFitFeature.UseInFit AndAlso pointsFitFeature.FaceIds.Count > 0 Then
+                ' array sizes. A feature with no data points is left out, as it has no centre.
+                If pointsFitFeature.UseInFit AndAlso pointsFitFeature.FaceIds.Count > 0 AndAlso pointsFitFeature.Feature.DataPointsActual(wp).Count > 0 Then
                     _pointsFitData.NumFeatures += 1
 
                     Dim numPts As Integer = pointsFitFeature.Points.Count
@@ -279,7 +279,7 @@ Partial Public Class CADSystem
             Dim iPoint As Integer = 0
 
             For Each pointsFitFeature As CADPointsFitFeature In _wptProperties.PointsFit.PointsFitFeatures
-                If pointsFitFeature.UseInFit AndAlso pointsFitFeature.FaceIds.Count > 0 Then
+                If pointsFitFeature.UseInFit AndAlso pointsFitFeature.FaceIds.Count > 0 AndAlso pointsFitFeature.Feature.DataPointsActual(wp).Count > 0 Then
                     ' FeatureMap holds how many consecutive FaceIds belong to each feature, and
                     ' FeaturePoints how many consecutive data points, so the flat arrays split by
                     ' feature in order.
